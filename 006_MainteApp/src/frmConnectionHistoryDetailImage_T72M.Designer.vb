@@ -1,0 +1,142 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmConnectionHistoryDetailImage_T72M
+    Inherits System.Windows.Forms.Form
+
+    'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Windows フォーム デザイナーで必要です。
+    Private components As System.ComponentModel.IContainer
+
+    'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。
+    'Windows フォーム デザイナーを使用して変更できます。  
+    'コード エディターを使って変更しないでください。
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmConnectionHistoryDetailImage_T72M))
+        Me.lblDate = New System.Windows.Forms.Label()
+        Me.pnlImageHistory = New System.Windows.Forms.Panel()
+        Me.lblLeft = New System.Windows.Forms.Label()
+        Me.lblRight = New System.Windows.Forms.Label()
+        Me.pnlImageHistory1 = New System.Windows.Forms.Panel()
+        Me.pnlImageHistory2 = New System.Windows.Forms.Panel()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.lblCount = New System.Windows.Forms.Label()
+        Me.btnNext = New System.Windows.Forms.Button()
+        Me.pnlImageHistory.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'lblDate
+        '
+        resources.ApplyResources(Me.lblDate, "lblDate")
+        Me.lblDate.Name = "lblDate"
+        '
+        'pnlImageHistory
+        '
+        Me.pnlImageHistory.BackColor = System.Drawing.SystemColors.ControlDarkDark
+        resources.ApplyResources(Me.pnlImageHistory, "pnlImageHistory")
+        Me.pnlImageHistory.Controls.Add(Me.lblLeft)
+        Me.pnlImageHistory.Controls.Add(Me.lblRight)
+        Me.pnlImageHistory.Controls.Add(Me.pnlImageHistory1)
+        Me.pnlImageHistory.Controls.Add(Me.pnlImageHistory2)
+        Me.pnlImageHistory.Name = "pnlImageHistory"
+        '
+        'lblLeft
+        '
+        resources.ApplyResources(Me.lblLeft, "lblLeft")
+        Me.lblLeft.BackColor = System.Drawing.Color.Transparent
+        Me.lblLeft.ForeColor = System.Drawing.Color.White
+        Me.lblLeft.Name = "lblLeft"
+        '
+        'lblRight
+        '
+        resources.ApplyResources(Me.lblRight, "lblRight")
+        Me.lblRight.BackColor = System.Drawing.Color.Transparent
+        Me.lblRight.ForeColor = System.Drawing.Color.White
+        Me.lblRight.Name = "lblRight"
+        '
+        'pnlImageHistory1
+        '
+        Me.pnlImageHistory1.BackColor = System.Drawing.SystemColors.ControlText
+        Me.pnlImageHistory1.BackgroundImage = My.Resources.Resources.T72M_Empty_Image
+        resources.ApplyResources(Me.pnlImageHistory1, "pnlImageHistory1")
+        Me.pnlImageHistory1.Name = "pnlImageHistory1"
+        '
+        'pnlImageHistory2
+        '
+        Me.pnlImageHistory2.BackColor = System.Drawing.SystemColors.ControlText
+        Me.pnlImageHistory2.BackgroundImage = My.Resources.Resources.T72M_Empty_Image
+        resources.ApplyResources(Me.pnlImageHistory2, "pnlImageHistory2")
+        Me.pnlImageHistory2.Name = "pnlImageHistory2"
+        '
+        'Label3
+        '
+        Me.Label3.BackColor = System.Drawing.SystemColors.Control
+        resources.ApplyResources(Me.Label3, "Label3")
+        Me.Label3.Name = "Label3"
+        '
+        'Label1
+        '
+        Me.Label1.BackColor = System.Drawing.SystemColors.Control
+        resources.ApplyResources(Me.Label1, "Label1")
+        Me.Label1.Name = "Label1"
+        '
+        'Label4
+        '
+        Me.Label4.BackColor = System.Drawing.SystemColors.Control
+        resources.ApplyResources(Me.Label4, "Label4")
+        Me.Label4.Name = "Label4"
+        '
+        'lblCount
+        '
+        resources.ApplyResources(Me.lblCount, "lblCount")
+        Me.lblCount.Name = "lblCount"
+        '
+        'btnNext
+        '
+        resources.ApplyResources(Me.btnNext, "btnNext")
+        Me.btnNext.Name = "btnNext"
+        Me.btnNext.UseVisualStyleBackColor = True
+        '
+        'frmConnectionHistoryDetailImage_T72M
+        '
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Controls.Add(Me.btnNext)
+        Me.Controls.Add(Me.lblCount)
+        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.Label4)
+        Me.Controls.Add(Me.pnlImageHistory)
+        Me.Controls.Add(Me.lblDate)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
+        Me.Name = "frmConnectionHistoryDetailImage_T72M"
+        Me.pnlImageHistory.ResumeLayout(False)
+        Me.pnlImageHistory.PerformLayout()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents lblDate As System.Windows.Forms.Label
+    Friend WithEvents pnlImageHistory As System.Windows.Forms.Panel
+    Friend WithEvents pnlImageHistory1 As System.Windows.Forms.Panel
+    Friend WithEvents pnlImageHistory2 As System.Windows.Forms.Panel
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents lblLeft As System.Windows.Forms.Label
+    Friend WithEvents lblRight As System.Windows.Forms.Label
+    Friend WithEvents lblCount As System.Windows.Forms.Label
+    Friend WithEvents btnNext As System.Windows.Forms.Button
+End Class

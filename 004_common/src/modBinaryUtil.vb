@@ -13,6 +13,10 @@ Public Module modBinaryUtil
     ''' </summary>
     Public Const LEN_BYTE_SIZE_LONG As Integer = 8
     Public Const LEN_BYTE_SIZE_DOUBLE As Integer = 8
+    Public Const getShortByteUnit As Integer = LEN_BYTE_SIZE_SHORT
+    Public Const getIntByteUnit As Integer = LEN_BYTE_SIZE_INT
+    Public Const getLongByteUnit As Integer = LEN_BYTE_SIZE_LONG
+    Public Const getDoubleByteUnit As Integer = LEN_BYTE_SIZE_DOUBLE
 
     Public Function getCharFromBytes(data As Byte(), offset As Integer, Optional isLittleEndian As Boolean = True) As String
         Dim buf As Byte() = New Byte(0) {}

@@ -93,6 +93,16 @@ Public Module modUtil
         OTHER = 0
         T400S
         T72C
+        TYPE_S4C
+        TYPE_S4CT72C
+        S4CT72C_MODE2
+        S4CT73_MODE2
+        FT_S4CT72C
+        FT_eheater
+        MR_CLAD
+        MR_PROTECTED
+        ST_U7C
+        ST_T72C
     End Enum
 
     ' LogWriterでシリアルログを採取するために、ファイル選択ダイアログの定義をmodUtilに移動

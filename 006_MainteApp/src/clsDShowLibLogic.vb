@@ -2,7 +2,7 @@ Imports System.Runtime.InteropServices
 Imports System.Collections.Generic
 Imports System.Drawing.Imaging
 Imports DShowLib
-Imports DShowLib.DSInterface
+Imports DSInterface
 
 ''' <summary>
 ''' DShowLibライブラリを使った処理

@@ -31,6 +31,31 @@ namespace UsbInfoLib
             cInfo = info;
         }
 
+        /// <summary>
+        /// True when the named device with this vendor and product ID is connected at USB 1.1
+        /// (low or full speed).
+        /// </summary>
+        public unsafe bool CheckUsbVer11Device(string deviceName, uint vendorId, uint productId)
+        {
+            IntPtr name = Marshal.StringToHGlobalUni(deviceName);
+            try
+            {
+                return Native.CheckUsbVer11Device(cInfo, (char*)name, vendorId, productId) != 0;
+            }
+            finally
+            {
+                Marshal.FreeHGlobal(name);
+            }
+        }
+
+        /// <summary>
+        /// Asks Plug and Play to enumerate the devices again; true when the rescan succeeded.
+        /// </summary>
+        public unsafe bool ScanForHardwareChanges()
+        {
+            return Native.ScanForHardwareChanges(cInfo) == 0;
+        }
+
         private unsafe void Destructor()
         {
             if (cInfo != null)

@@ -1,6 +1,6 @@
 // Stand-in for the DirectShow filters and pins (quartz.dll, qedit.dll): the pin/connection model
-// shared by the stand-in filters, the sample grabber, the video renderer and a pass-through video
-// compressor. Media is uncompressed RGB24 or RGB32, stored bottom-up as in DirectShow.
+// shared by the stand-in filters, the sample grabber, a pass-through video compressor and the
+// Smart Tee. Media is uncompressed RGB24 or RGB32, stored bottom-up as in DirectShow.
 using System;
 using System.Collections.Generic;
 using System.Runtime.InteropServices;
@@ -299,6 +299,17 @@ namespace DSInterface
         {
             AddPin(DSConst.PIN_DIRECTION.PINDIR_INPUT, "Input");
             AddPin(DSConst.PIN_DIRECTION.PINDIR_OUTPUT, "Output");
+        }
+    }
+
+    /// <summary>Smart Tee (CLSID_SmartTee): one input sent on to its Capture and Preview outputs.</summary>
+    public class SmartTee : BaseFilter
+    {
+        public SmartTee()
+        {
+            AddPin(DSConst.PIN_DIRECTION.PINDIR_INPUT, "Input");
+            AddPin(DSConst.PIN_DIRECTION.PINDIR_OUTPUT, "Capture");
+            AddPin(DSConst.PIN_DIRECTION.PINDIR_OUTPUT, "Preview");
         }
     }
 }

@@ -1,12 +1,13 @@
 /*
  * Stand-in for the Windows kernel32.dll entry points the program calls under Mono on Linux:
  * GetPrivateProfileString, GetPrivateProfileSection, WritePrivateProfileString (common.modIniFile)
- * and SetThreadExecutionState (MainteApp modBillion). Built as libkernel32.so, which Mono finds
- * for "kernel32.dll" beside the calling assembly. Mono marshals the Ansi and Auto strings of the
- * Declares as UTF-8 on Linux, so these are the "A" forms working on bytes; names compare
- * case-insensitively as on Windows.
+ * and SetThreadExecutionState (MainteApp modBillion). Built as libkernel32.so by build.sh and
+ * loaded with LD_PRELOAD: Mono's config sends "kernel32.dll" to its __Internal symbols, which then
+ * include these. Mono marshals the Ansi and Auto strings of the Declares as UTF-8 on Linux, so
+ * these are the "A" forms working on bytes; names compare case-insensitively as on Windows. The
+ * Declares pass strings ByVal (VBByRefStr), which Mono refuses for Nothing before the call, so no
+ * argument is ever NULL.
  */
-#include <ctype.h>
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
@@ -141,28 +142,11 @@ unsigned GetPrivateProfileString(const char *app, const char *key, const char *d
                                  char *buf, unsigned size, const char *file)
 {
     ini_t ini;
-    char copy[4096], name[1024], *k, *v, *list = NULL, *d;
-    unsigned len = 0, ret;
+    char copy[4096], name[1024], *k, *v, *d;
+    unsigned ret;
     int start;
 
     ini_load(&ini, file);
-    if (!app || !key) {
-        /* All section names (app NULL) or all key names of the section (key NULL). */
-        start = app ? find_section(&ini, app) : 0;
-        for (int i = start; start >= 0 && i < ini.n; i++) {
-            if (!app) {
-                if (section_of(ini.line[i], name, sizeof name)) list_add(&list, &len, name);
-            } else if (section_of(ini.line[i], name, sizeof name)) {
-                break;
-            } else if (key_value(ini.line[i], copy, sizeof copy, &k, &v)) {
-                list_add(&list, &len, k);
-            }
-        }
-        ret = copy_list(buf, size, list ? list : "", len);
-        free(list);
-        ini_free(&ini);
-        return ret;
-    }
     start = find_section(&ini, app);
     for (int i = start; start >= 0 && i < ini.n; i++) {
         if (section_of(ini.line[i], name, sizeof name)) break;
@@ -206,17 +190,15 @@ unsigned GetPrivateProfileSection(const char *app, char *buf, unsigned size, con
     return ret;
 }
 
-/* key NULL deletes the section, value NULL deletes the key; a missing section or key is added,
- * a key after the section's last line that is not blank. The file is rewritten with CRLF line
- * ends, and only when something changes. Returns nonzero on success. */
+/* Sets the key, adding the section or key where missing (a key after the section's last line
+ * that is not blank). The file is rewritten with CRLF line ends. Returns nonzero on success. */
 int WritePrivateProfileString(const char *app, const char *key, const char *value, const char *file)
 {
     ini_t ini;
     char copy[4096], name[1024], *k, *v, *path;
-    int start, end, found = -1, last, adding;
+    int start, end, found = -1, last;
     FILE *f;
 
-    if (!app) return 0;
     ini_load(&ini, file);
     start = find_section(&ini, app);
     end = start;
@@ -226,27 +208,21 @@ int WritePrivateProfileString(const char *app, const char *key, const char *valu
         for (int i = start; i < end; i++) {
             snprintf(copy, sizeof copy, "%s", ini.line[i]);
             if (*trim(copy)) last = i;
-            if (key && found < 0 && key_value(ini.line[i], copy, sizeof copy, &k, &v) && strcasecmp(k, key) == 0) found = i;
+            if (found < 0 && key_value(ini.line[i], copy, sizeof copy, &k, &v) && strcasecmp(k, key) == 0) found = i;
         }
     }
-    adding = key && value && found < 0;
-    if ((!key && start < 0) || (key && !value && found < 0)) { ini_free(&ini); return 1; }
     path = unix_path(file);
     f = fopen(path, "wb");
     free(path);
     if (!f) { ini_free(&ini); return 0; }
     for (int i = 0; i < ini.n; i++) {
-        if (!key && i >= start - 1 && i < end) continue;
-        if (i == found) {
-            if (value) fprintf(f, "%s=%s\r\n", key, value);
-            continue;
-        }
-        fprintf(f, "%s\r\n", ini.line[i]);
-        if (adding && i == last) fprintf(f, "%s=%s\r\n", key, value);
+        if (i == found) fprintf(f, "%s=%s\r\n", key, value);
+        else fprintf(f, "%s\r\n", ini.line[i]);
+        if (found < 0 && i == last) fprintf(f, "%s=%s\r\n", key, value);
     }
-    if (adding && start < 0) fprintf(f, "[%s]\r\n%s=%s\r\n", app, key, value);
-    fclose(f);
+    if (start < 0) fprintf(f, "[%s]\r\n%s=%s\r\n", app, key, value);
     ini_free(&ini);
+    fclose(f);
     return 1;
 }
 

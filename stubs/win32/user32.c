@@ -1,9 +1,9 @@
 /*
- * Stand-in for the Windows user32.dll entry points the program calls under Mono on Linux:
- * RegisterDeviceNotification and UnregisterDeviceNotification (common.modUtil, used by
- * MainteApp frmMainteApp). Built as libuser32.so, which Mono finds for "user32.dll" beside the
- * calling assembly. A registration keeps the window, a copy of the filter and the flags; its
- * address is the notification handle, valid until it is unregistered.
+ * Stand-in for the Windows user32.dll entry point the program calls under Mono on Linux:
+ * RegisterDeviceNotification (common.modUtil, called by MainteApp frmMainteApp). Built as
+ * libuser32.so by build.sh and loaded with LD_PRELOAD; Mono's probing for "user32.dll" opens
+ * "libuser32.so", the soname of the loaded library. A registration keeps the window, a copy of
+ * the filter and the flags; its address is the notification handle.
  */
 #include <stdlib.h>
 #include <string.h>
@@ -17,7 +17,8 @@ typedef struct registration {
 
 static registration *registrations;
 
-/* The filter starts with its own size in bytes (dbcc_size / dbch_size). */
+/* The filter starts with its own size in bytes (dbcc_size); a filter smaller than its header
+ * (size, device type, reserved) is refused with a NULL handle, as on Windows. */
 void *RegisterDeviceNotification(void *window, const void *filter, int flags)
 {
     registration *r;
@@ -33,18 +34,4 @@ void *RegisterDeviceNotification(void *window, const void *filter, int flags)
     r->next = registrations;
     registrations = r;
     return r;
-}
-
-unsigned UnregisterDeviceNotification(void *handle)
-{
-    for (registration **p = &registrations; *p; p = &(*p)->next) {
-        if (*p == handle) {
-            registration *r = *p;
-            *p = r->next;
-            free(r->filter);
-            free(r);
-            return 1;
-        }
-    }
-    return 0;
 }

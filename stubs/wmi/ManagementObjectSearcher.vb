@@ -1,7 +1,7 @@
 ' Stand-in for System.Management.ManagementObjectSearcher / ManagementClass /
 ' ManagementObjectCollection / ManagementObject (WMI) under Mono, with the members the parts call.
 ' A WQL query "SELECT * FROM <class> [WHERE <cond>]" (cond: <property> LIKE|= '<text>' joined by
-' AND / OR / NOT and parentheses; LIKE takes % and _) is answered from these instances:
+' AND / OR and parentheses; LIKE takes % and _) is answered from these instances:
 '   Win32_Process          this machine's processes (/proc): Name (file name of argv[0]),
 '                          CommandLine (argv joined by spaces; Nothing for kernel threads), ProcessId.
 '   Win32_OperatingSystem  this machine: Caption (PRETTY_NAME of /etc/os-release),

@@ -69,7 +69,7 @@ Friend Module WmiInstances
     End Function
 End Module
 
-''' <summary>A WQL WHERE clause: comparisons (LIKE, =) joined by NOT, AND, OR and parentheses.</summary>
+''' <summary>A WQL WHERE clause: comparisons (LIKE, =) joined by AND, OR and parentheses.</summary>
 Friend Class WqlCondition
     Private ReadOnly tokens As New List(Of String)
     Private pos As Integer
@@ -112,10 +112,6 @@ Friend Class WqlCondition
     End Function
 
     Private Function Term() As Boolean
-        If Peek("NOT") Then
-            pos += 1
-            Return Not Term()
-        End If
         If Peek("(") Then
             pos += 1
             Dim inner As Boolean = OrExpr()

@@ -903,7 +903,7 @@ Public Class clsComFusionSplicer
                 sp.Parity = spSetting.parity
                 sp.DataBits = spSetting.dataBits
                 sp.StopBits = spSetting.stopBits
-                sp.DiscardNull = spSetting.discardNull
+                If spSetting.discardNull Then sp.DiscardNull = True
                 sp.DtrEnable = spSetting.dtrEnable
                 sp.Handshake = spSetting.handshake
                 sp.RtsEnable = spSetting.rtsEnable

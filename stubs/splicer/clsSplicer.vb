@@ -1,0 +1,281 @@
+''' <summary>
+''' Answers com_service's commands. Every command is answered "OK" first (or "BUSY" / "COMMAND ERROR"),
+''' then as its kind asks: a file and its size trailer (FT01/FT11), the data message taken and
+''' acknowledged (FT00/FT10), text messages up to an end line (MM27/MM09/MM70/MM65/MM19, IP65, FL), or
+''' one text reply. Values set by commands are kept in params.txt of the folder, files sent are stored
+''' in the folder.
+''' </summary>
+Public Class clsSplicer
+    Public busyPrefixes As String() = {}
+    Public errorPrefixes As String() = {}
+    Public firmware As String
+
+    Private ReadOnly link As clsLink
+    Private ReadOnly folder As clsSplicerFolder
+    Private ReadOnly sjis As Text.Encoding = Text.Encoding.GetEncoding("shift-jis")
+    Private ReadOnly params As New SortedDictionary(Of String, String)
+    ''' <summary>Files received since the last update (PU00) or power off.</summary>
+    Private ReadOnly received As New List(Of String)
+    ''' <summary>The splicer's clock, set by MM60/UD00, as an offset from this machine's.</summary>
+    Private clockOffset As TimeSpan = TimeSpan.Zero
+    Private ReadOnly ft01Names As New Dictionary(Of String, String) From {
+        {"001", "APP.bin"}, {"002", "UBL.bin"}, {"003", "FONT.bin"}, {"004", "SystemData.bin"}, {"005", "FactoryData.bin"},
+        {"006", "LanguageData.bin"}, {"007", "system_data/Splicer.bin"}, {"010", "splicedata.bin"}, {"011", "sensor.bin"},
+        {"012", "spliceerrlog.bin"}, {"013", "deviceerrlog.bin"}, {"014", "spliceprogram.csv"}, {"015", "spliceprogramPlus.csv"},
+        {"016", "splicedataPlus.bin"}, {"201", "Splicer1"}, {"202", "Splicer2"}, {"203", "Splicer3"}, {"400", "splicedata.bin"}}
+
+    Public Sub New(ByVal link As clsLink, ByVal folder As clsSplicerFolder, ByVal firmware As String)
+        Me.link = link
+        Me.folder = folder
+        Me.firmware = firmware
+        Dim saved As String = folder.fullPath("params.txt")
+        For Each line As String In IO.File.ReadAllLines(If(IO.File.Exists(saved), saved, IO.Path.Combine(folder.dataDir, "params.txt")))
+            If line.Contains("=") AndAlso Not line.StartsWith("#") Then params(line.Substring(0, line.IndexOf("="c))) = line.Substring(line.IndexOf("="c) + 1)
+        Next
+    End Sub
+
+    Public Sub serve()
+        Do
+            Dim isData As Boolean
+            Dim command As String = sjis.GetString(link.readMessage(isData))
+            Console.WriteLine("<- " & If(isData, "(data, ignored)", command))
+            If Not isData Then handle(command)
+        Loop
+    End Sub
+
+    Private Sub handle(ByVal command As String)
+        If listed(busyPrefixes, command) Then answer("BUSY") : Return
+        If listed(errorPrefixes, command) Then answer("COMMAND ERROR") : Return
+        Dim kind As String = If(command.Length >= 4, command.Substring(0, 4), command)
+        answer("OK")
+        Select Case kind
+            Case "FT01"
+                Dim code As String = command.Substring(4)
+                Dim name As String = If(ft01Names.ContainsKey(code), ft01Names(code), code)
+                If code.StartsWith("5") Then name = imageByIndex(CInt(code) - 501)
+                sendFile(name, "FT01", 6)
+            Case "FT11"
+                sendFile(drivePath(command.Substring(4)), "FT11", 8)
+            Case "FT00", "FT10"
+                receiveFile(command)
+            Case "FT04"
+                Dim path As String = folder.fullPath(drivePath(command.Substring(4)))
+                Dim found As Boolean = IO.File.Exists(path)
+                If found Then IO.File.Delete(path)
+                answer(If(found, "FT04E00", "FT04E01"))
+            Case "FL00", "FL01", "FL02", "FL03", "FL10", "FL11", "FL12", "FL13"
+                For Each line As String In listing(drivePath(command.Substring(4)), command)
+                    answer(line & vbCrLf)
+                Next
+                answer("FLE00" & vbCrLf)
+            Case "MM27", "MM09", "MM70", "MM65", "MM19"
+                measure(kind, command)
+            Case "IP65"
+                answer("IP65E0:" & String.Join(",", Enumerable.Range(0, 8).Select(Function(i) (20 + 3 * i).ToString("+00000"))) & vbCrLf)
+            Case Else
+                answer(reply(command))
+        End Select
+    End Sub
+
+    ''' <summary>The single text reply of every other command.</summary>
+    Private Function reply(ByVal command As String) As String
+        Dim group As String = command.Substring(0, Math.Min(2, command.Length))
+        Dim op As String = If(command.Length >= 4, command.Substring(2, 2), "")
+        Select Case True
+            Case command.StartsWith("MM888")
+                Return "MM888E" & firmware & vbCrLf
+            Case command.StartsWith("MM53")
+                Return "MM53E00:" & getParam("MM53:login", "0")
+            Case command.StartsWith("MM60"), command.StartsWith("UD00")
+                Dim t As DateTime
+                Dim stamp As String = command.Substring(4)
+                If Not DateTime.TryParseExact(stamp, If(stamp.Length = 12, "yyMMddHHmmss", "yyMMddHHmm"), Nothing, Globalization.DateTimeStyles.None, t) Then
+                    Return command.Substring(0, 4) & "E01"
+                End If
+                clockOffset = t - Now
+                Return command.Substring(0, 4) & "E00"
+            Case command.StartsWith("MM54")
+                ' Makes the splice data file fetched next by FT110splicedataPlus.csv and gives its size.
+                Dim path As String = folder.fullPath("splicedataPlus.csv")
+                If Not IO.File.Exists(path) Then Return "MM54E11"
+                Dim data As Byte() = IO.File.ReadAllBytes(path)
+                Return "MM54E00" & data.Length.ToString("X8") & xor8(data).ToString("X2")
+            Case command.StartsWith("PU00")
+                ' Each part of the update is reported done ("1") when files were sent for it.
+                Dim done As String = If(received.Count > 0, "1", "0")
+                received.Clear()
+                Return "PU00E00:" & New String(done(0), 7)
+            Case command.StartsWith("PO00")
+                received.Clear()
+                params("MM53:login") = "0"
+                Return "PO00E00"
+            Case group = "SP" AndAlso command.Length >= 7
+                ' SP0nnnn reads, SP1nnnnvvvv writes a function setting.
+                Dim key As String = "SP:" & command.Substring(3, 4)
+                If command(2) = "1"c Then setParam(key, command.Substring(7))
+                Return "SP" & command(2) & "E0:" & command.Substring(3, 4) & "=" & getParam(key, "0000")
+            Case group = "RM" AndAlso command.Length >= 6
+                ' RM00kk reads, RM01kkvvvv sets a mode value.
+                Dim key As String = "RM:" & command.Substring(4, 2)
+                If op = "01" Then setParam(key, command.Substring(6).Substring(Math.Min(1, command.Length - 6))) : Return "RM01E000"
+                Return "RM00E" & getParam(key, "000")
+            Case group = "FN"
+                ' FN01ppp reads, FN02ppp<name> sets a program name.
+                Dim program As String = command.Substring(4, Math.Min(3, command.Length - 4))
+                If op = "02" Then setParam("FN:" & program, command.Substring(4 + program.Length))
+                If Not params.ContainsKey("FN:" & program) Then Return "FN" & op & "E01"
+                Return "FN" & op & "E0:" & program & "=" & params("FN:" & program)
+            Case op = "03" AndAlso (group = "SC" OrElse group = "HC") AndAlso command.Length >= 10
+                ' Copies a program: every value and the name of program fff to ttt.
+                Dim from As String = command.Substring(4, 3), [to] As String = command.Substring(7, 3)
+                For Each k As String In params.Keys.Where(Function(p) p.StartsWith(group) AndAlso p.Contains(":" & from)).ToList()
+                    If k.Substring(k.IndexOf(":"c) + 1).StartsWith(from) Then setParam(k.Substring(0, k.IndexOf(":"c) + 1) & [to] & k.Substring(k.IndexOf(":"c) + 4), params(k))
+                Next
+                If params.ContainsKey("FN:" & from) AndAlso group = "SC" Then setParam("FN:" & [to], params("FN:" & from))
+                Return group & "03E0:" & from & "=" & [to]
+            Case {"SC", "HC", "NS", "NH", "AN", "AL", "MC"}.Contains(group) AndAlso {"01", "02", "04", "05"}.Contains(op)
+                ' 01/04 read a value, 02/05 write one (its last 4 characters) of the 01/04 store.
+                Dim store As String = group & If(op = "01" OrElse op = "02", "01", "04")
+                Dim isSet As Boolean = op = "02" OrElse op = "05"
+                Dim key As String = command.Substring(4, command.Length - 4 - If(isSet, 4, 0))
+                If isSet Then setParam(store & ":" & key, command.Substring(command.Length - 4))
+                Return group & op & "E0:" & key & "=" & getParam(store & ":" & key, "0000")
+            Case Else
+                Return statusId(command) & "E00" & getParam("CMD:" & command, "")
+        End Select
+    End Function
+
+    ''' <summary>
+    ''' The status prefix of a reply: the letters and two digits ("MM181" -> "MM18", "TD00"), one digit
+    ''' for the AT/AF/RF groups ("AT1000100" -> "AT1"), three for MM8xx/MM9xx ("MM999").
+    ''' </summary>
+    Private Function statusId(ByVal command As String) As String
+        Dim letters As Integer = 0
+        While letters < command.Length AndAlso Char.IsLetter(command(letters))
+            letters += 1
+        End While
+        Dim digits As Integer = 2
+        If {"AT", "AF", "RF"}.Contains(command.Substring(0, letters)) Then digits = 1
+        If command.StartsWith("MM8") OrElse command.StartsWith("MM9") Then digits = 3
+        Return command.Substring(0, Math.Min(command.Length, letters + digits))
+    End Function
+
+    ''' <summary>A measurement reported line by line, ended by its status line.</summary>
+    Private Sub measure(ByVal kind As String, ByVal command As String)
+        Dim rnd As New Random(command.GetHashCode())
+        Dim lines As Integer = If(kind = "MM09", 1, 3)
+        For i As Integer = 1 To lines
+            answer(String.Join(",", Enumerable.Range(0, 9).Select(Function(n) rnd.Next(100, 240).ToString())) & vbCrLf)
+        Next
+        answer(kind & If(kind = "MM65", "E0", "E00") & vbCrLf)
+    End Sub
+
+    Private Sub sendFile(ByVal relPath As String, ByVal kind As String, ByVal sizeDigits As Integer)
+        Dim path As String = folder.fullPath(relPath)
+        If relPath = "" OrElse Not IO.File.Exists(path) Then
+            answer(kind & "E01")
+            Return
+        End If
+        Dim data As Byte() = IO.File.ReadAllBytes(path)
+        link.writeMessage(data, True)
+        answer(kind & "E00" & data.Length.ToString("X" & sizeDigits) & xor8(data).ToString("X2"))
+    End Sub
+
+    ''' <summary>FT00cc&lt;size6&gt;&lt;xor2&gt; or FT10&lt;size8&gt;&lt;xor2&gt;&lt;drive&gt;&lt;name&gt;: takes the data message that follows the OK.</summary>
+    Private Sub receiveFile(ByVal command As String)
+        Dim isFt10 As Boolean = command.StartsWith("FT10")
+        Dim sizeDigits As Integer = If(isFt10, 8, 6)
+        Dim at As Integer = If(isFt10, 4, 6)
+        Dim size As Integer = Convert.ToInt32(command.Substring(at, sizeDigits), 16)
+        Dim check As Integer = Convert.ToInt32(command.Substring(at + sizeDigits, 2), 16)
+        Dim name As String = If(isFt10, drivePath(command.Substring(at + sizeDigits + 2)), ft01Names("0" & command.Substring(4, 2)))
+        Dim isData As Boolean
+        Dim data As Byte() = link.readMessage(isData)
+        Dim kind As String = command.Substring(0, 4)
+        If data.Length <> size OrElse xor8(data) <> check Then
+            answer(kind & "E01")
+            Return
+        End If
+        Dim path As String = folder.fullPath(name)
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(path))
+        IO.File.WriteAllBytes(path, data)
+        received.Add(name)
+        Console.WriteLine("   stored " & name & " (" & data.Length & " bytes)")
+        answer(kind & "E00")
+    End Sub
+
+    ''' <summary>"0path" is the internal drive (the folder); another drive digit is its subfolder driveN.</summary>
+    Private Function drivePath(ByVal drive As String) As String
+        If drive = "" Then Return ""
+        Return If(drive(0) = "0"c, "", "drive" & drive(0) & "/") & drive.Substring(1)
+    End Function
+
+    ''' <summary>
+    ''' The 72C family answers like ls -l (9 fields, full /opt/data paths when a wildcard is given);
+    ''' the others a header line, then "yyyy/MM/dd HH:mm size name".
+    ''' </summary>
+    Private Function listing(ByVal pattern As String, ByVal command As String) As List(Of String)
+        Dim lines As New List(Of String)
+        Dim linux As Boolean = folder.isType("linux")
+        Dim hasWildcard As Boolean = pattern.Contains("*")
+        If Not linux Then lines.Add(command)
+        For Each path As String In matches(pattern)
+            Dim rel As String = path.Substring(folder.root.Length + 1).Replace("\"c, "/"c)
+            Dim isDir As Boolean = IO.Directory.Exists(path)
+            Dim t As DateTime = If(isDir, IO.Directory.GetLastWriteTime(path), IO.File.GetLastWriteTime(path)) + clockOffset
+            Dim size As Long = If(isDir, 4096, New IO.FileInfo(path).Length)
+            Dim name As String = If(hasWildcard, If(linux, "/opt/data/" & rel, rel), IO.Path.GetFileName(path))
+            If linux Then
+                lines.Add(If(isDir, "drwxr-xr-x", "-rw-r--r--") & " 1 root root " & size & " " &
+                          t.ToString("MMM d HH:mm", Globalization.CultureInfo.InvariantCulture) & " " & name)
+            ElseIf Not isDir Then
+                lines.Add(t.ToString("yyyy/MM/dd HH:mm", Globalization.CultureInfo.InvariantCulture) & " " & size & " " & name)
+            End If
+        Next
+        Return lines
+    End Function
+
+    ''' <summary>Entries matching a path whose segments may hold * and ?; a folder lists its entries.</summary>
+    Private Function matches(ByVal pattern As String) As List(Of String)
+        Dim found As New List(Of String) From {folder.root}
+        For Each segment As String In pattern.Split(New Char() {"/"c}, StringSplitOptions.RemoveEmptyEntries)
+            found = found.Where(Function(d) IO.Directory.Exists(d)).SelectMany(Function(d) IO.Directory.GetFileSystemEntries(d, segment)).ToList()
+        Next
+        If found.Count = 1 AndAlso IO.Directory.Exists(found(0)) Then found = IO.Directory.GetFileSystemEntries(found(0)).ToList()
+        found.Sort(StringComparer.Ordinal)
+        Return found
+    End Function
+
+    ''' <summary>FT01501.. give the splice images (the flat .jpg files) in name order.</summary>
+    Private Function imageByIndex(ByVal index As Integer) As String
+        Dim images As String() = IO.Directory.GetFiles(folder.root, "*.jpg").OrderBy(Function(p) p, StringComparer.Ordinal).ToArray()
+        Return If(index >= 0 AndAlso index < images.Length, IO.Path.GetFileName(images(index)), "")
+    End Function
+
+    Private Sub answer(ByVal s As String)
+        Console.WriteLine("-> " & s.TrimEnd())
+        link.writeMessage(sjis.GetBytes(s), False)
+    End Sub
+
+    Private Function getParam(ByVal key As String, ByVal def As String) As String
+        Return If(params.ContainsKey(key), params(key), def)
+    End Function
+
+    Private Sub setParam(ByVal key As String, ByVal value As String)
+        params(key) = value
+        IO.File.WriteAllLines(folder.fullPath("params.txt"), params.Select(Function(p) p.Key & "=" & p.Value))
+    End Sub
+
+    Private Shared Function listed(ByVal prefixes As String(), ByVal command As String) As Boolean
+        Return prefixes.Any(Function(p) command.StartsWith(p))
+    End Function
+
+    Private Shared Function xor8(ByVal data As Byte()) As Integer
+        Dim x As Integer = 0
+        For Each b As Byte In data
+            x = x Xor b
+        Next
+        Return x
+    End Function
+
+End Class

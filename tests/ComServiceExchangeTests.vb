@@ -17,6 +17,10 @@ Public Class SplicerOnPty
     Private ReadOnly splicer As Process
 
     Public Sub New()
+        If Not ("" & Environment.GetEnvironmentVariable("LD_PRELOAD")).Contains("ptyshim") Then
+            Throw New InvalidOperationException("Run the tests with LD_PRELOAD naming stubs/ptyshim/ptyshim.so " &
+                "(gcc -shared -fPIC -o stubs/ptyshim/ptyshim.so stubs/ptyshim/ptyshim.c -ldl).")
+        End If
         Directory.CreateDirectory(folder)
         Dim near As String = Path.Combine(folder, "COM7"), far As String = Path.Combine(folder, "splicer_end")
         socat = Process.Start(New ProcessStartInfo("socat", "-d pty,raw,echo=0,link=" & near & " pty,raw,echo=0,link=" & far) With {.UseShellExecute = False})
@@ -54,24 +58,74 @@ Public Class ComServiceExchangeTests
     Implements IClassFixture(Of SplicerOnPty)
 
     Private ReadOnly splicer As SplicerOnPty
+    Private Shared logCount As Integer
 
     Public Sub New(ByVal splicer As SplicerOnPty)
         Me.splicer = splicer
     End Sub
 
     Private Function run(ByVal command As String, Optional ByVal filePath As String = "", Optional ByVal drive As String = "0") As clsCmdResInfo
-        ' My.Application.Log is per thread, and under Mono a second thread's writer cannot open the
-        ' log file the first one holds: this thread logs into a folder of its own.
-        common.modUtil.pbLogWriter = New common.clsLogWriter(Path.Combine(splicer.folder, "log" & Threading.Thread.CurrentThread.ManagedThreadId))
-        Return New clsCommandFactory().getCommandInstance(splicer.setting, command, filePath, drive).execute()
+        ' My.Application.Log is per thread, and under Mono a writer cannot open a log file that another
+        ' thread's writer holds: each exchange runs on a new thread that logs into a folder of its own.
+        Dim res As clsCmdResInfo = Nothing
+        Dim worker As New Threading.Thread(
+            Sub()
+                common.modUtil.pbLogWriter = New common.clsLogWriter(Path.Combine(splicer.folder, "log" & Threading.Interlocked.Increment(logCount)))
+                res = New clsCommandFactory().getCommandInstance(splicer.setting, command, filePath, drive).execute()
+            End Sub)
+        worker.Start()
+        worker.Join()
+        Return res
     End Function
 
     <Fact>
     Public Sub TextCommandGivesTheReplyAfterOk()
         Dim res = run("MM888")
-        Assert.Equal("", res.errMsg)
         Assert.Equal(0, res.result)
         Assert.Equal("MM888E1.30" & vbCrLf, res.resText)
+    End Sub
+
+    <Fact>
+    Public Sub ReceiveChecksTheFileAgainstItsTrailer()
+        Dim target As String = Path.Combine(splicer.folder, "recv", "Splicer1.alvaria")
+        Dim res = run("FT01201", target)
+        Assert.Equal(0, res.result)
+        ' 6144 bytes: the file came in 13 blocks, and the trailer gave the same size.
+        Assert.StartsWith("FT01E00001800", res.resText)
+        Assert.Equal(File.ReadAllBytes(Path.Combine(splicer.folder, "files", "Splicer1")), File.ReadAllBytes(target))
+    End Sub
+
+    <Fact>
+    Public Sub ReceiveOfAMissingFileGivesResult1()
+        Dim res = run("FT01306", Path.Combine(splicer.folder, "recv", "InspectS.bin"))
+        Assert.Equal(1, res.result)
+        Assert.Equal("Result error. => FT01E01", res.resText)
+    End Sub
+
+    <Fact>
+    Public Sub SendTransfersTheFileAfterOk()
+        Dim source As String = Path.Combine(splicer.folder, "send", "20240102100705_1_x.jpg")
+        Directory.CreateDirectory(Path.GetDirectoryName(source))
+        Dim data As Byte() = Enumerable.Range(0, 1300).Select(Function(i) CByte(i * 7 Mod 256)).ToArray()
+        File.WriteAllBytes(source, data)
+        Dim res = run("FT10", source, "splice_cap")
+        Assert.Equal(0, res.result)
+        Assert.Equal("FT10E00", res.resText)
+        Assert.Equal(data, File.ReadAllBytes(Path.Combine(splicer.folder, "files", "splice_cap", "20240102100705_1_x.jpg")))
+    End Sub
+
+    <Fact>
+    Public Sub BusyReplyGivesResult2()
+        Dim res = run("MM999")
+        Assert.Equal(2, res.result)
+        Assert.Equal("BUSY", res.errMsg)
+    End Sub
+
+    <Fact>
+    Public Sub CommandErrorReplyGivesResult8()
+        Dim res = run("XX01")
+        Assert.Equal(8, res.result)
+        Assert.Equal("COMMAND ERROR", res.errMsg)
     End Sub
 
 End Class

@@ -39,7 +39,13 @@ Public Class clsSplicer
             Dim isData As Boolean
             Dim command As String = sjis.GetString(link.readMessage(isData))
             Console.WriteLine("<- " & If(isData, "(data, ignored)", command))
-            If Not isData Then handle(command)
+            Try
+                If Not isData Then handle(command)
+            Catch ex As Exception When Not TypeOf ex Is IO.IOException
+                ' A command the stand-in cannot take apart is refused, as the splicer does.
+                Console.WriteLine("   " & ex.Message)
+                answer("COMMAND ERROR")
+            End Try
         Loop
     End Sub
 
@@ -134,11 +140,13 @@ Public Class clsSplicer
                 If params.ContainsKey("FN:" & from) AndAlso group = "SC" Then setParam("FN:" & [to], params("FN:" & from))
                 Return group & "03E0:" & from & "=" & [to]
             Case {"SC", "HC", "NS", "NH", "AN", "AL", "MC"}.Contains(group) AndAlso {"01", "02", "04", "05"}.Contains(op)
-                ' 01/04 read a value, 02/05 write one (its last 4 characters) of the 01/04 store.
+                ' 01/04 read a value, 02/05 write one of the 01/04 store. The key is program and item
+                ' (SC01 3+2, SC04 and HC01 3+3 digits); elsewhere the value is the last 4 characters.
                 Dim store As String = group & If(op = "01" OrElse op = "02", "01", "04")
                 Dim isSet As Boolean = op = "02" OrElse op = "05"
-                Dim key As String = command.Substring(4, command.Length - 4 - If(isSet, 4, 0))
-                If isSet Then setParam(store & ":" & key, command.Substring(command.Length - 4))
+                Dim keyLength As Integer = If(store = "SC01", 5, If(store = "SC04" OrElse store = "HC01", 6, command.Length - 8))
+                Dim key As String = If(isSet, command.Substring(4, keyLength), command.Substring(4))
+                If isSet Then setParam(store & ":" & key, command.Substring(4 + keyLength))
                 Return group & op & "E0:" & key & "=" & getParam(store & ":" & key, "0000")
             Case Else
                 Return statusId(command) & "E00" & getParam("CMD:" & command, "")
@@ -188,7 +196,8 @@ Public Class clsSplicer
         Dim at As Integer = If(isFt10, 4, 6)
         Dim size As Integer = Convert.ToInt32(command.Substring(at, sizeDigits), 16)
         Dim check As Integer = Convert.ToInt32(command.Substring(at + sizeDigits, 2), 16)
-        Dim name As String = If(isFt10, drivePath(command.Substring(at + sizeDigits + 2)), ft01Names("0" & command.Substring(4, 2)))
+        Dim code As String = "0" & command.Substring(4, 2)
+        Dim name As String = If(isFt10, drivePath(command.Substring(at + sizeDigits + 2)), If(ft01Names.ContainsKey(code), ft01Names(code), code & ".bin"))
         Dim isData As Boolean
         Dim data As Byte() = link.readMessage(isData)
         Dim kind As String = command.Substring(0, 4)

@@ -28,7 +28,10 @@ Public Class SplicerOnPty
         Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "splicer.exe")
         splicer = Process.Start(New ProcessStartInfo("mono", """" & exe & """ --port " & far & " --dir " & Path.Combine(folder, "files") &
                                 " --serial 73X000000123 --busy MM999 --error XX") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        waitFor(Function() splicer.StandardOutput.ReadLine().StartsWith("splicer "))
+        Dim ready As New Threading.ManualResetEvent(False)
+        AddHandler splicer.OutputDataReceived, Sub(sender, e) If e.Data IsNot Nothing AndAlso e.Data.StartsWith("splicer ") Then ready.Set()
+        splicer.BeginOutputReadLine()
+        If Not ready.WaitOne(20000) Then Throw New TimeoutException("the stand-in splicer did not start")
         With setting
             .portName = near : .baudRate = 57600 : .dataBits = 8 : .parity = Parity.None : .stopBits = StopBits.One
             .handshake = Handshake.None : .readTimeout = 5000 : .writeTimeout = 5000

@@ -1,3 +1,4 @@
+' Stand-in splicer (stands in for the fusion splicer on the USB serial link): block framing of its link.
 ''' <summary>
 ''' The splicer's end of the block framing: 4-byte header (type|status, transId, Int16 length),
 ''' 1..508 payload bytes; a message is one block (status 3) or start(1), more(0)…, end(2).

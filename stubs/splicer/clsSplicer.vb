@@ -1,3 +1,4 @@
+' Stand-in splicer (stands in for the fusion splicer on the USB serial link): its command handling.
 ''' <summary>
 ''' Answers com_service's commands. Every command is answered "OK" first (or "BUSY" / "COMMAND ERROR"),
 ''' then as its kind asks: a file and its size trailer (FT01/FT11), the data message taken and

@@ -1,3 +1,4 @@
+' Stand-in splicer (stands in for the fusion splicer on the USB serial link): its file system.
 Imports System.Drawing.Imaging
 
 ''' <summary>

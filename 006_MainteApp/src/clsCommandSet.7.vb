@@ -303,14 +303,14 @@ Partial Public Class clsCommandSet
     ''' <param name="frm"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Function unlockMitevikCloud(ByVal frm As frmMainteApp) As Boolean
+    Private Function unlockLordeNo(ByVal frm As frmMainteApp) As Boolean
         Dim result As Boolean = False
         Dim resText As String = ""
         Dim tmp As String = ""
 
         Try
-            frm.startProgressBar(My.Resources.COMMON_TSL_REMOTE_CONTROL_TAG & My.Resources.REMOTE_MSG_INFO_COMMANDSET_UNLOCK_SUMICLOUD)
-            tmp = My.Resources.REMOTE_MSG_INFO_COMMANDSET_UNLOCK_SUMICLOUD & vbNewLine
+            frm.startProgressBar(My.Resources.COMMON_TSL_REMOTE_CONTROL_TAG & My.Resources.REMOTE_MSG_INFO_COMMANDSET_UNLOCK_LORDENO)
+            tmp = My.Resources.REMOTE_MSG_INFO_COMMANDSET_UNLOCK_LORDENO & vbNewLine
             sendComandStartMessage(frm, tmp)
 
             'SL0の送信

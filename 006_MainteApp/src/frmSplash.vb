@@ -79,6 +79,46 @@ Public Class frmSplash
         closeSplash()
     End Sub
 
+    ' SplashForm を閉じる
+    Public Shared Sub closeSplash()
+        SyncLock syncObject
+            If _form Is Nothing Then
+                Return
+            End If
+
+            If _mainForm IsNot Nothing Then
+                RemoveHandler _mainForm.Activated, AddressOf _mainForm_Activated
+                _mainForm = Nothing
+            End If
+
+            ' SplashForm のスレッドで閉じる(Application.Run が終わりスレッドも終了する)
+            Dim frm As frmSplash = _form
+            If frm.InvokeRequired Then
+                frm.Invoke(New MethodInvoker(AddressOf frm.Close))
+            Else
+                frm.Close()
+            End If
+            _form = Nothing
+            _thread = Nothing
+        End SyncLock
+    End Sub
+
+    ' SplashForm を隠す(閉じるのは closeSplash)
+    Public Shared Sub hideSplash()
+        SyncLock syncObject
+            If _form Is Nothing Then
+                Return
+            End If
+
+            Dim frm As frmSplash = _form
+            If frm.InvokeRequired Then
+                frm.Invoke(New MethodInvoker(AddressOf frm.Hide))
+            Else
+                frm.Hide()
+            End If
+        End SyncLock
+    End Sub
+
     Private Sub frmSplash_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         pbrMove.Minimum = 0
         pbrMove.Maximum = 100

@@ -656,7 +656,7 @@ Public Class uctApplication
             Return
         End If
 
-        sendDummyCommand()
+        commonLogic.sendDummyCommand()
 
         ' Each step returns False only on cancellation. A failure throws, and the exception
         ' reaches RunWorkerCompleted as e.Error.
@@ -1059,7 +1059,7 @@ Public Class uctApplication
         '表示　0%
         worker.ReportProgress(PRGRESS_PER.START)
 
-        sendDummyCommand()
+        commonLogic.sendDummyCommand()
 
 
         If Not uploadSplicerSettings_T72C_Z2C(worker, e) Then
@@ -1133,7 +1133,7 @@ Public Class uctApplication
         '表示　0%
         worker.ReportProgress(PRGRESS_PER.START)
 
-        sendDummyCommand()
+        commonLogic.sendDummyCommand()
 
 
         If Not uploadSplicerSettings_T72C_Z2C(worker, e) Then
@@ -1176,7 +1176,7 @@ Public Class uctApplication
         '表示　0%
         worker.ReportProgress(PRGRESS_PER.START)
 
-        sendDummyCommand()
+        commonLogic.sendDummyCommand()
 
 
         If Not uploadSplicerSettings_T72C_Z2C(worker, e) Then
@@ -1483,7 +1483,7 @@ Public Class uctApplication
                 Me.DisplayImageProgressIndex += 1
                 worker.ReportProgress(PRGRESS_PER.IMGHT_FLGET)
 
-                sendDummyCommand()
+                commonLogic.sendDummyCommand()
 
                 cmdResInfo = comServiceHelper.doCommand( _
                                 "FT110splice_cap/****".Replace("****", imgName), _
@@ -1595,7 +1595,7 @@ Public Class uctApplication
 
                 worker.ReportProgress(PRGRESS_PER.LOG_FLGET)
 
-                sendDummyCommand()
+                commonLogic.sendDummyCommand()
 
                 cmdResInfo = comServiceHelper.doCommand( _
                                 "FT110log/****".Replace("****", imgName), , firstPath)

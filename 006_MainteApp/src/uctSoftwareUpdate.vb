@@ -2191,6 +2191,63 @@ Public Class uctSoftwareUpdate
 
 #End Region
 
+#Region "新更新方法によるアップデート処理"
+
+    ''' <summary>
+    ''' 新更新方法(SOFTWARE_UPDATE_PROCEDURE_1)でアップデート処理を行う。
+    ''' 番号名のファイル(例 01.bin)を番号で送信(FT00nn)し、番号で更新(PU000nn)する
+    ''' </summary>
+    ''' <param name="frm">MainteAppメイン画面のインスタンス</param>
+    ''' <param name="softwareUpdateDirPath">解凍したソフトウェアのフォルダ</param>
+    Private Sub updateSoftwareMethod1(ByVal frm As frmMainteApp, ByVal softwareUpdateDirPath As String)
+        Dim comServiceHelper As New clsComServiceHelper
+        Dim resultComService As com_service.clsCmdResInfo
+        Dim softwareFileList As SortedList(Of String, String) = getSoftwareFileList(softwareUpdateDirPath)
+
+        'フェールセーフ
+        commonLogic.sendResetCommand(settingInfoAccessHelper.getFixedMainteAppInfo.resetCommandTimeout)
+        flgAfetrReset = True
+
+        'ファイル転送
+        For Each softwareFile As KeyValuePair(Of String, String) In softwareFileList
+            Dim fileName As String = Path.GetFileName(softwareFile.Value)
+            addSoftwareUpdateLog(String.Format(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_TRANSFERING_FILE, fileName))
+            setSoftwareUpdateDetail(String.Format(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_TRANSFERING_FILE, fileName))
+            resultComService = comServiceHelper.doCommand(COMMAND_COMMON_PART_FILE_SEND & softwareFile.Key, fileName, Path.GetDirectoryName(softwareFile.Value), Nothing, Nothing, "0")
+            pbLogWriter.writeDebug("FwUpdate : Send " & fileName)
+            checkSerialComResult_forSoftwareUpdate(resultComService)
+            System.Threading.Thread.Sleep(settingInfoAccessHelper.getFixedMainteAppInfo.commandInterval)
+            addSoftwareUpdateLog(String.Format(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_TRANSFERING_FILE_COMPLETE, fileName))
+        Next
+        bgwSoftwareUpdate.ReportProgress(50)
+
+        'アップデート
+        addSoftwareUpdateLog(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_UPDATING)
+        For Each softwareFile As KeyValuePair(Of String, String) In softwareFileList
+            Dim fileName As String = Path.GetFileName(softwareFile.Value)
+            addSoftwareUpdateLog(String.Format(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_UPDATE_FILE, fileName))
+            setSoftwareUpdateDetail(String.Format(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_UPDATE_FILE, fileName))
+            resultComService = comServiceHelper.doCommand(COMMAND_COMMON_PART_UPDATE & softwareFile.Key, Nothing, Nothing, Nothing, Nothing, "0")
+            pbLogWriter.writeDebug("FwUpdate : Update " & fileName)
+            checkSerialComResult_forSoftwareUpdate(resultComService)
+            checkResUpdateCommand(resultComService)
+            System.Threading.Thread.Sleep(settingInfoAccessHelper.getFixedMainteAppInfo.commandInterval)
+            addSoftwareUpdateLog(String.Format(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_UPDATE_FILE_COMPLETE, fileName))
+        Next
+        bgwSoftwareUpdate.ReportProgress(90)
+
+        '電源OFF
+        If softwareFileList.Count > 0 Then
+            addSoftwareUpdateLog(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_POWER_OFF)
+            setSoftwareUpdateDetail(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_POWER_OFF)
+            commonLogic.sendPowerOffCommand()
+            pbLogWriter.writeDebug("FwUpdate : Power off")
+        End If
+
+    End Sub
+
+#End Region
+
 #Region "ソフトウェアアップデートログ追加"
 
     Private Delegate Sub addSoftwareUpdateLog_Delegate(ByVal message As String)

@@ -2211,13 +2211,13 @@ Public Class uctSoftwareUpdate
         'ファイル転送
         For Each softwareFile As KeyValuePair(Of String, String) In softwareFileList
             Dim fileName As String = Path.GetFileName(softwareFile.Value)
-            addSoftwareUpdateLog(String.Format(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_TRANSFERING_FILE, fileName))
-            setSoftwareUpdateDetail(String.Format(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_TRANSFERING_FILE, fileName))
+            addSoftwareUpdateLog(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_TRANSFERING_FILE)
+            setSoftwareUpdateDetail(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_TRANSFERING_FILE)
             resultComService = comServiceHelper.doCommand(COMMAND_COMMON_PART_FILE_SEND & softwareFile.Key, fileName, Path.GetDirectoryName(softwareFile.Value), Nothing, Nothing, "0")
             pbLogWriter.writeDebug("FwUpdate : Send " & fileName)
             checkSerialComResult_forSoftwareUpdate(resultComService)
             System.Threading.Thread.Sleep(settingInfoAccessHelper.getFixedMainteAppInfo.commandInterval)
-            addSoftwareUpdateLog(String.Format(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_TRANSFERING_FILE_COMPLETE, fileName))
+            addSoftwareUpdateLog(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_TRANSFERING_FILE_COMPLETE)
         Next
         bgwSoftwareUpdate.ReportProgress(50)
 
@@ -2225,14 +2225,14 @@ Public Class uctSoftwareUpdate
         addSoftwareUpdateLog(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_UPDATING)
         For Each softwareFile As KeyValuePair(Of String, String) In softwareFileList
             Dim fileName As String = Path.GetFileName(softwareFile.Value)
-            addSoftwareUpdateLog(String.Format(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_UPDATE_FILE, fileName))
-            setSoftwareUpdateDetail(String.Format(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_UPDATE_FILE, fileName))
+            addSoftwareUpdateLog(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_UPDATE_FILE)
+            setSoftwareUpdateDetail(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_UPDATE_FILE)
             resultComService = comServiceHelper.doCommand(COMMAND_COMMON_PART_UPDATE & softwareFile.Key, Nothing, Nothing, Nothing, Nothing, "0")
             pbLogWriter.writeDebug("FwUpdate : Update " & fileName)
             checkSerialComResult_forSoftwareUpdate(resultComService)
             checkResUpdateCommand(resultComService)
             System.Threading.Thread.Sleep(settingInfoAccessHelper.getFixedMainteAppInfo.commandInterval)
-            addSoftwareUpdateLog(String.Format(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_UPDATE_FILE_COMPLETE, fileName))
+            addSoftwareUpdateLog(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_UPDATE_FILE_COMPLETE)
         Next
         bgwSoftwareUpdate.ReportProgress(90)
 

@@ -248,7 +248,7 @@ Public Class clsSpliceProgramPlusInfo
                             If combo Is Nothing = True Then
                                 Continue While
                             Else
-                                For Each val In fileds
+                                For Each val As String In fileds
                                     If val = "Item" Then
                                         Continue For
                                     ElseIf val = "" Then
@@ -265,7 +265,7 @@ Public Class clsSpliceProgramPlusInfo
                             If combo Is Nothing = True Then
                                 Continue While
                             Else
-                                For Each val In fileds
+                                For Each val As String In fileds
                                     If combo Is Nothing Then Continue While
                                     If val = "Val" Then
                                         Continue For
@@ -899,7 +899,7 @@ Public Class clsSpliceProgramPlusInfo
         Return itm
     End Function
 
-    Private Function changeFormatPlusMinus(ByVal nVal As Integer) As String
+    Friend Shared Function changeFormatPlusMinus(ByVal nVal As Integer) As String
         Dim ret As String = ""
 
         ' Zero counts as positive, so 0 gives "+0000". D4 only pads and never cuts, so 12345 gives

@@ -68,10 +68,10 @@ Public Class frmMainteApp
     Private imageHistoryControl_Z2C As uctImageHistory_Z2C
     Private splicerSettingsControl_Z2C As uctSplicerSettings_Z2C
     Private connectionHistoryControl_T72C_Z2C As uctConnectionHistory_T72_Z2C
-    Private splicerSettingsControl_T72M As uctSplicerSettings_T72M
+    Private splicerSettingsControl_T72M As uctSplicerSettings_T72
     Private imageHistoryControl_T72M As uctImageHistory_T72M
-    Private splicerSettingsControl_T502S As uctSplicerSettings_T502S
-    Private splicerSettingsControl_Z2CPlus As uctSplicerSettings_Z2CPlus
+    Private splicerSettingsControl_T502S As uctSplicerSettings_Z2C
+    Private splicerSettingsControl_Z2CPlus As uctSplicerSettings_Z2C
 
     ''' <summary>融着機設定情報アクセス補助クラス</summary>
     Protected settingInfoAccessHelper As clsSettingInfoAccessHelper

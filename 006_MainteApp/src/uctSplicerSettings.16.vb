@@ -4,7 +4,6 @@ Option Strict On
 Partial Public Class uctSplicerSettings
     Inherits uctBase
 
-    Private Delegate Sub updateFusionSplicerSettings_Delegate(filePath As String)
 
     ''' <summary>
     ''' プログラムコピーの行取得
@@ -39,9 +38,9 @@ Partial Public Class uctSplicerSettings
         'No7
         sendCmdDic.Add(HEATER_CMD_SET & _sProgramNumberVal & "071" & getCommandTempValue(copyDataInfo.sHeatUpTempBVal, isDegC))
         'No8
-        sendCmdDic.Add(HEATER_CMD_SET & _sProgramNumberVal & "080" & changeFormatPlusMinus(Convert.ToInt32(copyDataInfo.sHeatingDurationAVal)))
+        sendCmdDic.Add(HEATER_CMD_SET & _sProgramNumberVal & "080" & clsSpliceProgramPlusInfo.changeFormatPlusMinus(Convert.ToInt32(copyDataInfo.sHeatingDurationAVal)))
         'No9
-        sendCmdDic.Add(HEATER_CMD_SET & _sProgramNumberVal & "081" & changeFormatPlusMinus(Convert.ToInt32(copyDataInfo.sHeatingDurationBVal)))
+        sendCmdDic.Add(HEATER_CMD_SET & _sProgramNumberVal & "081" & clsSpliceProgramPlusInfo.changeFormatPlusMinus(Convert.ToInt32(copyDataInfo.sHeatingDurationBVal)))
         'No10
         If frm.is71CPlus OrElse frm.isZ1CPlus = True Then
         Else

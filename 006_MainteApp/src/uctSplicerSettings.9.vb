@@ -1,11 +1,6 @@
 Partial Public Class uctSplicerSettings
     Inherits uctBase
 
-    ''' <summary>
-    ''' Example: the dialog title becomes the copy caption followed by " Program Number:" and the
-    ''' source column's row 0 value.
-    ''' </summary>
-    Private Const COPY_FORM_TITLE As String = " " & PROGRAM_NUMBER & ":"
 
 
     ''' <summary>

@@ -3,7 +3,6 @@ Imports System.Net.Sockets
 Partial Public Class uctSplicerSettings_Z2C
     Inherits uctBase
 
-    Private Const HEATER_USER_PGNUM As Integer = &H33
 
 
 

@@ -139,12 +139,12 @@ Partial Public Class uctSplicerSettings_Z2C
             sStrPageNo = FMT2(21)
             ' Convert.ToInt32 gives 0 for Nothing and throws FormatException for empty or
             ' non-numeric text, so the dialog must supply a whole number here.
-            strCmdList.Add(HEATER_CMD_SET + destSlotNo + sStrPageNo + "0" + changeFormatPlusMinus(Convert.ToInt32(.sHeatingDurationAVal)))
+            strCmdList.Add(HEATER_CMD_SET + destSlotNo + sStrPageNo + "0" + clsSpliceProgramPlusInfo.changeFormatPlusMinus(Convert.ToInt32(.sHeatingDurationAVal)))
 
             sStrPageNo = FMT2(27)
             strCmdList.Add(HEATER_CMD_SET + destSlotNo + sStrPageNo + "0" + getCommandTempValue(.sHeatUpTempBVal, isDegC))
             sStrPageNo = FMT2(31)
-            strCmdList.Add(HEATER_CMD_SET + destSlotNo + sStrPageNo + "0" + changeFormatPlusMinus(Convert.ToInt32(.sHeatingDurationBVal)))
+            strCmdList.Add(HEATER_CMD_SET + destSlotNo + sStrPageNo + "0" + clsSpliceProgramPlusInfo.changeFormatPlusMinus(Convert.ToInt32(.sHeatingDurationBVal)))
             sStrPageNo = FMT2(35)
             strCmdList.Add(HEATER_CMD_SET + destSlotNo + sStrPageNo + "0" + getCommandTempValue(.sFinishTempVal, isDegC))
 

@@ -376,6 +376,11 @@ Module modSplicerSettingsConstants
         Return CStr(obj).PadLeft(4, CChar("0"))
     End Function
 
+    ''' <summary>True when the number has a fractional part, e.g. 2.5; the whole-number rows refuse it.</summary>
+    Public Function IsDecimal(ByVal value As Double) As Boolean
+        Return value <> Math.Truncate(value)
+    End Function
+
 #End Region
 
     ''' <summary>

@@ -300,7 +300,7 @@ Partial Public Class uctSplicerSettings
             If frm.is71CPlus Then
                 spliceProgramValidatingProcessPlus(senderGrid, e)
             Else
-                spliceProgramValidatingProcess(senderGrid, e)
+                uctSplicerSettings_T72.spliceProgramValidatingProcess(senderGrid, e)
             End If
 
             ''----------------------------------------------------------------------

@@ -369,66 +369,7 @@ Public Class uctSplicerSettings_SettingCopy
         End If
     End Sub
 
-    ''' <summary>
-    ''' COMMAND送信
-    ''' </summary>
-    ''' <param name="sCommand"></param>
-    ''' <returns></returns>
-    ''' <remarks></remarks>
-    Private Function sendCommand(ByVal sCommand As String) As com_service.clsCmdResInfo
-        ' com_serviceへのアクセスヘルパーを取得する
-        Dim objComHelper As New clsComServiceHelper
 
-        ' COM処理実行
-        Dim retModel As com_service.clsCmdResInfo = objComHelper.doCommand(sCommand, Nothing, Nothing, Nothing, Nothing, "0")
-
-        '----------------------------------------------------------------------------------------------------------
-        ' シリアル通信結果を判定
-        '----------------------------------------------------------------------------------------------------------
-        checkSerialComResult(retModel)
-
-        '----------------------------------------------------------------------------------------------------------
-        ' COM処理結果をチェック
-        '----------------------------------------------------------------------------------------------------------
-        checkCommandResult(sCommand, retModel)
-
-        Return retModel
-    End Function
-
-    ''' <summary>
-    ''' COMMAND処理結果をチェック
-    ''' エラーだったらメッセージ出力して例外スロー
-    ''' </summary>
-    ''' <param name="sCommand"></param>
-    ''' <param name="retModel"></param>
-    ''' <remarks></remarks>
-    Private Sub checkCommandResult(ByVal sCommand As String, ByVal retModel As com_service.clsCmdResInfo)
-        Dim sCmdId As String = ""
-        ' The command ID is 3 characters for "SP…" and "BM1…" commands and 4 characters otherwise.
-        ' "SP" is tested first. Commands must be at least 2 characters long, and at least 4 unless
-        ' they start with "SP" or "BM1", or Substring throws.
-        If (sCommand.Substring(0, 2) = "SP") Then
-            sCmdId = sCommand.Substring(0, 3)
-        ElseIf (sCommand.Substring(0, 3) = "BM1") Then
-            sCmdId = sCommand.Substring(0, 3)
-        Else
-            sCmdId = sCommand.Substring(0, 4)
-        End If
-
-        Dim snederRes As String = retModel.resText
-        ' Cr, LFを削除
-        snederRes = snederRes.Replace(vbCr, "").Replace(vbLf, "")
-
-        ' Success means that, after removing every CR and LF, the reply starts with the ID
-        ' followed by "E0:". For example, a command "SP1…" must be answered with "SP1E0:…". Any
-        ' other reply is logged with the command and raised as an error.
-        If snederRes.StartsWith(sCmdId + "E0:") Then
-            ' 正常の場合何もしない
-        Else
-            pbLogWriter.writeDebug("checkCommandResult() COMMAND[" + sCommand + "] RESULT[" + snederRes + "]")
-            Throw New clsMainteAppException(My.Resources.SPLICERSETTINGS_MSG_ERR_SETTINGS)
-        End If
-    End Sub
 #End Region
 
 #Region "構造体定義"

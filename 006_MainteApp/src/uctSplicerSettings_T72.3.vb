@@ -75,7 +75,7 @@ Partial Public Class uctSplicerSettings_T72
     ''' name not listed gets no check. Setting e.Cancel keeps the cell in edit mode with the entry
     ''' refused.
     ''' </summary>
-    Private Sub spliceProgramValidatingProcess(ByVal dgv As DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs)
+    Friend Shared Sub spliceProgramValidatingProcess(ByVal dgv As DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs)
         Dim sPropaName As String = dgv(0, e.RowIndex).Value.ToString()
         Dim chkKind As CHK = CHK.NONE
         Dim iMaxLength As Integer = 0

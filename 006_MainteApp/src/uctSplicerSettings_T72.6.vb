@@ -106,7 +106,7 @@ Partial Public Class uctSplicerSettings_T72
             Throw New clsMainteAppException(CStr(2))
         End If
 
-        Dim splicerType As String = getConnectedFusionSplicerInfo.fusionSplicerType
+        Dim splicerType As String = settingInfoAccessHelper.getConnectedFusionSplicerInfo.fusionSplicerType
         ' The first two characters of the serial number must equal the connected splicer's type.
         If val_sn.Substring(0, 2) <> splicerType Then
             pbLogWriter.writeWarning("ERR=" & 3 & "," & val_sn & "," & splicerType)

@@ -26,10 +26,10 @@ Partial Public Class uctSplicerSettings_T72
                 ret = SPLICE_ABB_NAME_SET & splicecnt & formattedValue
             Case 3
             Case 4
-                ' The command is sent only when frm.isSupportFenratecVer250t72Cz2C is True.
+                ' The command is sent only when frm.isSupportFsmaVer250t72Cz2C is True.
                 ' Otherwise this row returns an empty string. Case 28 and the heater "Note" row
                 ' follow the same gate.
-                If frm.isSupportFenratecVer250t72Cz2C = True Then
+                If frm.isSupportFsmaVer250t72Cz2C = True Then
                     ret = "NS02" & splicecnt & formattedValue
                 Else
                     'None
@@ -130,7 +130,7 @@ Partial Public Class uctSplicerSettings_T72
                 ret = SPLICE_CMD_SET & splicecnt & FMT2(81) & convBuff
             Case 28 'FSMA対応 2013.10.29
                 '2013.10.04 Add
-                If frm.isSupportFenratecVer250t72Cz2C = True Then
+                If frm.isSupportFsmaVer250t72Cz2C = True Then
                     convBuff = String.Format("{0:D4}", Convert.ToInt32(Convert.ToDouble(formattedValue) * 10))
                     ret = "AN02" & splicecnt & convBuff
                 Else
@@ -328,7 +328,7 @@ Partial Public Class uctSplicerSettings_T72
                 ret = SLEEVE_NAME_SET & heatercnt & formattedValue
             Case "Template" 'no address
             Case "Note"
-                If frm.isSupportFenratecVer250t72Cz2C = True Then
+                If frm.isSupportFsmaVer250t72Cz2C = True Then
                     ret = "NH02" & heatercnt & formattedValue
                 Else
                     'None

@@ -92,23 +92,23 @@ Partial Public Class uctSplicerSettings_T72
 #End Region
 
     ''' <summary>
-    ''' Each handler passes itself so eventCommonProc can tell which control fired. Only the context
-    ''' menu entry passes True.
+    ''' Each handler runs its procedure through eventCommonProc. Only the context menu entry passes
+    ''' True.
     ''' </summary>
     Private Sub cmiOutputCsv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        eventCommonProc(AddressOf cmiOutputCsv_Click, sender, e, True)
+        eventCommonProc(New EventHandler(AddressOf settingCopy_CsvSave), sender, e, True)
     End Sub
     Private Sub btnOutputCsv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        eventCommonProc(AddressOf btnOutputCsv_Click, sender, e, False)
+        eventCommonProc(New EventHandler(AddressOf settingCopy_CsvSave), sender, e, False)
     End Sub
     Private Sub btnReadCsv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        eventCommonProc(AddressOf btnReadCsv_Click, sender, e, False)
+        eventCommonProc(New EventHandler(AddressOf settingCopy_CsvRead), sender, e, False)
     End Sub
     Private Sub btnCsvCopyCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        eventCommonProc(AddressOf btnCsvCopyCancel_Click, sender, e, False)
+        eventCommonProc(New EventHandler(AddressOf settingCopy_CsvCancel), sender, e, False)
     End Sub
     Private Sub btnCsvCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        eventCommonProc(AddressOf btnCsvCopy_Click, sender, e, False)
+        eventCommonProc(New EventHandler(AddressOf settingCopy_CsvWrite), sender, e, False)
     End Sub
 
 #End Region ' ----------------------------------------------------------------------------------------------------------------------

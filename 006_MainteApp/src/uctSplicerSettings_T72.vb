@@ -172,21 +172,6 @@ Partial Public Class uctSplicerSettings_T72
         End If
     End Sub
 
-    ''' <summary>
-    ''' Also resets SelectionMode to RowHeaderSelect, which callers may override afterwards.
-    ''' </summary>
-    Private Sub setDataGridAutoSizeSetOFF(ByVal dgv As DataGridView)
-        dgv.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
-        dgv.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.None
-        dgv.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
-        dgv.SelectionMode = DataGridViewSelectionMode.RowHeaderSelect
-    End Sub
-    Private Sub setDataGridAutoSizeSetON(ByVal dgv As DataGridView)
-        dgv.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
-
-        dgv.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
-        dgv.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.AutoSize
-    End Sub
 
     Private Sub setDataGridViewReadOnly(ByVal dgv As DataGridView)
 

@@ -1,0 +1,78 @@
+Partial Public Class uctSplicerSettings
+    Inherits uctBase
+
+    ''' <summary>The opening titles of this page take OPENING_TITLE_MAX_PLUS characters in the tooltip.</summary>
+    Protected Overrides ReadOnly Property openingTitleMaxPlus As Integer
+        Get
+            Return OPENING_TITLE_MAX_PLUS
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Empties the three grids before a reload; dispSpliceProgramCsv only appends columns and rows.
+    ''' Runs on the worker, so it re-invokes itself on the UI thread.
+    ''' </summary>
+    Private Sub clearDataGridView()
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(AddressOf clearDataGridView))
+        Else
+            For Each dgv As DataGridView In New DataGridView() {dgvSpliceProgram, dgvHeaterProgram, dgvFunction}
+                dgv.Rows.Clear()
+                dgv.Columns.Clear()
+            Next
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Heater CSV rows whose unit is Degree C: the splicer gives the temperatures in Fahrenheit, so
+    ''' every number from the minimum column on is shown converted to Celsius.
+    ''' heaterProgramCommandSendProcess converts an edited value back.
+    ''' </summary>
+    Private Function convertDegreeDisplay(ByVal fields As String()) As String()
+        If fields.Length > 1 AndAlso fields(1) = DEGREE_C Then
+            For i As Integer = 2 To fields.Length - 1
+                If IsNumeric(fields(i)) Then
+                    fields(i) = ConvertCelsius(Convert.ToDouble(fields(i))).ToString
+                End If
+            Next
+        End If
+        Return fields
+    End Function
+
+    ''' <summary>
+    ''' The 2nd. Arc time, time ON/OFF and power rows of a program column can be edited only while its
+    ''' 2nd. Arc switch is ON (and that switch itself is editable). sSecondArc is the value just
+    ''' entered in the switch; "" reads the switch from the grid. addCol above 0 limits this to one
+    ''' column.
+    ''' </summary>
+    Private Sub setDataReadOnlyPlus_2ndArc_AddArc(ByVal dgv As DataGridView, ByVal addCol As Integer, ByVal sSecondArc As String)
+        Dim secondArcRow As Integer = -1
+        For Each dgvR As DataGridViewRow In dgv.Rows
+            If dgvR.Cells(0).Value.ToString = SECOND_ARC Then secondArcRow = dgvR.Index
+        Next
+        If secondArcRow < 0 Then Return
+
+        For Each col As DataGridViewColumn In dgv.Columns
+            If col.Index <= SP_MAX_VALUE_COL_NUM OrElse (addCol > 0 AndAlso col.Index <> addCol) Then Continue For
+            Dim sSwitch As String = sSecondArc
+            If sSwitch = "" Then sSwitch = dgv(col.Index, secondArcRow).Value.ToString
+            Dim isEditable As Boolean = (sSwitch = ONOFF_ON) AndAlso Not dgv(col.Index, secondArcRow).ReadOnly
+
+            For Each dgvR As DataGridViewRow In dgv.Rows
+                Select Case dgvR.Cells(0).Value.ToString
+                    Case SECOND_ARC_TIME, SECOND_ARC_TIME_ON, SECOND_ARC_TIME_OFF, SECOND_ARC_POWER
+                        dgv(col.Index, dgvR.Index).ReadOnly = Not isEditable
+                        If isEditable Then
+                            dgv(col.Index, dgvR.Index).Style.ForeColor = Color.Black
+                            dgv(col.Index, dgvR.Index).ToolTipText = My.Resources.SPLICERSETTINGS_DGV_MIN & ":" & dgvR.Cells(SP_MIN_VALUE_COL_NUM).Value.ToString & " " &
+                                                                     My.Resources.SPLICERSETTINGS_DGV_MAX & ":" & dgvR.Cells(SP_MAX_VALUE_COL_NUM).Value.ToString
+                        Else
+                            dgv(col.Index, dgvR.Index).Style.ForeColor = Color.Gray
+                            dgv(col.Index, dgvR.Index).ToolTipText = My.Resources.SPLICERSETTINGS_DGV_NOT_CHANGE
+                        End If
+                End Select
+            Next
+        Next
+    End Sub
+
+End Class

@@ -12,6 +12,8 @@ Partial Class uctBase
     Private Const SLEEVE_ID_NAME As String = "Sleeve ID Name"
     Private Const HEAT_ID_NAME As String = "Heat ID Name"
     Private Const SLEEVE_ID_NAME_MAX As Integer = 23
+    ''' <summary>Text of a cell whose item does not apply.</summary>
+    Private Const NOT_USE_STR As String = "----"
 
     ''' <summary>Length shown in the opening title tooltips; a page with another limit overrides it.</summary>
     Protected Overridable ReadOnly Property openingTitleMaxPlus As Integer
@@ -356,6 +358,49 @@ Partial Class uctBase
                 Next
             End Using
         End Using
+    End Sub
+
+    'frm_FusionSettingInfoにも同一関数あり
+    'If modified this code. Must modify frm_FusionSettingInfo
+    'There is same code in frm_FusionSettingInfo. 
+    Protected Sub setNotSortable(ByVal dgv As DataGridView)
+        ' Sorting would reorder rows, and the code relies on fixed indexes (0, 21, 27–29, 35).
+        For Each col As DataGridViewColumn In dgv.Columns
+            col.SortMode = DataGridViewColumnSortMode.NotSortable
+        Next
+    End Sub
+    Protected Sub setRowReadOnly(ByVal dgv As DataGridView, ByVal readOnlyList As String())
+        For Each row As DataGridViewRow In dgv.Rows
+            ' Every row whose label matches is locked, duplicates included. A gray font is used
+            ' instead of the default read-only style.
+            If readOnlyList.Contains(row.Cells(0).Value.ToString) Then
+                row.DefaultCellStyle.ForeColor = Color.Gray
+                row.ReadOnly = True
+            End If
+        Next
+    End Sub
+    Protected Sub setColumnReadOnly(ByVal dgv As DataGridView, ByVal readOnlyList As String())
+        For Each col As DataGridViewColumn In dgv.Columns
+            ' Columns are matched by header text. For the remaining columns, every cell of a
+            ' visible column needs a non-Nothing value, because ToString is called on it.
+            If readOnlyList.Contains(col.HeaderText) Then
+                col.DefaultCellStyle.ForeColor = Color.Gray
+                col.ReadOnly = True
+            Else
+                'この列の中で特定の行がReadonlyの場合は無効表示とする
+                If col.Visible Then
+                    For Each row As DataGridViewRow In dgv.Rows
+                        Dim str As String = dgv.Item(col.Index, row.Index).Value.ToString
+                        If str = "---" Or str = NOT_USE_STR Then
+                            dgv.Item(col.Index, row.Index).ReadOnly = True
+                            dgv.Item(col.Index, row.Index).Style.ForeColor = System.Drawing.Color.Gray
+                            'No use setting
+                            dgv.Item(col.Index, row.Index).Value = NOT_USE_STR
+                        End If
+                    Next
+                End If
+            End If
+        Next
     End Sub
 
 End Class

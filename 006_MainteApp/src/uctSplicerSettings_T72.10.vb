@@ -88,6 +88,7 @@ Partial Public Class uctSplicerSettings_T72
         invisibleColumnListHeaterProgram = {"Min.", "Max."}
         invisibleColumnListOperationSettings = {"Min.", "Max."}
         invisibleColumnListFunction = {}
+        splcie_name_ATTN = ALIGN_METHOD_ATTN
         invisibleRowListSpliceProgram2nd = {_2ND_ARC, _2ND_ARC_TIME, _2ND_ARC_TIME_ON, _2ND_ARC_TIME_OFF, _2ND_ARC_POWER, _2ND_ARC_WAITING_TIME}
         invisibleRowListHeaterProgramMgr = {}
         invisibleRowListHeaterProgramUsr = {}
@@ -143,13 +144,14 @@ Partial Public Class uctSplicerSettings_T72
     End Sub
 
     ''' <summary>
-    ''' Condition type of a splice program: program 1 is the full auto program, the other factory
-    ''' programs (below SPLICE_USER_PGNUM) are auto personal, the user programs are personal.
+    ''' Condition type of a splice program: program 1 is the full auto program, the other auto
+    ''' programs up to 10 (the range the Z2C page treats apart as well) are auto personal, every
+    ''' later program is personal.
     ''' </summary>
     Private Function getSpCondType(ByVal programNumber As Integer) As SP_COND_TYPE
         If programNumber = 1 Then
             Return SP_COND_TYPE.AUTO_FULL
-        ElseIf programNumber < SPLICE_USER_PGNUM Then
+        ElseIf programNumber <= 10 Then
             Return SP_COND_TYPE.AUTO_PERSONAL
         End If
         Return SP_COND_TYPE.PERSONAL

@@ -570,50 +570,8 @@ Partial Public Class uctSplicerSettings_T72
         Next
     End Sub
 
-    'frm_FusionSettingInfoにも同一関数あり
-    'If modified this code. Must modify frm_FusionSettingInfo
-    'There is same code in frm_FusionSettingInfo. 
-    Private Sub setNotSortable(ByVal dgv As DataGridView)
-        ' Sorting would reorder rows, and the code relies on fixed indexes (0, 21, 27–29, 35).
-        For Each col As DataGridViewColumn In dgv.Columns
-            col.SortMode = DataGridViewColumnSortMode.NotSortable
-        Next
-    End Sub
 
-    Private Sub setRowReadOnly(ByVal dgv As DataGridView, ByVal readOnlyList As String())
-        For Each row As DataGridViewRow In dgv.Rows
-            ' Every row whose label matches is locked, duplicates included. A gray font is used
-            ' instead of the default read-only style.
-            If readOnlyList.Contains(row.Cells(0).Value.ToString) Then
-                row.DefaultCellStyle.ForeColor = Color.Gray
-                row.ReadOnly = True
-            End If
-        Next
-    End Sub
 
-    Private Sub setColumnReadOnly(ByVal dgv As DataGridView, ByVal readOnlyList As String())
-        For Each col As DataGridViewColumn In dgv.Columns
-            ' Columns are matched by header text. For the remaining columns, every cell of a
-            ' visible column needs a non-Nothing value, because ToString is called on it.
-            If readOnlyList.Contains(col.HeaderText) Then
-                col.DefaultCellStyle.ForeColor = Color.Gray
-                col.ReadOnly = True
-            Else
-                'この列の中で特定の行がReadonlyの場合は無効表示とする
-                If col.Visible Then
-                    For Each row As DataGridViewRow In dgv.Rows
-                        Dim str As String = dgv.Item(col.Index, row.Index).Value.ToString
-                        If str = "---" Or str = NOT_USE_STR Then
-                            dgv.Item(col.Index, row.Index).ReadOnly = True
-                            dgv.Item(col.Index, row.Index).Style.ForeColor = System.Drawing.Color.Gray
-                            'No use setting
-                            dgv.Item(col.Index, row.Index).Value = NOT_USE_STR
-                        End If
-                    Next
-                End If
-            End If
-        Next
-    End Sub
 
     Private Sub setCellTagHpDetail(ByVal dgv As DataGridView)
         ' Quick設定であるか等の情報をTagプロパティに設定しておく

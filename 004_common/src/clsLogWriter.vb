@@ -1,9 +1,13 @@
 Imports System.Management
 ''' <summary>
-''' Every instance drives the one shared My.Application.Log writer, so the last instance built with
+''' Every instance drives the one shared appLog writer, so the last instance built with
 ''' a folder sets the log location for all of them.
 ''' </summary>
 Public Class clsLogWriter
+
+    ' My.Application is one object per thread, and under Mono a second thread's Log opens the same
+    ' file again and fails with a sharing violation: every thread writes through this one Log.
+    Private Shared ReadOnly appLog As Logging.Log = My.Application.Log
 
     Private pvLogDir As String
     Private pvDateNow As DateTime = DateTime.Now
@@ -16,7 +20,7 @@ Public Class clsLogWriter
         If Trim(pvLogDir) <> "" Then
             makeDir(pvLogDir)
 
-            With My.Application.Log.DefaultFileLogWriter
+            With appLog.DefaultFileLogWriter
                 .Location = Logging.LogFileLocation.Custom
                 .CustomLocation = pvLogDir
             End With
@@ -42,7 +46,7 @@ Public Class clsLogWriter
     '//-----------------------------------------------------------------------
     Public Sub close()
         ' Closes the shared writer, so this affects every instance, not just this one.
-        My.Application.Log.DefaultFileLogWriter.Close()
+        appLog.DefaultFileLogWriter.Close()
     End Sub
 
     '//-----------------------------------------------------------------------
@@ -50,7 +54,7 @@ Public Class clsLogWriter
     '//-----------------------------------------------------------------------
     Public Sub writeDebug(msg As String)
         Dim appMsg As String = addTimeString(msg)
-        My.Application.Log.WriteEntry(appMsg, TraceEventType.Verbose)
+        appLog.WriteEntry(appMsg, TraceEventType.Verbose)
     End Sub
 
     '//-----------------------------------------------------------------------
@@ -58,7 +62,7 @@ Public Class clsLogWriter
     '//-----------------------------------------------------------------------
     Public Sub writeInfomation(msg As String)
         Dim appMsg As String = addTimeString(msg)
-        My.Application.Log.WriteEntry(appMsg, TraceEventType.Information)
+        appLog.WriteEntry(appMsg, TraceEventType.Information)
     End Sub
 
     '//-----------------------------------------------------------------------
@@ -66,7 +70,7 @@ Public Class clsLogWriter
     '//-----------------------------------------------------------------------
     Public Sub writeWarning(msg As String)
         Dim appMsg As String = addTimeString(msg)
-        My.Application.Log.WriteEntry(appMsg, TraceEventType.Warning)
+        appLog.WriteEntry(appMsg, TraceEventType.Warning)
     End Sub
 
     '//-----------------------------------------------------------------------
@@ -76,7 +80,7 @@ Public Class clsLogWriter
         ' The full ex.ToString() text, with its stack trace, is passed as the extra information
         ' beside the exception.
         Dim msg As String = addTimeString(ex.ToString())
-        My.Application.Log.WriteException(ex, TraceEventType.Error, msg)
+        appLog.WriteException(ex, TraceEventType.Error, msg)
     End Sub
 
     '//-----------------------------------------------------------------------
@@ -87,11 +91,11 @@ Public Class clsLogWriter
         Dim dateStringOfLogName As String
         Try
 
-            Dim targetDir As String = My.Application.Log.DefaultFileLogWriter.CustomLocation
+            Dim targetDir As String = appLog.DefaultFileLogWriter.CustomLocation
             ' Names are expected as BaseFileName-<date>.log. For example, with base "app" the
             ' prefix "app-" is 4 characters; for an 18-character name, Mid takes 10 characters
             ' starting at position 5.
-            Dim baseFileName As String = My.Application.Log.DefaultFileLogWriter.BaseFileName & "-"
+            Dim baseFileName As String = appLog.DefaultFileLogWriter.BaseFileName & "-"
             Dim extentionFileName As String = ".log"
             Dim targetFileFormat As String = baseFileName & "*" & extentionFileName
             Dim targetFiles() As String = System.IO.Directory.GetFiles(targetDir, targetFileFormat, System.IO.SearchOption.TopDirectoryOnly)

@@ -106,6 +106,9 @@ Public Class clsSettingInfoAccessHelper
 			settingInfo.mainteAppStatusInfo.imageHistoryView = clsApplicationIniUtil.getImageHistoryView(applicationSettingFilePath, settingInfo.mainteAppStatusInfo.imageHistoryView)
 
 			settingInfo.mainteAppStatusInfo.syncTimeAutoMode = clsApplicationIniUtil.syncTimeAutoMode(applicationSettingFilePath, settingInfo.mainteAppStatusInfo.syncTimeAutoMode)
+
+			' 融着機バリアント (FUSION_SPLICER_VARIANT: OTHER / ST_U7C / ST_T72C)
+			modUtil.initFusionSplicerType = clsApplicationIniUtil.getFusionSplicerVariant(applicationSettingFilePath, modUtil.initFusionSplicerType)
 		End SyncLock
 	End Sub
 
@@ -432,6 +435,11 @@ Public Class clsSettingInfoAccessHelper
 		Public Shared Function getFusionSplicerType(settingFilePath As String, defval As String) As String
 			Dim value As String = getDefaultStrIfEmpty(readIniFile(settingFilePath, "APP_SETTING", "FUSION_SPLICER_TYPE"), defval)
 			Return value
+		End Function
+
+		Public Shared Function getFusionSplicerVariant(settingFilePath As String, defval As modUtil.FSType) As modUtil.FSType
+			Dim value As String = getDefaultStrIfEmpty(readIniFile(settingFilePath, "APP_SETTING", "FUSION_SPLICER_VARIANT"), defval.ToString())
+			Return CType([Enum].Parse(GetType(modUtil.FSType), value.Trim(), True), modUtil.FSType)
 		End Function
 
 		Public Shared Function getCenterServicePermission(settingFilePath As String, defval As Boolean) As Boolean

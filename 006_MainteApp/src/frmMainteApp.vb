@@ -110,6 +110,36 @@ Public Class frmMainteApp
     ''' </summary>
     Public isUpdateMainteApp As Boolean
 
+    Public Sub New()
+
+        ' この呼び出しは、デザイナで必要です。
+        InitializeComponent()
+
+        ' InitializeComponent() 呼び出しの後で初期化を追加します。
+        settingInfoAccessHelper = New clsSettingInfoAccessHelper
+        fusionSplicerTypeLogic = New clsFusionSplicerTypeLogic
+        applicationControl = New uctApplication(Me)
+        operationControl = New uctOperation(Me)
+        monitorRemoteControl = New uctMonitorRemote(Me)
+        softwareUpdateControl = New uctSoftwareUpdate(Me)
+        splicerSettingsControl = New uctSplicerSettings(Me)
+        connectionHistoryControl = New uctConnectionHistory(Me)
+        errorLogControl = New uctErrorLog(Me)
+        imageHistoryControl = New uctImageHistory(Me)
+        hardwareControl = New uctHardware(Me)
+        maintenanceControl = New uctMaintenance(Me)
+        splicerSettingsControl_T72 = New uctSplicerSettings_T72(Me)
+        imageHistoryControl_T72 = New uctImageHistory_T72(Me)
+        imageHistoryControl_Z2C = New uctImageHistory_Z2C(Me)
+        splicerSettingsControl_Z2C = New uctSplicerSettings_Z2C(Me)
+        connectionHistoryControl_T72C_Z2C = New uctConnectionHistory_T72_Z2C(Me)
+        splicerSettingsControl_T72M = New uctSplicerSettings_T72(Me)
+        imageHistoryControl_T72M = New uctImageHistory_T72M(Me)
+        splicerSettingsControl_T502S = New uctSplicerSettings_Z2C(Me)
+        splicerSettingsControl_Z2CPlus = New uctSplicerSettings_Z2C(Me)
+
+    End Sub
+
 #Region "プロパティ"
     Private ReadOnly syncObject As New Object
 

@@ -309,9 +309,9 @@ Partial Class uctBase
     Protected Sub checkException(ByVal ex As Exception)
         pbLogWriter.writeError(ex)
         If TypeOf ex Is clsMainteAppException Then
-            showErrMsgbox(frm, ex.Message, My.Resources.COMMON_MSG_ERR_CAPTION, ex, "")
+            showErrMsgbox(ex.Message, My.Resources.COMMON_MSG_ERR_CAPTION, ex, "")
         Else
-            showErrMsgbox(frm, My.Resources.COMMON_MSG_ERR_UNDEFINED, My.Resources.COMMON_MSG_ERR_CAPTION, ex, "")
+            showErrMsgbox(My.Resources.COMMON_MSG_ERR_UNDEFINED, My.Resources.COMMON_MSG_ERR_CAPTION, ex, "")
         End If
     End Sub
 

@@ -6,7 +6,7 @@
 ''' arc, SP10040 post-splice action, SP10370 ECO, SP10403 2nd arc waiting time) are the same
 ''' items here.
 ''' </summary>
-Module modConstants_Z2C
+Partial Module modConstants_Z2C
 
     Public Enum Z2C_OP_PARAM
         OP_ARC_PAUSE = 1
@@ -36,10 +36,6 @@ Module modConstants_Z2C
         OP_ECO_MODE = 370
     End Enum
 
-    Public Enum Z2C_SP_PARAM
-        SP_END_SPLICE_PROCESS = 40
-        SP_2ND_ARC_WAITING_TIME = 403
-    End Enum
 
     ''' <summary>The T-72C page sends the same items; the pass/fail and arc test rows are its own.</summary>
     Public Enum T72_OP_PARAM
@@ -74,10 +70,6 @@ Module modConstants_Z2C
         OP_ECO_MODE = Z2C_OP_PARAM.OP_ECO_MODE
     End Enum
 
-    Public Enum T72_SP_PARAM
-        SP_END_SPLICE_PROCESS = Z2C_SP_PARAM.SP_END_SPLICE_PROCESS
-        SP_2ND_ARC_WAITING_TIME = Z2C_SP_PARAM.SP_2ND_ARC_WAITING_TIME
-    End Enum
 
     ''' <summary>
     ''' Row indexes of the T-72C splice program grid, in the CSV item order of uctSplicerSettings_T72.SP_ROW.

@@ -36,6 +36,8 @@ End Enum
 
 ''' <summary>T-72C の SP パラメータ番号</summary>
 Public Enum T72_SP_PARAM
+    SP_END_SPLICE_PROCESS = 40
+    SP_2ND_ARC_WAITING_TIME = 403
     SP_PAIRING_STATUS = 421
     SP_PAIRING_PASS = 422
     SP_PAIRING_LOGIN_ID_1 = 423
@@ -47,6 +49,8 @@ End Enum
 Partial Module modConstants_Z2C
     ''' <summary>Z2C の SP パラメータ番号</summary>
     Public Enum Z2C_SP_PARAM
+        SP_END_SPLICE_PROCESS = 40
+        SP_2ND_ARC_WAITING_TIME = 403
         SP_PAIRING_STATUS = 421
         SP_PAIRING_PASS = 422
         SP_PAIRING_LOGIN_ID_1 = 423

@@ -1,0 +1,103 @@
+#!/usr/bin/env bash
+# Starts the maintenance tool (006 MainteApp) under Mono against the stand-ins, offline:
+# builds what is missing or older than its sources, starts Xvfb when there is no DISPLAY, sets the
+# driver's registry entry (stubs/registry), announces the splicer's USB device to the WMI stand-in,
+# starts the stand-in splicer (stubs/splicer) on a socat pty whose other end is the link COM<n> in
+# the program's folder, writes app_setting.conf when absent, runs `mono MainteApp.exe`, and stops
+# the stand-ins when the program ends.
+#   ./start.sh [--serial SN] [--firmware VER] [--variant OTHER|ST_U7C|ST_T72C] [--usb 2.0|1.1] [--com N]
+# --serial   the splicer's 12-character serial number; its first two characters are its type (39X000000001)
+# --firmware its firmware version, the reply to MM888 (1.30)
+# --variant  FUSION_SPLICER_VARIANT written to app_setting.conf (OTHER when the file is new;
+#            otherwise the file's value is kept unless this is given)
+# --usb      the USB speed the UsbInfo stand-in reports (2.0; 1.1 ends the program with its message)
+# --com      the COM port number of the splicer's USB serial device (3)
+set -euo pipefail
+cd "$(dirname "$0")"
+root=$PWD
+serial=39X000000001 firmware=1.30 variant= usb=2.0 com=3
+while [ $# -gt 0 ]; do
+  case "$1" in
+    --serial) serial=$2; shift 2 ;;
+    --firmware) firmware=$2; shift 2 ;;
+    --variant) variant=$2; shift 2 ;;
+    --usb) usb=$2; shift 2 ;;
+    --com) com=$2; shift 2 ;;
+    *) sed -n '8,14p' "$0" >&2; exit 2 ;;
+  esac
+done
+case "$variant" in ""|OTHER|ST_U7C|ST_T72C) ;; *) echo "--variant takes OTHER, ST_U7C or ST_T72C" >&2; exit 2 ;; esac
+
+# Build what is missing or older than its sources.
+stale() { # stale OUTPUT DIR...: true when OUTPUT is missing or a source under DIR is newer
+  local out=$1; shift
+  [ ! -e "$out" ] || [ -n "$(find "$@" \( -name bin -o -name obj \) -prune -o -type f -newer "$out" -print -quit)" ]
+}
+app=006_MainteApp/src/bin/Debug
+stale $app/MainteApp.exe 00?_*/src stubs/wmi stubs/UsbInfo stubs/DirectShow stubs/DataVisualization Directory.Build.props &&
+  dotnet build -nologo -v q 006_MainteApp/src/MainteApp.vbproj
+stale stubs/splicer/bin/Debug/splicer.exe stubs/splicer && dotnet build -nologo -v q stubs/splicer/splicer.vbproj
+stale stubs/registry/bin/Debug/DriverRegistry.exe stubs/registry && dotnet build -nologo -v q stubs/registry/DriverRegistry.vbproj
+stubs/win32/build.sh
+stale stubs/ptyshim/ptyshim.so stubs/ptyshim/ptyshim.c && gcc -shared -fPIC -o stubs/ptyshim/ptyshim.so stubs/ptyshim/ptyshim.c -ldl
+
+state=$(mktemp -d "${TMPDIR:-/tmp}/mainteapp-start.XXXXXX")
+pids=()
+cleanup() {
+  for ((i=${#pids[@]}-1; i>=0; i--)); do kill "${pids[i]}" 2>/dev/null || true; done
+  wait 2>/dev/null || true
+  rm -f "$root/$app/COM$com"
+  rm -rf "$state"
+}
+trap cleanup EXIT
+
+if [ -z "${DISPLAY:-}" ]; then
+  n=99; while [ -e /tmp/.X$n-lock ]; do n=$((n+1)); done
+  Xvfb :$n -screen 0 1280x1024x24 -nolisten tcp >"$state/xvfb.log" 2>&1 &
+  pids+=($!)
+  export DISPLAY=:$n
+  for _ in $(seq 50); do [ -e /tmp/.X11-unix/X$n ] && break; sleep 0.1; done
+  echo "Xvfb on DISPLAY=$DISPLAY"
+fi
+
+# The driver's Uninstall entry (the current driver) in Mono's registry.
+mono stubs/registry/bin/Debug/DriverRegistry.exe 16842752
+
+# The splicer's USB serial device as WMI's Win32_PnPEntity shows it, driver installed.
+export WMI_STAND_IN_DIR=$state/wmi
+mkdir -p "$WMI_STAND_IN_DIR"
+printf 'DeviceID=USB\\VID_1B58&PID_0110&MI_02\\6&2A3B&0&0002\tCaption=USB Serial Device (COM%s)\tManufacturer=SOLTEZO ELECTRIC IND.LTD.\tConfigManagerErrorCode=0\n' \
+  "$com" >"$WMI_STAND_IN_DIR/Win32_PnPEntity.txt"
+
+# The stand-in splicer on one end of a pty pair; the other end is COM<n> in the program's folder
+# (Main makes that folder the working folder, and Mono opens the port name as a path).
+socat pty,raw,echo=0,link="$root/$app/COM$com" pty,raw,echo=0,link="$state/splicer-pty" 2>"$state/socat.log" &
+pids+=($!)
+for _ in $(seq 50); do [ -e "$state/splicer-pty" ] && [ -e "$root/$app/COM$com" ] && break; sleep 0.1; done
+files=${XDG_CACHE_HOME:-$HOME/.cache}/mainteapp-stand-ins/splicer_$serial
+mono stubs/splicer/bin/Debug/splicer.exe --port "$state/splicer-pty" --dir "$files" \
+  --serial "$serial" --firmware "$firmware" --usb "$usb" &
+pids+=($!)
+
+# app_setting.conf (%APPDATA% is ~/.config under Mono): offline, with the variant.
+conf_dir="${XDG_CONFIG_HOME:-$HOME/.config}/Fusion Splicer Maintenance Tool"
+conf=$conf_dir/app_setting.conf
+if [ ! -e "$conf" ]; then
+  mkdir -p "$conf_dir"
+  printf '[APP_SETTING]\r\nCENTER_SERVICE_PERMISSION=False\r\nFUSION_SPLICER_VARIANT=%s\r\n' "${variant:-OTHER}" >"$conf"
+elif [ -n "$variant" ]; then
+  if grep -q '^FUSION_SPLICER_VARIANT=' "$conf"; then
+    sed -i "s/^FUSION_SPLICER_VARIANT=[^\r]*/FUSION_SPLICER_VARIANT=$variant/" "$conf"
+  else
+    sed -i "s/^\[APP_SETTING\]\r\?$/&\nFUSION_SPLICER_VARIANT=$variant\r/" "$conf"
+  fi
+fi
+echo "settings: $conf"
+
+export USBINFO_STUB_SPEED=$usb
+export MONO_IOMAP=all
+export LD_PRELOAD="$root/stubs/win32/libkernel32.so $root/stubs/win32/libuser32.so $root/stubs/ptyshim/ptyshim.so${LD_PRELOAD:+ $LD_PRELOAD}"
+status=0
+(cd $app && mono MainteApp.exe) || status=$?
+unset LD_PRELOAD
+exit $status

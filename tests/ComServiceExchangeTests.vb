@@ -57,6 +57,7 @@ Public Class SplicerOnPty
     End Sub
 End Class
 
+<Collection("stand-in splicer")>
 Public Class ComServiceExchangeTests
     Implements IClassFixture(Of SplicerOnPty)
 

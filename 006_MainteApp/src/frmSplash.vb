@@ -39,9 +39,6 @@ Public Class frmSplash
             AddHandler _mainForm.Activated, AddressOf _mainForm_Activated
         End If
 
-        ' SplashForm の実体を作成する
-        _form = New frmSplash
-
         ' SplashForm はイベントを処理するので、別スレッドで動作させる
         _thread = New Thread(New ThreadStart(AddressOf StartThread))
         _thread.Name = "SplashForm"
@@ -52,6 +49,9 @@ Public Class frmSplash
         ' thread must be STA before it starts.
         _thread.SetApartmentState(ApartmentState.STA)
         _thread.Start()
+        ' The form is created on its own thread (Mono starts its progress bar's marquee timer on the
+        ' creating thread, whose message loop would then paint the splash from the wrong thread)
+        SpinWait.SpinUntil(Function() _form IsNot Nothing)
     End Sub
 
     ' SplashForm を表示する
@@ -62,6 +62,9 @@ Public Class frmSplash
 
     ' スレッドの処理
     Private Shared Sub StartThread()
+        ' SplashForm の実体を作成する
+        _form = New frmSplash
+
         ' Click をサインアップする
         AddHandler _form.Click, AddressOf _form_Click
 

@@ -100,8 +100,12 @@ Partial Public Class uctSplicerSettings_Z2C
         isFiberDetectionDisp = True
         splcie_name_ATTN = ALIGN_METHOD_ATTN
         splcie_name_AIAS = ALIGN_METHOD_AIAS
-        TBL_SP_TYPE = {{PROGRAM_NUMBER_ROW_NUM, NOT_CHANGE, NOT_CHANGE, NOT_CHANGE, NOT_CHANGE, NOT_CHANGE, NOT_CHANGE, NOT_CHANGE, NOT_CHANGE}}
-        TBL_SP_TYPE_AFT_VER2_50 = TBL_SP_TYPE
+        ' Rows per splice program column (index, then the code for each condition type, user then
+        ' manager, see setDataReadOnlySpDetail): the program number is never changed. The note
+        ' (row 4) can be set only from FSMA 2.50 on.
+        TBL_SP_TYPE = {{PROGRAM_NUMBER_ROW_NUM, NOT_CHANGE, NOT_CHANGE, NOT_CHANGE, NOT_CHANGE, NOT_CHANGE, NOT_CHANGE, NOT_CHANGE, NOT_CHANGE},
+                       {4, NOT_USE, NOT_USE, NOT_USE, NOT_USE, NOT_USE, NOT_USE, NOT_USE, NOT_USE}}
+        TBL_SP_TYPE_AFT_VER2_50 = {{PROGRAM_NUMBER_ROW_NUM, NOT_CHANGE, NOT_CHANGE, NOT_CHANGE, NOT_CHANGE, NOT_CHANGE, NOT_CHANGE, NOT_CHANGE, NOT_CHANGE}}
     End Sub
 
     ''' <summary>Reads the settings of the connected splicer into the grids.</summary>

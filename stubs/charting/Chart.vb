@@ -122,10 +122,10 @@ Public Class Chart
         End If
         Dim oldClip As Region = g.Clip
         g.SetClip(rect)
-        drawStrips(g, info, area.AxisX, True)
-        drawStrips(g, info, area.AxisY, False)
         drawGrid(g, info, area.AxisX, True)
         drawGrid(g, info, area.AxisY, False)
+        drawStrips(g, info, area.AxisX, True)
+        drawStrips(g, info, area.AxisY, False)
         For Each s As Series In inArea
             If s.Points.Count < 2 Then Continue For
             Using pen As New Pen(If(s.Color.IsEmpty, Color.Black, s.Color), s.BorderWidth)

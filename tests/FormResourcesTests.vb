@@ -7,12 +7,11 @@ Imports Xunit
 ' Every form and user control whose InitializeComponent calls ComponentResourceManager.ApplyResources
 ' (the 32 of 006 and 002's frmConnectionVerification, listed by hand from the designer files) is
 ' created through the constructor the program calls: the pages and frmSettings get a main form, as
-' frmMainteApp passes itself; frmDownload gets a folder, file and URL as frmMainteApp's update check
-' passes them (its constructor only stores them). A missing .resx or entry throws from
-' InitializeComponent. Then each label, button, box and tab page the .resx places must show a text
-' unless the .resx gives it an empty one: as the
-' constructors blank status labels the program fills later, the texts are read after a second
-' InitializeComponent, which lays the .resx values onto fresh controls.
+' frmMainteApp passes itself; frmDownload's folder, file and URL are only stored by its constructor,
+' so any string does. A missing .resx or entry throws from InitializeComponent. Then each label,
+' button, box and tab page the .resx places must show a text unless the .resx gives it an empty one
+' (separator lines). The constructors blank status labels the program fills later, so the texts are
+' read after a second InitializeComponent, which lays the .resx values onto fresh controls.
 Public Class FormResourcesTests
 
     Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
@@ -75,7 +74,6 @@ Public Class FormResourcesTests
             type.GetMethod("InitializeComponent", Flags).Invoke(ctl, Nothing)
             Dim unlabelled As New List(Of String)
             Dim keys As List(Of DictionaryEntry) = New ComponentResourceManager(type).GetResourceSet(CultureInfo.InvariantCulture, True, True).Cast(Of DictionaryEntry)().ToList()
-            ' An empty Text entry marks a control meant to show no text (separator lines).
             Dim blank As IEnumerable(Of String) = keys.Where(Function(e) CStr(e.Key).EndsWith(".Text") AndAlso "".Equals(e.Value)).Select(Function(e) CStr(e.Key))
             For Each owner As String In keys.Select(Function(e) CStr(e.Key)).Where(Function(k) Not k.StartsWith(">>") AndAlso Not k.StartsWith("$this.")) _
                                             .Select(Function(k) k.Substring(0, k.LastIndexOf("."c))).Distinct().Where(Function(o) Not blank.Contains(o & ".Text"))

@@ -34,7 +34,7 @@ stale() { # stale OUTPUT DIR...: true when OUTPUT is missing or a source under D
   [ ! -e "$out" ] || [ -n "$(find "$@" \( -name bin -o -name obj \) -prune -o -type f -newer "$out" -print -quit)" ]
 }
 app=006_MainteApp/src/bin/Debug
-stale $app/MainteApp.exe 00?_*/src stubs/wmi stubs/UsbInfo stubs/DirectShow stubs/DataVisualization Directory.Build.props &&
+stale $app/MainteApp.exe 00?_*/src stubs/wmi stubs/UsbInfo stubs/DirectShow stubs/charting Directory.Build.props &&
   dotnet build -nologo -v q 006_MainteApp/src/MainteApp.vbproj
 stale stubs/splicer/bin/Debug/splicer.exe stubs/splicer && dotnet build -nologo -v q stubs/splicer/splicer.vbproj
 stale stubs/registry/bin/Debug/DriverRegistry.exe stubs/registry && dotnet build -nologo -v q stubs/registry/DriverRegistry.vbproj

@@ -69,8 +69,7 @@ Public Class ComServiceExchangeTests
     End Sub
 
     Private Function run(ByVal command As String, Optional ByVal filePath As String = "", Optional ByVal drive As String = "0") As clsCmdResInfo
-        ' My.Application.Log is per thread, and under Mono a writer cannot open a log file that another
-        ' thread's writer holds: each exchange runs on a new thread that logs into a folder of its own.
+        ' Each exchange runs on a new thread, as the program's workers do, and logs into a folder of its own.
         Dim res As clsCmdResInfo = Nothing
         Dim worker As New Threading.Thread(
             Sub()

@@ -6,16 +6,20 @@
 # the program's folder, writes app_setting.conf when absent, runs `mono MainteApp.exe`, and stops
 # the stand-ins when the program ends.
 #   ./start.sh [--serial SN] [--firmware VER] [--variant OTHER|ST_U7C|ST_T72C] [--usb 2.0|1.1] [--com N]
+#              [--server [PORT]] [--server-set KEY=VALUE]...
 # --serial   the splicer's 12-character serial number; its first two characters are its type (39X000000001)
 # --firmware its firmware version, the reply to MM888 (1.30)
 # --variant  FUSION_SPLICER_VARIANT written to app_setting.conf (OTHER when the file is new;
 #            otherwise the file's value is kept unless this is given)
 # --usb      the USB speed the UsbInfo stand-in reports (2.0; 1.1 ends the program with its message)
 # --com      the COM port number of the splicer's USB serial device (3)
+# --server   online: starts the server stand-in (stubs/server) on 127.0.0.1:PORT (8080) and writes
+#            BASE_URI=http://127.0.0.1:PORT/ and CENTER_SERVICE_PERMISSION=True to app_setting.conf
+# --server-set  a server.conf line for the server stand-in (repeatable), e.g. 'mainteapl.*=1.001'
 set -euo pipefail
 cd "$(dirname "$0")"
 root=$PWD
-serial=39X000000001 firmware=1.30 variant= usb=2.0 com=3
+serial=39X000000001 firmware=1.30 variant= usb=2.0 com=3 server= server_args=()
 while [ $# -gt 0 ]; do
   case "$1" in
     --serial) serial=$2; shift 2 ;;
@@ -23,7 +27,9 @@ while [ $# -gt 0 ]; do
     --variant) variant=$2; shift 2 ;;
     --usb) usb=$2; shift 2 ;;
     --com) com=$2; shift 2 ;;
-    *) sed -n '8,14p' "$0" >&2; exit 2 ;;
+    --server) server=8080; shift; if [[ ${1:-} =~ ^[0-9]+$ ]]; then server=$1; shift; fi ;;
+    --server-set) server_args+=(--set "$2"); shift 2 ;;
+    *) sed -n '8,18p' "$0" >&2; exit 2 ;;
   esac
 done
 case "$variant" in ""|OTHER|ST_U7C|ST_T72C) ;; *) echo "--variant takes OTHER, ST_U7C or ST_T72C" >&2; exit 2 ;; esac
@@ -91,6 +97,20 @@ elif [ -n "$variant" ]; then
   else
     sed -i "s/^\[APP_SETTING\]\r\?$/&\nFUSION_SPLICER_VARIANT=$variant\r/" "$conf"
   fi
+fi
+# Online: the server stand-in on 127.0.0.1, its address and the permission in app_setting.conf.
+if [ -n "$server" ]; then
+  server_data=${XDG_CACHE_HOME:-$HOME/.cache}/mainteapp-stand-ins/server
+  mkdir -p "$server_data"
+  stubs/server/run.sh --port "$server" --data "$server_data" "${server_args[@]}" >"$server_data/server.log" 2>&1 &
+  pids+=($!)
+  for _ in $(seq 600); do grep -q '^BASE_URI=' "$server_data/server.log" && break; sleep 0.1; done
+  grep -q '^BASE_URI=' "$server_data/server.log" || { cat "$server_data/server.log" >&2; exit 1; }
+  for kv in "BASE_URI=http://127.0.0.1:$server/" CENTER_SERVICE_PERMISSION=True; do
+    if grep -q "^${kv%%=*}=" "$conf"; then sed -i "s|^${kv%%=*}=[^\r]*|$kv|" "$conf"
+    else sed -i "s|^\[APP_SETTING\]\r\?$|&\n$kv\r|" "$conf"; fi
+  done
+  echo "server stand-in: http://127.0.0.1:$server/ (log and posts: $server_data)"
 fi
 echo "settings: $conf"
 

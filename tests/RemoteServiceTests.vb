@@ -8,7 +8,7 @@ Imports Xunit
 Public Class RemoteServiceTests
 
     ''' <summary>A local HTTP peer on 127.0.0.1: answers each request with the next reply and keeps what it got.</summary>
-    Private NotInheritable Class LocalPeer
+    Friend NotInheritable Class LocalPeer
         Implements IDisposable
         Private ReadOnly listener As New HttpListener
         Public ReadOnly BaseUrl As String
@@ -46,7 +46,7 @@ Public Class RemoteServiceTests
         End Sub
     End Class
 
-    Private Shared Function Reply(id As String, status As String, body As String) As String
+    Friend Shared Function Reply(id As String, status As String, body As String) As String
         Return "<?xml version=""1.0"" encoding=""UTF-8""?><billion><response><status>" & status & "</status><id>" & id &
                "</id><firmware><islatest>1</islatest></firmware>" & body & "</response></billion>"
     End Function

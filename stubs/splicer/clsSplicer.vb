@@ -24,15 +24,19 @@ Public Class clsSplicer
         {"006", "LanguageData.bin"}, {"007", "system_data/Splicer.bin"}, {"010", "splicedata.bin"}, {"011", "sensor.bin"},
         {"012", "spliceerrlog.bin"}, {"013", "deviceerrlog.bin"}, {"014", "spliceprogram.csv"}, {"015", "spliceprogramPlus.csv"},
         {"016", "splicedataPlus.bin"}, {"201", "Splicer1"}, {"202", "Splicer2"}, {"203", "Splicer3"}, {"400", "splicedata.bin"}}
+    ''' <summary>The version command of the part an update file installs, by the start of its name.</summary>
+    Private ReadOnly partCommands As New Dictionary(Of String, String) From {
+        {"uimage", "MM881"}, {"rootfs", "MM882"}, {"app", "MM883"}, {"font", "MM884"}, {"u-boot", "MM886"}, {"ubl", "MM886"}}
 
     Public Sub New(ByVal link As clsLink, ByVal folder As clsSplicerFolder, ByVal firmware As String)
         Me.link = link
         Me.folder = folder
-        Me.firmware = firmware
         Dim saved As String = folder.fullPath("params.txt")
         For Each line As String In IO.File.ReadAllLines(If(IO.File.Exists(saved), saved, IO.Path.Combine(folder.dataDir, "params.txt")))
             If line.Contains("=") AndAlso Not line.StartsWith("#") Then params(line.Substring(0, line.IndexOf("="c))) = line.Substring(line.IndexOf("="c) + 1)
         Next
+        ' Without --firmware, the firmware an update (PU00) installed, else 1.30.
+        Me.firmware = If(firmware, getParam("MM888", "1.30"))
     End Sub
 
     Public Sub serve()
@@ -66,7 +70,11 @@ Public Class clsSplicer
             Case "FT00", "FT10"
                 receiveFile(command)
             Case "FT04"
-                Dim path As String = folder.fullPath(drivePath(command.Substring(4)))
+                Dim rel As String = drivePath(command.Substring(4))
+                ' A part's file may be named by its number (01.bin: the file FT0001 sent).
+                Dim number As String = IO.Path.GetFileNameWithoutExtension(rel)
+                If number.Length = 2 AndAlso IsNumeric(number) AndAlso ft01Names.ContainsKey("0" & number) Then rel = ft01Names("0" & number)
+                Dim path As String = folder.fullPath(rel)
                 Dim found As Boolean = IO.File.Exists(path)
                 If found Then IO.File.Delete(path)
                 answer(If(found, "FT04E00", "FT04E01"))
@@ -107,11 +115,15 @@ Public Class clsSplicer
                 If Not IO.File.Exists(path) Then Return "MM54E11"
                 Dim data As Byte() = IO.File.ReadAllBytes(path)
                 Return "MM54E00" & data.Length.ToString("X8") & xor8(data).ToString("X2")
+            Case command Like "MM88[1-6]"
+                ' The version of one part (kernel, RFS, application, font, -, u-boot), set by an update.
+                Return command & "E" & getParam(command, firmware.PadRight(5, "0"c)) & vbCrLf
+            Case command = "MM51"
+                ' Information number and the number of splices with capture images.
+                Dim count As Integer = IO.Directory.GetFiles(folder.fullPath("splice_cap"), "*_x.jpg", IO.SearchOption.AllDirectories).Length
+                Return "MM51E000001" & count.ToString("0000")
             Case command.StartsWith("PU00")
-                ' Each part of the update is reported done ("1") when files were sent for it.
-                Dim done As String = If(received.Count > 0, "1", "0")
-                received.Clear()
-                Return "PU00E00:" & New String(done(0), 7)
+                Return update(command)
             Case command.StartsWith("PO00")
                 received.Clear()
                 params("MM53:login") = "0"
@@ -145,7 +157,7 @@ Public Class clsSplicer
                 ' (SC01 3+2, SC04 and HC01 3+3 digits); elsewhere the value is the last 4 characters.
                 Dim store As String = group & If(op = "01" OrElse op = "02", "01", "04")
                 Dim isSet As Boolean = op = "02" OrElse op = "05"
-                Dim keyLength As Integer = If(store = "SC01", 5, If(store = "SC04" OrElse store = "HC01", 6, command.Length - 8))
+                Dim keyLength As Integer = If(store = "SC01", 5, If(store = "SC04" OrElse store = "HC01", 6, If(group = "MC", 4, command.Length - 8)))
                 Dim key As String = If(isSet, command.Substring(4, keyLength), command.Substring(4))
                 If isSet Then setParam(store & ":" & key, command.Substring(4 + keyLength))
                 Return group & op & "E0:" & key & "=" & getParam(store & ":" & key, "0000")
@@ -168,6 +180,40 @@ Public Class clsSplicer
         If command.StartsWith("MM8") OrElse command.StartsWith("MM9") Then digits = 3
         Return command.Substring(0, Math.Min(command.Length, letters + digits))
     End Function
+
+    ''' <summary>
+    ''' PU000nn installs the file sent for part nn (FT00nn), PU00000 / PU00003 every file sent since the last
+    ''' update; each part is reported done ("1") when a file was sent for it. A file whose first line is
+    ''' VERSION=v sets the version of its part (MM881-MM886, by its name); the application's is also the
+    ''' firmware MM888 reports, kept in params.txt for the next start.
+    ''' </summary>
+    Private Function update(ByVal command As String) As String
+        Dim all As Boolean = command = "PU00000" OrElse command = "PU00003"
+        Dim code As String = "0" & command.Substring(Math.Min(5, command.Length))
+        Dim part As String = If(ft01Names.ContainsKey(code), ft01Names(code), code & ".bin")
+        Dim files As List(Of String) = received.Where(Function(n) all OrElse n = part).ToList()
+        For Each name As String In files
+            install(name)
+            received.Remove(name)
+        Next
+        If all Then Return "PU00E00:" & New String(If(files.Count > 0, "1"c, "0"c), 7)
+        Return If(files.Count > 0, "PU00E00", "PU00E01")
+    End Function
+
+    Private Sub install(ByVal name As String)
+        Dim path As String = folder.fullPath(name)
+        Dim first As String = If(IO.File.Exists(path), IO.File.ReadLines(path).FirstOrDefault(), Nothing)
+        If first Is Nothing OrElse Not first.StartsWith("VERSION=") Then Return
+        Dim file As String = IO.Path.GetFileName(name).ToLowerInvariant()
+        Dim part = partCommands.FirstOrDefault(Function(p) file.StartsWith(p.Key))
+        If part.Key Is Nothing Then Return
+        setParam(part.Value, first.Substring(8).Trim())
+        If part.Value = "MM883" Then
+            firmware = first.Substring(8).Trim()
+            setParam("MM888", firmware)
+        End If
+        Console.WriteLine("   installed " & name & ": " & part.Value & " " & first.Substring(8).Trim())
+    End Sub
 
     ''' <summary>A measurement reported line by line, ended by its status line.</summary>
     Private Sub measure(ByVal kind As String, ByVal command As String)

@@ -2,7 +2,7 @@
 ' of a pty pair made by socat, it speaks com_service's block framing and command kinds and holds its
 ' files in a folder built at start (clsSplicerFolder).
 ' Options: --port PATH (required) --dir FOLDER (splicer_files) --serial 12 chars (39X000000001; its
-' first two characters are the type) --bid 16 chars --firmware VER (1.30) --usb 2.0|1.1
+' first two characters are the type) --bid 16 chars --firmware VER (what an update installed, else 1.30) --usb 2.0|1.1
 ' --busy [PREFIX,...] (answer BUSY; no list: every command) --error PREFIX,... (answer COMMAND ERROR)
 ' --big-endian (block lengths big-endian, as IS_LITTLE_ENDIAN=False).
 Module modSplicer
@@ -30,7 +30,7 @@ Module modSplicer
         folder.build()
 
         Dim link As New clsLink(opt("port"), Not opt.ContainsKey("big-endian"))
-        Dim dev As New clsSplicer(link, folder, getOpt(opt, "firmware", "1.30"))
+        Dim dev As New clsSplicer(link, folder, getOpt(opt, "firmware", Nothing))
         If opt.ContainsKey("busy") Then dev.busyPrefixes = split(opt("busy"))
         If opt.ContainsKey("error") Then dev.errorPrefixes = split(opt("error"))
         Console.WriteLine("splicer " & serialNo & " (type " & serialNo.Substring(0, 2) & ", firmware " & dev.firmware &

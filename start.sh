@@ -6,9 +6,9 @@
 # the program's folder, writes app_setting.conf when absent, runs `mono MainteApp.exe`, and stops
 # the stand-ins when the program ends.
 #   ./start.sh [--serial SN] [--firmware VER] [--variant OTHER|ST_U7C|ST_T72C] [--usb 2.0|1.1] [--com N]
-#              [--server [PORT]] [--server-set KEY=VALUE]...
+#              [--server [PORT]] [--server-set KEY=VALUE]... [--setting KEY=VALUE]...
 # --serial   the splicer's 12-character serial number; its first two characters are its type (39X000000001)
-# --firmware its firmware version, the reply to MM888 (1.30)
+# --firmware its firmware version, the reply to MM888 (the version a software update installed, else 1.30)
 # --variant  FUSION_SPLICER_VARIANT written to app_setting.conf (OTHER when the file is new;
 #            otherwise the file's value is kept unless this is given)
 # --usb      the USB speed the UsbInfo stand-in reports (2.0; 1.1 ends the program with its message)
@@ -16,10 +16,11 @@
 # --server   online: starts the server stand-in (stubs/server) on 127.0.0.1:PORT (8080) and writes
 #            BASE_URI=http://127.0.0.1:PORT/ and CENTER_SERVICE_PERMISSION=True to app_setting.conf
 # --server-set  a server.conf line for the server stand-in (repeatable), e.g. 'mainteapl.*=1.001'
+# --setting  an [APP_SETTING] line written to app_setting.conf (repeatable), e.g. SOFTWARE_UPDATE_PROCEDURE=1
 set -euo pipefail
 cd "$(dirname "$0")"
 root=$PWD
-serial=39X000000001 firmware=1.30 variant= usb=2.0 com=3 server= server_args=()
+serial=39X000000001 firmware= variant= usb=2.0 com=3 server= server_args=() settings=()
 while [ $# -gt 0 ]; do
   case "$1" in
     --serial) serial=$2; shift 2 ;;
@@ -29,7 +30,8 @@ while [ $# -gt 0 ]; do
     --com) com=$2; shift 2 ;;
     --server) server=8080; shift; if [[ ${1:-} =~ ^[0-9]+$ ]]; then server=$1; shift; fi ;;
     --server-set) server_args+=(--set "$2"); shift 2 ;;
-    *) sed -n '8,18p' "$0" >&2; exit 2 ;;
+    --setting) settings+=("$2"); shift 2 ;;
+    *) sed -n '8,19p' "$0" >&2; exit 2 ;;
   esac
 done
 case "$variant" in ""|OTHER|ST_U7C|ST_T72C) ;; *) echo "--variant takes OTHER, ST_U7C or ST_T72C" >&2; exit 2 ;; esac
@@ -82,7 +84,7 @@ pids+=($!)
 for _ in $(seq 50); do [ -e "$state/splicer-pty" ] && [ -e "$root/$app/COM$com" ] && break; sleep 0.1; done
 files=${XDG_CACHE_HOME:-$HOME/.cache}/mainteapp-stand-ins/splicer_$serial
 mono stubs/splicer/bin/Debug/splicer.exe --port "$state/splicer-pty" --dir "$files" \
-  --serial "$serial" --firmware "$firmware" --usb "$usb" &
+  --serial "$serial" ${firmware:+--firmware "$firmware"} --usb "$usb" &
 pids+=($!)
 
 # app_setting.conf (%APPDATA% is ~/.config under Mono): offline, with the variant.
@@ -112,6 +114,10 @@ if [ -n "$server" ]; then
   done
   echo "server stand-in: http://127.0.0.1:$server/ (log and posts: $server_data)"
 fi
+for kv in ${settings[@]+"${settings[@]}"}; do
+  if grep -q "^${kv%%=*}=" "$conf"; then sed -i "s|^${kv%%=*}=[^\r]*|$kv|" "$conf"
+  else sed -i "s|^\[APP_SETTING\]\r\?$|&\n$kv\r|" "$conf"; fi
+done
 echo "settings: $conf"
 
 export USBINFO_STUB_SPEED=$usb

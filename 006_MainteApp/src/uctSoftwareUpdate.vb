@@ -2195,7 +2195,7 @@ Public Class uctSoftwareUpdate
 
     ''' <summary>
     ''' 新更新方法(SOFTWARE_UPDATE_PROCEDURE_1)でアップデート処理を行う。
-    ''' 番号名のファイル(例 01.bin)を番号で送信(FT00nn)し、番号で更新(PU000nn)する
+    ''' 番号名のファイル(例 01.bin)を番号で送信(FT00nn)し、番号で更新(PU000nn)して削除(FT040)する
     ''' </summary>
     ''' <param name="frm">MainteAppメイン画面のインスタンス</param>
     ''' <param name="softwareUpdateDirPath">解凍したソフトウェアのフォルダ</param>
@@ -2233,6 +2233,14 @@ Public Class uctSoftwareUpdate
             checkResUpdateCommand(resultComService)
             System.Threading.Thread.Sleep(settingInfoAccessHelper.getFixedMainteAppInfo.commandInterval)
             addSoftwareUpdateLog(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_UPDATE_FILE_COMPLETE)
+        Next
+
+        'ファイル削除
+        For Each softwareFile As KeyValuePair(Of String, String) In softwareFileList
+            resultComService = comServiceHelper.doCommand(COMMAND_COMMON_PART_DELETE_FILE & Path.GetFileName(softwareFile.Value), Nothing, Nothing, Nothing, Nothing, "0")
+            checkSerialComResult_forSoftwareUpdate(resultComService)
+            checkResFileDeleteCommand(resultComService)
+            System.Threading.Thread.Sleep(settingInfoAccessHelper.getFixedMainteAppInfo.commandInterval)
         Next
         bgwSoftwareUpdate.ReportProgress(90)
 

@@ -63,11 +63,12 @@ Public Class clsServerState
         Return forType("firmware", type).Split(" "c)(0)
     End Function
 
-    ''' <summary>Relative URL of the firmware package for this type ("" when none was built).</summary>
+    ''' <summary>Relative URL of the firmware package named for this type ("" when none is named; a
+    ''' package that was not built is offered all the same, and its download fails with 404).</summary>
     Public Function firmwareUrl(ByVal type As String) As String
         Dim words As String() = forType("firmware", type).Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
         If words.Length < 2 Then Return ""
-        Return packageUrl(words(1))
+        Return "download/" & words(1).Trim("/"c) & ".zip"
     End Function
 
     Public Function latestMainteApp(ByVal type As String) As String

@@ -234,7 +234,7 @@ Public Class uctErrorLog
                 columnNumber = 1
                 ' A leading NUL is removed before the length check, so a first field carrying one
                 ' can still pass the 19-character test.
-                If row(0).StartsWith(vbNullChar) Then
+                If row(0).StartsWith(vbNullChar, StringComparison.Ordinal) Then
                     'If the string starts with a character code of 0x00, delete the character.
                     row(0) = row(0).Substring(1)
                 End If

@@ -64,7 +64,7 @@ Me.dgvErrorLog.DefaultCellStyle = DataGridViewCellStyle6
 Me.dgvErrorLog.Name = "dgvErrorLog"
 Me.dgvErrorLog.ReadOnly = True
 Me.dgvErrorLog.RowHeadersVisible = False
-Me.dgvErrorLog.RowTemplate.Height = 21
+Me.dgvErrorLog.RowTemplate.Height = 26
 Me.dgvErrorLog.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
 '
 'bgwUpdateData

@@ -209,6 +209,7 @@ Partial Public Class clsCommonLogic
                 fields.Add(CSV_HEADER_SN)
             End If
             For Each column As DataGridViewColumn In dgv.Columns
+                If Not column.Visible Then Continue For
                 fields.Add(CsvFieldCheck(column.HeaderText))
             Next
             writer.WriteLine(String.Join(",", fields))
@@ -222,6 +223,7 @@ Partial Public Class clsCommonLogic
                     fields.Add(CsvFieldCheck(serialNo))
                 End If
                 For Each cell As DataGridViewCell In row.Cells
+                    If Not cell.OwningColumn.Visible Then Continue For
                     fields.Add(CsvFieldCheck(CStr(cell.FormattedValue)))
                 Next
                 writer.WriteLine(String.Join(",", fields))

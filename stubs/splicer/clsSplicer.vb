@@ -181,7 +181,8 @@ Public Class clsSplicer
 
     Private Sub sendFile(ByVal relPath As String, ByVal kind As String, ByVal sizeDigits As Integer)
         Dim path As String = folder.fullPath(relPath)
-        If relPath = "" OrElse Not IO.File.Exists(path) Then
+        ' An empty file has no data message to send (a block holds 1..508 bytes): it is refused as missing.
+        If relPath = "" OrElse Not IO.File.Exists(path) OrElse New IO.FileInfo(path).Length = 0 Then
             answer(kind & "E01")
             Return
         End If

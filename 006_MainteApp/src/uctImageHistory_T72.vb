@@ -1016,7 +1016,7 @@ Public Class uctImageHistory_T72
         Dim cmdResult As clsCmdResInfo = service.doCommand("FL000splice_cap", Nothing, Nothing, Nothing, Nothing, "0")
         checkSerialComResult(cmdResult)
         Dim cmdResult2 As clsCmdResInfo = service.doCommand("FL000splice_cap/*/*/*/*", Nothing, Nothing, Nothing, Nothing, "0")
-        checkSerialComResult(cmdResult)
+        checkSerialComResult(cmdResult2)
         ' The two listings are joined and split on CRLF. A line holding only "FLE00" is skipped
         ' below.
         Dim strLines() As String = Split(cmdResult.resText + cmdResult2.resText, vbCrLf)

@@ -884,7 +884,7 @@ Public Class uctImageHistory_T72M
         checkSerialComResult(resStr)
 
         Dim resImgFiles As com_service.clsCmdResInfo = imgComm.doCommand("FL000splice_cap/*/*/*/*", Nothing, Nothing, Nothing, Nothing, "0")
-        checkSerialComResult(resStr)
+        checkSerialComResult(resImgFiles)
         ' Both listings are joined and split on CRLF; FLE00 lines are skipped in both passes
         ' below.
         Dim resStrs() As String = Split(resStr.resText & resImgFiles.resText, vbCrLf)

@@ -926,7 +926,7 @@ Public Class uctImageHistory_Z2C
         checkSerialComResult(resCmdResInfo)
 
         pageOneResInfo = comServiceHelper.doCommand("FL000splice_cap/*/*/*/*", Nothing, Nothing, Nothing, Nothing, "0")
-        checkSerialComResult(resCmdResInfo)
+        checkSerialComResult(pageOneResInfo)
 
         ' Both listings are merged and parsed as one list of lines.
         Dim splitResCmdResInfo As String() = Split(resCmdResInfo.resText + pageOneResInfo.resText, vbCrLf)

@@ -509,6 +509,9 @@ Public Class uctImageHistory
             Me.imgImageHistory.Images.Clear()
             Me.imgImageHistory.ImageSize = New Size(iWidth, iHeight)
             Me.lsvImageList.LargeImageList = Me.imgImageHistory
+            ' Mono's ImageList keeps an added image uncopied until its handle exists, and each thumbnail
+            ' below is disposed right after Add: the handle is made first so that Add copies it.
+            Dim imageListHandle As IntPtr = imgImageHistory.Handle
 
             ' With no files, the list, preview and labels stay empty.
             If imageFiles.Count = 0 Then

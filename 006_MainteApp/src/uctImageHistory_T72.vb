@@ -874,6 +874,9 @@ Public Class uctImageHistory_T72
         ' Set Size of Image List
         imgImageHistory.ImageSize = New Size(preViewHeight, preViewWidth)
         lsvImageList.LargeImageList = imgImageHistory
+        ' Mono's ImageList keeps an added image uncopied until its handle exists, and each thumbnail
+        ' below is disposed right after Add: the handle is made first so that Add copies it.
+        Dim imageListHandle As IntPtr = imgImageHistory.Handle
 
         If imageFiles.Count = 0 Then
             'When values didn't exist

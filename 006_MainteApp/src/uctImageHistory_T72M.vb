@@ -754,6 +754,9 @@ Public Class uctImageHistory_T72M
             ' empty and before any thumbnail is added.
             imgImageHistory.ImageSize = New Size(thumbWidth, thumbHeight)
             lsvImageList.LargeImageList = imgImageHistory
+            ' Mono's ImageList keeps an added image uncopied until its handle exists, and each thumbnail
+            ' below is disposed right after Add: the handle is made first so that Add copies it.
+            Dim imageListHandle As IntPtr = imgImageHistory.Handle
 
             ' With no files the view is still cleared, so an empty result shows an empty list.
             If imageFiles.Count = 0 Then

@@ -787,6 +787,9 @@ Public Class uctImageHistory_Z2C
             ' Thumbnails are built at exactly this size, so the ImageList does not rescale them.
             imgImageHistory.ImageSize = New Size(thumbWidth, thumbHeight)
             Me.lsvImageList.LargeImageList = imgImageHistory
+            ' Mono's ImageList keeps an added image uncopied until its handle exists, and each thumbnail
+            ' below is disposed right after Add: the handle is made first so that Add copies it.
+            Dim imageListHandle As IntPtr = imgImageHistory.Handle
 
             ' With no files the list and previews stay cleared.
             If (imageFiles.Count = 0) Then

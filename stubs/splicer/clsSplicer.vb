@@ -222,9 +222,11 @@ Public Class clsSplicer
 
     ''' <summary>
     ''' The 72C family answers like ls -l (9 fields, full /opt/data paths when a wildcard is given);
-    ''' the others a header line, then "yyyy/MM/dd HH:mm size name".
+    ''' the 71C+ and Z1C+ list a top-level pattern folder by folder (dayListing); the others a header
+    ''' line, then "yyyy/MM/dd HH:mm size name".
     ''' </summary>
     Private Function listing(ByVal pattern As String, ByVal command As String) As List(Of String)
+        If folder.isType("plus144") AndAlso Not pattern.Contains("/") Then Return dayListing(pattern)
         Dim lines As New List(Of String)
         Dim linux As Boolean = folder.isType("linux")
         Dim hasWildcard As Boolean = pattern.Contains("*")
@@ -245,6 +247,26 @@ Public Class clsSplicer
         Return lines
     End Function
 
+    ''' <summary>
+    ''' The 71C+ and Z1C+ list their images folder by folder under image/, without a header: a line
+    ''' "&lt;directory&gt; 0:\path/" for each folder holding matches, then those files as "yyyy/MM/dd HH:mm size name".
+    ''' </summary>
+    Private Function dayListing(ByVal pattern As String) As List(Of String)
+        Dim lines As New List(Of String)
+        Dim top As String = folder.fullPath("image")
+        If Not IO.Directory.Exists(top) Then Return lines
+        For Each dir As String In IO.Directory.GetDirectories(top, "*", IO.SearchOption.AllDirectories).OrderBy(Function(d) d, StringComparer.Ordinal)
+            Dim files As String() = IO.Directory.GetFiles(dir, pattern).OrderBy(Function(p) p, StringComparer.Ordinal).ToArray()
+            If files.Length = 0 Then Continue For
+            lines.Add("<directory> 0:\" & dir.Substring(folder.root.Length + 1).Replace("\"c, "/"c) & "/")
+            For Each path As String In files
+                lines.Add((IO.File.GetLastWriteTime(path) + clockOffset).ToString("yyyy/MM/dd HH:mm", Globalization.CultureInfo.InvariantCulture) &
+                          " " & New IO.FileInfo(path).Length & " " & IO.Path.GetFileName(path))
+            Next
+        Next
+        Return lines
+    End Function
+
     ''' <summary>Entries matching a path whose segments may hold * and ?; a folder lists its entries.</summary>
     Private Function matches(ByVal pattern As String) As List(Of String)
         Dim found As New List(Of String) From {folder.root}
@@ -256,10 +278,14 @@ Public Class clsSplicer
         Return found
     End Function
 
-    ''' <summary>FT01501.. give the splice images (the flat .jpg files) in name order.</summary>
+    ''' <summary>FT01501.. give the splice images of the generic listing (flat, or under image/ on the 71C+ and Z1C+) in name order.</summary>
     Private Function imageByIndex(ByVal index As Integer) As String
-        Dim images As String() = IO.Directory.GetFiles(folder.root, "*.jpg").OrderBy(Function(p) p, StringComparer.Ordinal).ToArray()
-        Return If(index >= 0 AndAlso index < images.Length, IO.Path.GetFileName(images(index)), "")
+        Dim plus As Boolean = folder.isType("plus144")
+        Dim top As String = If(plus, folder.fullPath("image"), folder.root)
+        If Not IO.Directory.Exists(top) Then Return ""
+        Dim images As String() = IO.Directory.GetFiles(top, "*.jpg", If(plus, IO.SearchOption.AllDirectories, IO.SearchOption.TopDirectoryOnly)) _
+            .OrderBy(Function(p) p, StringComparer.Ordinal).ToArray()
+        Return If(index >= 0 AndAlso index < images.Length, images(index).Substring(folder.root.Length + 1), "")
     End Function
 
     Private Sub answer(ByVal s As String)

@@ -59,17 +59,22 @@ Public Class clsSplicerFolder
         put("spliceprogramPlus.csv", IO.File.ReadAllBytes(fullPath("spliceprogram.csv")), Now)
         put("SpliceProgramPlus.csv", IO.File.ReadAllBytes(fullPath("spliceprogram.csv")), Now)
         put("log/splice.log", sjis.GetBytes("splicer " & serialNo & " started" & vbCrLf), Now)
-        ' Four splices, each with an X and a Y image: flat names for the generic listing, and
+        ' Four splices: one image each for the generic listing (its X view left of its Y view, flat, or
+        ' in a day folder under image/ on the 71C+ and Z1C+), and an X and a Y image each under
         ' splice_cap/yyyy/MM/dd/ for the 72C family.
         For i As Integer = 0 To 3
             Dim t As DateTime = Today.AddDays(-i).AddHours(10).AddMinutes(i * 7)
+            put(imageFolder(t) & t.ToString("yyyy_MM_dd_HHmmss") & ".jpg", image(i, {"x", "y"}), t)
             For Each axis As String In {"x", "y"}
-                Dim img As Byte() = image(i, axis)
-                put(t.ToString("yyyy_MM_dd_HHmmss") & "_" & axis & ".jpg", img, t)
-                put("splice_cap/" & t.ToString("yyyy/MM/dd/yyyyMMddHHmmss") & "_" & (i + 1) & "_" & axis & ".jpg", img, t)
+                put("splice_cap/" & t.ToString("yyyy/MM/dd/yyyyMMddHHmmss") & "_" & (i + 1) & "_" & axis & ".jpg", image(i, {axis}), t)
             Next
         Next
     End Sub
+
+    ''' <summary>Where the generic listing's images of a day are: image/yyyyMMdd/ on the 71C+ and Z1C+, else the top.</summary>
+    Public Function imageFolder(ByVal day As DateTime) As String
+        Return If(isType("plus144"), "image/" & day.ToString("yyyyMMdd") & "/", "")
+    End Function
 
     Private Sub put(ByVal relPath As String, ByVal data As Byte(), ByVal time As DateTime)
         Dim path As String = fullPath(relPath)
@@ -133,14 +138,16 @@ Public Class clsSplicerFolder
         Return data
     End Function
 
-    ''' <summary>A small JPEG: a fibre across a grey field, offset by the splice number and axis.</summary>
-    Private Function image(ByVal n As Integer, ByVal axis As String) As Byte()
-        Using bmp As New Bitmap(160, 120)
+    ''' <summary>A small JPEG, 320 x 240 a view: a fibre across a grey field, offset by the splice number and axis.</summary>
+    Private Function image(ByVal n As Integer, ByVal axes As String()) As Byte()
+        Using bmp As New Bitmap(320 * axes.Length, 240)
             Using g As Graphics = Graphics.FromImage(bmp)
                 g.Clear(Color.FromArgb(40, 40, 40))
-                Dim y As Integer = 50 + n * 3 + If(axis = "y", 5, 0)
-                g.FillRectangle(Brushes.LightGray, 0, y, 160, 16)
-                g.DrawString(axis.ToUpper() & (n + 1), SystemFonts.DefaultFont, Brushes.White, 4, 4)
+                For k As Integer = 0 To axes.Length - 1
+                    Dim y As Integer = 96 + n * 6 + If(axes(k) = "y", 10, 0)
+                    g.FillRectangle(Brushes.LightGray, 320 * k, y, 320, 32)
+                    g.DrawString(axes(k).ToUpper() & (n + 1), SystemFonts.DefaultFont, Brushes.White, 320 * k + 24, 8)
+                Next
             End Using
             Using ms As New IO.MemoryStream()
                 bmp.Save(ms, ImageFormat.Jpeg)

@@ -146,7 +146,7 @@ Public Class clsSplicerFolder
                 For k As Integer = 0 To axes.Length - 1
                     Dim y As Integer = 96 + n * 6 + If(axes(k) = "y", 10, 0)
                     g.FillRectangle(Brushes.LightGray, 320 * k, y, 320, 32)
-                    g.DrawString(axes(k).ToUpper() & (n + 1), SystemFonts.DefaultFont, Brushes.White, 320 * k + 24, 8)
+                    g.DrawString(axes(k).ToUpper() & (n + 1), SystemFonts.DefaultFont, Brushes.White, 320 * k + 8, 28)
                 Next
             End Using
             Using ms As New IO.MemoryStream()

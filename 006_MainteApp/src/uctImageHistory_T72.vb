@@ -874,6 +874,9 @@ Public Class uctImageHistory_T72
         ' Set Size of Image List
         imgImageHistory.ImageSize = New Size(preViewHeight, preViewWidth)
         lsvImageList.LargeImageList = imgImageHistory
+        ' Mono's ImageList keeps an added image uncopied until its handle exists, and each thumbnail
+        ' below is disposed right after Add: the handle is made first so that Add copies it.
+        Dim imageListHandle As IntPtr = imgImageHistory.Handle
 
         If imageFiles.Count = 0 Then
             'When values didn't exist
@@ -1016,7 +1019,7 @@ Public Class uctImageHistory_T72
         Dim cmdResult As clsCmdResInfo = service.doCommand("FL000splice_cap", Nothing, Nothing, Nothing, Nothing, "0")
         checkSerialComResult(cmdResult)
         Dim cmdResult2 As clsCmdResInfo = service.doCommand("FL000splice_cap/*/*/*/*", Nothing, Nothing, Nothing, Nothing, "0")
-        checkSerialComResult(cmdResult)
+        checkSerialComResult(cmdResult2)
         ' The two listings are joined and split on CRLF. A line holding only "FLE00" is skipped
         ' below.
         Dim strLines() As String = Split(cmdResult.resText + cmdResult2.resText, vbCrLf)

@@ -17,20 +17,12 @@ Public Class SplicerOnPty
     Private ReadOnly splicer As Process
 
     Public Sub New()
-<<<<<<< HEAD
-        Me.New("73X000000123", "splicer_")
-    End Sub
-
-    ''' <summary>Another serial (type) in a folder of its own, for a derived fixture.</summary>
-    Protected Sub New(ByVal serialNo As String, ByVal folderPrefix As String)
-        folder = Path.Combine(Path.GetTempPath(), folderPrefix & Process.GetCurrentProcess().Id)
-=======
         Me.New("73X000000123", "--busy MM999 --error XX")
     End Sub
 
-    ''' <summary>The stand-in with another serial number (its first two characters are its type) and options.</summary>
-    Protected Sub New(ByVal serialNo As String, ByVal options As String)
->>>>>>> h12
+    ''' <summary>The stand-in with another serial number (its first two characters are its type) and options, in a folder of its own.</summary>
+    Protected Sub New(ByVal serialNo As String, ByVal options As String, Optional ByVal folderPrefix As String = "splicer_")
+        folder = Path.Combine(Path.GetTempPath(), folderPrefix & Process.GetCurrentProcess().Id)
         If Not ("" & Environment.GetEnvironmentVariable("LD_PRELOAD")).Contains("ptyshim") Then
             Throw New InvalidOperationException("Run the tests with LD_PRELOAD naming stubs/ptyshim/ptyshim.so " &
                 "(gcc -shared -fPIC -o stubs/ptyshim/ptyshim.so stubs/ptyshim/ptyshim.c -ldl).")
@@ -41,11 +33,7 @@ Public Class SplicerOnPty
         waitFor(Function() File.Exists(near) AndAlso File.Exists(far))
         Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "splicer.exe")
         splicer = Process.Start(New ProcessStartInfo("mono", """" & exe & """ --port " & far & " --dir " & Path.Combine(folder, "files") &
-<<<<<<< HEAD
-                                " --serial " & serialNo & " --busy MM999 --error XX") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-=======
                                 " --serial " & serialNo & " " & options) With {.UseShellExecute = False, .RedirectStandardOutput = True})
->>>>>>> h12
         Dim ready As New Threading.ManualResetEvent(False)
         AddHandler splicer.OutputDataReceived, Sub(sender, e) If e.Data IsNot Nothing AndAlso e.Data.StartsWith("splicer ") Then ready.Set()
         splicer.BeginOutputReadLine()

@@ -20,7 +20,7 @@ Public Class ErrorLogTests
     Private Class TypedSplicer
         Inherits SplicerOnPty
         Public Sub New(ByVal serialNo As String)
-            MyBase.New(serialNo, "errlog_")
+            MyBase.New(serialNo, "--busy MM999 --error XX", "errlog_")
         End Sub
 
         ''' <summary>The splicer's error log as FT01012 and FT110spliceerrlog.csv send it (Shift-JIS).</summary>

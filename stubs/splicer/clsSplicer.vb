@@ -168,7 +168,7 @@ Public Class clsSplicer
 
     ''' <summary>
     ''' The status prefix of a reply: the letters and two digits ("MM181" -> "MM18", "TD00"), one digit
-    ''' for the AT/AF/RF groups ("AT1000100" -> "AT1"), three for MM8xx/MM9xx ("MM999").
+    ''' for the AT/AF/RF groups ("AT1000100" -> "AT1"), three for MM8xx/MM9xx ("MM999") but MM93x.
     ''' </summary>
     Private Function statusId(ByVal command As String) As String
         Dim letters As Integer = 0
@@ -178,6 +178,7 @@ Public Class clsSplicer
         Dim digits As Integer = 2
         If {"AT", "AF", "RF"}.Contains(command.Substring(0, letters)) Then digits = 1
         If command.StartsWith("MM8") OrElse command.StartsWith("MM9") Then digits = 3
+        If command.StartsWith("MM93") Then digits = 2 ' MM931 -> MM93E0, as the software update page reads it
         Return command.Substring(0, Math.Min(command.Length, letters + digits))
     End Function
 

@@ -208,6 +208,7 @@ Public Class SoftwareUpdateTests
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", configHome)
         common.modUtil.initFusionSplicerType = common.modUtil.FSType.OTHER
         Call New clsSettingInfoAccessHelper().setIdentificationData("", "", "", "")
+        Call New clsSettingInfoAccessHelper().setCenterServiceConnected(False)
         Call New com_service.clsComFusionSplicer().close()
         frm?.Dispose()
     End Sub
@@ -347,6 +348,7 @@ Public Class SoftwareUpdateTests
             Try
                 Dim page As uctSoftwareUpdate = openPage(dev, server, "OTHER", 0, frm)
                 page.showProcess()
+                Assert.Empty(shown)
                 Assert.Equal("0005", dev.param("SC01:00229"))
                 Assert.Equal("2000", dev.param("SC01:04829"))
                 Assert.Equal("0001", dev.param("SP:0351"))

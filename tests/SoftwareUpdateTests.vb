@@ -26,7 +26,7 @@ Public Class SoftwareUpdateTests
         Public ReadOnly commands As New List(Of String)
         Private ReadOnly processes As New List(Of Process)
 
-        Public Sub New(ByVal serialNo As String)
+        Public Sub New(ByVal serialNo As String, Optional ByVal options As String = "")
             Directory.CreateDirectory(folder)
             Dim far As String = Path.Combine(folder, "splicer_end")
             processes.Add(Process.Start(New ProcessStartInfo("socat", "-d pty,raw,echo=0,link=" & port & " pty,raw,echo=0,link=" & far) With {.UseShellExecute = False}))
@@ -36,7 +36,7 @@ Public Class SoftwareUpdateTests
             End While
             Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "splicer.exe")
             Dim p As Process = Process.Start(New ProcessStartInfo("mono", """" & exe & """ --port " & far & " --dir " & Path.Combine(folder, "files") &
-                                             " --serial " & serialNo) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                                             " --serial " & serialNo & " " & options) With {.UseShellExecute = False, .RedirectStandardOutput = True})
             processes.Add(p)
             Dim ready As New Threading.ManualResetEvent(False)
             AddHandler p.OutputDataReceived, Sub(sender, e)
@@ -213,6 +213,21 @@ Public Class SoftwareUpdateTests
         frm?.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' The UI thread's context for the worker's completion (Mono's WindowsFormsSynchronizationContext posts
+    ''' to the thread that first used it, in a test host some earlier test's thread).
+    ''' </summary>
+    Private Class FormContext
+        Inherits Threading.SynchronizationContext
+        Private ReadOnly frm As Form
+        Public Sub New(ByVal frm As Form)
+            Me.frm = frm
+        End Sub
+        Public Overrides Sub Post(ByVal d As Threading.SendOrPostCallback, ByVal state As Object)
+            frm.BeginInvoke(d, state)
+        End Sub
+    End Class
+
     ''' <summary>What Update runs on the page's worker: firmwareUpdateProcess; its exception, if any, is returned.</summary>
     Private Shared Function update(ByVal page As uctSoftwareUpdate, ByVal frm As frmMainteApp, ByVal e As DoWorkEventArgs) As Exception
         Try
@@ -336,6 +351,33 @@ Public Class SoftwareUpdateTests
                 Assert.Equal(res.GetString("SOFTWAREUPDATE_MSG_ERR_UPDATE_DOWNLOAD"), ex.Message)
                 Assert.Empty(server.statuses())
             Finally
+                closePage(frm)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnUpdateFailingAfterTheResetShowsItsMessageAndPowersTheSplicerOff()
+        Dim frm As frmMainteApp = Nothing
+        Dim outer As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+        Using server As New Server, dev As New Splicer("39X000000001", "--error PU00001")
+            addPackages(server)
+            Try
+                Dim page As uctSoftwareUpdate = openPage(dev, server, "OTHER", 0, frm)
+                Threading.SynchronizationContext.SetSynchronizationContext(New FormContext(frm))
+                Dim button As Button = DirectCast(GetType(uctSoftwareUpdate).GetProperty("btnUpdate", Flags).GetValue(page, Nothing), Button)
+                button.PerformClick()
+                Dim sw As Stopwatch = Stopwatch.StartNew()
+                While Not (button.Enabled AndAlso dev.commands.Contains("PO00")) AndAlso sw.ElapsedMilliseconds < 60000
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(50)
+                End While
+                Assert.Equal(res.GetString("COMMON_MSG_ERR_SERIAL_COM_SOFTWAREUPDATE_COMMAND"), shown.Last())
+                Assert.Equal({"FT9001", "PU00001", "PO00"}, dev.commands.Where(Function(c) Regex.IsMatch(c, "^(FT90|PU|PO)")))
+                Assert.True(button.Enabled)
+                Assert.Empty(server.statuses())
+            Finally
+                Threading.SynchronizationContext.SetSynchronizationContext(outer)
                 closePage(frm)
             End Try
         End Using

@@ -106,6 +106,8 @@ Public Class clsSplicer
                 Dim path As String = folder.fullPath("splicedataPlus.csv")
                 If Not IO.File.Exists(path) Then Return "MM54E11"
                 Dim data As Byte() = IO.File.ReadAllBytes(path)
+                ' Only the header and units rows: no splice data.
+                If IO.File.ReadAllLines(path).Count(Function(l) l <> "") <= 2 Then Return "MM54E10"
                 Return "MM54E00" & data.Length.ToString("X8") & xor8(data).ToString("X2")
             Case command.StartsWith("PU00")
                 ' Each part of the update is reported done ("1") when files were sent for it.

@@ -13,6 +13,9 @@ Public Class clsSplicerFolder
     Public ReadOnly dataDir As String
     Private ReadOnly types As New Dictionary(Of String, String())
     Private ReadOnly sjis As Text.Encoding = Text.Encoding.GetEncoding("shift-jis")
+    ''' <summary>Splice records held (--splices); when that is given, the splice data files are written anew.</summary>
+    Public splices As Integer = 12
+    Public rewriteSplices As Boolean = False
 
     Public Sub New(ByVal root As String, ByVal dataDir As String, ByVal serialNo As String, ByVal bid As String)
         Me.root = root
@@ -48,8 +51,9 @@ Public Class clsSplicerFolder
             put(name, ident, Now)
         Next
         Dim layout As Integer = If(isType("plus144"), 144, If(isType("mass192"), 192, 94))
-        put("splicedata.bin", spliceData(layout, 12), Now)
-        put("splicedataPlus.bin", spliceData(144, 12), Now)
+        put("splicedata.bin", spliceData(layout, splices), Now, rewriteSplices)
+        put("splicedataPlus.bin", spliceData(144, splices), Now, rewriteSplices)
+        put("splicedataPlus.csv", sjis.GetBytes(spliceCsv(splices)), Now, rewriteSplices)
         put("sensor.bin", sensorData(), Now)
         For Each src As String In IO.Directory.GetFiles(dataDir, "*.csv")
             Dim text As Byte() = sjis.GetBytes(IO.File.ReadAllText(src).Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf))
@@ -59,21 +63,23 @@ Public Class clsSplicerFolder
         put("spliceprogramPlus.csv", IO.File.ReadAllBytes(fullPath("spliceprogram.csv")), Now)
         put("SpliceProgramPlus.csv", IO.File.ReadAllBytes(fullPath("spliceprogram.csv")), Now)
         put("log/splice.log", sjis.GetBytes("splicer " & serialNo & " started" & vbCrLf), Now)
-        ' Four splices, each with an X and a Y image: flat names for the generic listing, and
-        ' splice_cap/yyyy/MM/dd/ for the 72C family.
+        ' The first four splices each have an X and a Y image: flat names for the generic listing,
+        ' splice_cap/yyyy/MM/dd/ for the 72C family, and the same on the SD card (drive 1).
         For i As Integer = 0 To 3
-            Dim t As DateTime = Today.AddDays(-i).AddHours(10).AddMinutes(i * 7)
+            Dim t As DateTime = spliceTime(i)
             For Each axis As String In {"x", "y"}
                 Dim img As Byte() = image(i, axis)
+                Dim capName As String = t.ToString("yyyy/MM/dd/yyyyMMddHHmmss") & "_" & (i + 1) & "_" & axis & ".jpg"
                 put(t.ToString("yyyy_MM_dd_HHmmss") & "_" & axis & ".jpg", img, t)
-                put("splice_cap/" & t.ToString("yyyy/MM/dd/yyyyMMddHHmmss") & "_" & (i + 1) & "_" & axis & ".jpg", img, t)
+                put("splice_cap/" & capName, img, t)
+                put("drive1/SPLICE_APP/" & serialNo & "/splice_cap/" & capName, img, t)
             Next
         Next
     End Sub
 
-    Private Sub put(ByVal relPath As String, ByVal data As Byte(), ByVal time As DateTime)
+    Private Sub put(ByVal relPath As String, ByVal data As Byte(), ByVal time As DateTime, Optional ByVal rewrite As Boolean = False)
         Dim path As String = fullPath(relPath)
-        If IO.File.Exists(path) Then Return
+        If IO.File.Exists(path) AndAlso Not rewrite Then Return
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(path))
         IO.File.WriteAllBytes(path, data)
         IO.File.SetLastWriteTime(path, time)
@@ -99,30 +105,120 @@ Public Class clsSplicerFolder
         Text.Encoding.ASCII.GetBytes(s, 0, s.Length, data, offset)
     End Sub
 
+    ''' <summary>When splice i (0 the newest) was made: one a day back from today; the first four have images.</summary>
+    Public Shared Function spliceTime(ByVal i As Integer) As DateTime
+        Return Today.AddDays(-i).AddHours(10 + i Mod 8).AddMinutes(i * 7).AddSeconds(i * 13 Mod 60)
+    End Function
+
+    ''' <summary>Estimated loss of splice i in dB.</summary>
+    Private Shared Function loss(ByVal i As Integer) As Double
+        Return 0.01 * (1 + i Mod 5)
+    End Function
+
+    ''' <summary>Cleave angle of splice i in degrees, side 0 left, 1 right.</summary>
+    Private Shared Function angle(ByVal i As Integer, ByVal side As Integer) As Double
+        Return 0.1 * (1 + (i + side) Mod 4)
+    End Function
+
     ''' <summary>
-    ''' Splice records of 94 bytes (status, align type, correct point, arc count, date at 6..11, splice
-    ''' type at 12), 144 bytes (same start, format version &amp;HFF at 142) or 192 bytes (status,
-    ''' date at 1..6, name at 8), one splice a day back from today.
+    ''' Splice records as the analyzers read them (little-endian). 94 bytes: status, align type at 1,
+    ''' arc count at 4, date at 6..11, splice type at 12, data No. at 28, cleave angles at 30/32
+    ''' (1/100 deg), offset at 34, loss at 46 (1/1000 dB), memo at 50, splice method at 78. 144
+    ''' bytes: the same start, format version &amp;HFF at 142. 192 bytes (multi-core): status, date
+    ''' at 1..6, fibre count at 7, name at 8, data No. at 32, 12 fibre entries of 8 bytes from 38
+    ''' (angles 1/10 deg, interval, offset, loss at +6 in 1/100 dB), memo at 134.
     ''' </summary>
     Private Function spliceData(ByVal size As Integer, ByVal count As Integer) As Byte()
         Dim data(size * count - 1) As Byte
         For i As Integer = 0 To count - 1
             Dim r As Integer = i * size
-            Dim t As DateTime = Today.AddDays(-i).AddHours(9 + i Mod 8).AddMinutes(i * 5)
+            Dim t As DateTime = spliceTime(i)
             Dim dateAt As Integer = If(size = 192, 1, 6)
             data(r) = &HF
             Dim stamp As Byte() = {CByte(t.Year - 2000), CByte(t.Month), CByte(t.Day), CByte(t.Hour), CByte(t.Minute), CByte(t.Second)}
             Array.Copy(stamp, 0, data, r + dateAt, 6)
             If size = 192 Then
+                data(r + 7) = 12
                 putAscii(data, r + 8, "MM AUTO " & (i + 1))
+                putShort(data, r + 32, i + 1)
+                For f As Integer = 0 To 11
+                    Dim e As Integer = r + 38 + 8 * f
+                    data(e) = CByte(angle(i + f, 0) * 10)
+                    data(e + 1) = CByte(angle(i + f, 1) * 10)
+                    putShort(data, e + 2, 100 + f)
+                    data(e + 4) = CByte(1 + f Mod 3)
+                    putShort(data, e + 6, CInt(loss(i + f) * 100))
+                Next
+                putAscii(data, r + 134, "RIBBON " & (i + 1))
             Else
-                data(r + 5) = CByte(1 + i Mod 3)
-                putAscii(data, r + 12, "SM AUTO")
-                data(r + 28) = CByte(i + 1)
+                data(r + 1) = CByte(1 + i Mod 3)
+                putShort(data, r + 4, 100 + i)
+                putAscii(data, r + 12, If(i Mod 2 = 0, "SM AUTO", "DS AUTO"))
+                putShort(data, r + 28, i + 1)
+                putShort(data, r + 30, CInt(angle(i, 0) * 100))
+                putShort(data, r + 32, CInt(angle(i, 1) * 100))
+                putShort(data, r + 34, 10 + i)
+                putShort(data, r + 46, CInt(loss(i) * 1000))
+                putAscii(data, r + 50, "SPLICE " & (i + 1))
+                data(r + 78) = CByte(i Mod 3)
             End If
             If size = 144 Then data(r + 142) = &HFF
         Next
         Return data
+    End Function
+
+    Private Shared Sub putShort(ByVal data As Byte(), ByVal offset As Integer, ByVal value As Integer)
+        data(offset) = CByte(value And &HFF)
+        data(offset + 1) = CByte((value >> 8) And &HFF)
+    End Sub
+
+    ''' <summary>
+    ''' splicedataPlus.csv of the 72C family: a header row, a units row, then a row a splice with the
+    ''' image count in the column the type's detail reads. T-72C: date, name, loss ... image at 12;
+    ''' Z2C (and Z2C+): image at 7; T-502S (HCA off): image at 9; T-72M: data No., fibre setting,
+    ''' date, fibre number, offsets, angles, gap, loss at 9, image at 13, and a second row (first
+    ''' column empty) for its second fibre.
+    ''' </summary>
+    Private Function spliceCsv(ByVal count As Integer) As String
+        Dim head As String(), units As String()
+        If isType("t72m") Then
+            head = {"Data No.", "Fiber", "Date", "Fiber No.", "Offset Before", "Offset After", "Angle L", "Angle R", "Gap", "Loss", "Arc Count", "Arc Time", "Arc Power", "Image"}
+            units = {"", "", "", "", "um", "um", "deg", "deg", "um", "dB", "", "ms", "bit", ""}
+        ElseIf isType("t502s") Then
+            head = {"Date", "Splice Name", "Estimated Loss", "Cleave Angle L", "Cleave Angle R", "Offset", "Arc Count", "Arc Time", "Arc Power", "Image"}
+            units = {"", "", "dB", "deg", "deg", "um", "", "ms", "bit", ""}
+        ElseIf isType("z2c") Then
+            head = {"Date", "Splice Name", "Estimated Loss", "Cleave Angle L", "Cleave Angle R", "Offset", "Arc Count", "Image"}
+            units = {"", "", "dB", "deg", "deg", "um", "", ""}
+        Else
+            head = {"Date", "Splice Name", "Estimated Loss", "Cleave Angle L", "Cleave Angle R", "Core Angle", "Offset", "Arc Count", "Arc Time", "Arc Power", "Gap", "Overlap", "Image"}
+            units = {"", "", "dB", "deg", "deg", "deg", "um", "", "ms", "bit", "um", "um", ""}
+        End If
+        Dim inv As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
+        Dim sb As New Text.StringBuilder()
+        sb.Append(String.Join(",", head)).Append(vbCrLf).Append(String.Join(",", units)).Append(vbCrLf)
+        For i As Integer = 0 To count - 1
+            Dim stamp As String = spliceTime(i).ToString("yyyy/MM/dd HH:mm:ss", inv)
+            Dim images As String = If(i < 4, "2", "0")
+            Dim values As New List(Of String)
+            If isType("t72m") Then
+                values.AddRange({(i + 1).ToString(), "SM RIBBON", stamp, "1", "0.2", "0.1", angle(i, 0).ToString("0.0", inv), angle(i, 1).ToString("0.0", inv),
+                                 "12", loss(i).ToString("0.00", inv), (100 + i).ToString(), "2000", "120", images})
+                sb.Append(String.Join(",", values)).Append(vbCrLf)
+                values = New List(Of String) From {"", "", "", "2", "0.3", "0.1", angle(i + 1, 0).ToString("0.0", inv), angle(i + 1, 1).ToString("0.0", inv),
+                                                   "12", loss(i + 2).ToString("0.00", inv), "", "", "", ""}
+            Else
+                values.AddRange({stamp, If(i Mod 2 = 0, "SM AUTO", "DS AUTO"), loss(i).ToString("0.00", inv), angle(i, 0).ToString("0.0", inv), angle(i, 1).ToString("0.0", inv)})
+                If head.Length = 13 Then values.Add("0.1")
+                values.Add("0.2")
+                values.Add((100 + i).ToString())
+                If head.Length >= 10 Then values.AddRange({"2000", "120"})
+                If head.Length = 13 Then values.AddRange({"15", "10"})
+                values.Add(images)
+            End If
+            sb.Append(String.Join(",", values)).Append(vbCrLf)
+        Next
+        Return sb.ToString()
     End Function
 
     ''' <summary>73 bytes, big-endian: AC and DC power (1/100 kW), DC remaining %, temperature C, pressure, force-out, 6 motor sensors.</summary>

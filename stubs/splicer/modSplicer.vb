@@ -4,7 +4,8 @@
 ' Options: --port PATH (required) --dir FOLDER (splicer_files) --serial 12 chars (39X000000001; its
 ' first two characters are the type) --bid 16 chars --firmware VER (1.30) --usb 2.0|1.1
 ' --busy [PREFIX,...] (answer BUSY; no list: every command) --error PREFIX,... (answer COMMAND ERROR)
-' --big-endian (block lengths big-endian, as IS_LITTLE_ENDIAN=False).
+' --big-endian (block lengths big-endian, as IS_LITTLE_ENDIAN=False) --splices N (splice records held, 12;
+' when given, the splice data files are written anew, so 0 empties the history).
 Module modSplicer
 
     Function Main(ByVal args As String()) As Integer
@@ -15,7 +16,7 @@ Module modSplicer
             End If
         Next
         If Not opt.ContainsKey("port") Then
-            Console.Error.WriteLine("usage: mono splicer.exe --port PTY [--dir FOLDER] [--serial SN] [--bid BID] [--firmware VER] [--usb 2.0|1.1] [--busy [PREFIXES]] [--error PREFIXES] [--big-endian]")
+            Console.Error.WriteLine("usage: mono splicer.exe --port PTY [--dir FOLDER] [--serial SN] [--bid BID] [--firmware VER] [--usb 2.0|1.1] [--busy [PREFIXES]] [--error PREFIXES] [--big-endian] [--splices N]")
             Return 2
         End If
         Dim serialNo As String = getOpt(opt, "serial", "39X000000001")
@@ -27,6 +28,7 @@ Module modSplicer
         Dim dataDir As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data")
         Dim folder As New clsSplicerFolder(IO.Path.GetFullPath(getOpt(opt, "dir", "splicer_files")), dataDir, serialNo,
                                            getOpt(opt, "bid", ("B" & serialNo).PadRight(16, "0"c)))
+        If opt.ContainsKey("splices") Then folder.splices = CInt(opt("splices")) : folder.rewriteSplices = True
         folder.build()
 
         Dim link As New clsLink(opt("port"), Not opt.ContainsKey("big-endian"))

@@ -31,6 +31,8 @@ Public Class frmConnectionHistoryDetailMass
     Public Sub setDisplayInfo(ByVal displayInfo As clsSpliceDataLogic.spliceDataDisplayInfoForMass)
         ' The loop runs on fiberNum, so fiberLossList needs at least that many entries; rows are
         ' appended without clearing.
+        ' Mono does not size rows to their cells (AutoSizeRowsMode) and draws no text in a row lower than the font.
+        dgvSpliceDataMass.RowTemplate.Height = dgvSpliceDataMass.DefaultCellStyle.Font.Height * 3 \ 2
         For i As Integer = 0 To displayInfo.fiberNum - 1
             dgvSpliceDataMass.Rows.Add(displayInfo.fiberLossList(i).index, _
                                        displayInfo.fiberLossList(i).offset, _

@@ -111,6 +111,8 @@ Public Class frmConnectionHistoryDetail_T72M
                     row = New DataGridViewRow
                     '行を作成する
                     row.CreateCells(Me.dgvConnectionHistory)
+                    ' Mono does not size rows to their cells (AutoSizeRowsMode) and draws no text in a row lower than the font.
+                    row.Height = Me.dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
                     'row.Cells[0]
                     row.Cells.Item(0).Value = arrVarNames(loopCnt)
                     'row.Cells[1]
@@ -171,6 +173,7 @@ Public Class frmConnectionHistoryDetail_T72M
                 row = New DataGridViewRow
                 '行を作成する
                 row.CreateCells(Me.dgvConnectionHistory2)
+                row.Height = Me.dgvConnectionHistory2.DefaultCellStyle.Font.Height * 3 \ 2
 
                 colIndex = 0
                 '値を設定
@@ -196,6 +199,7 @@ Public Class frmConnectionHistoryDetail_T72M
                     row = New DataGridViewRow
                     '行を作成する
                     row.CreateCells(Me.dgvConnectionHistory2)
+                    row.Height = Me.dgvConnectionHistory2.DefaultCellStyle.Font.Height * 3 \ 2
 
                     colIndex = 0
                     '値を設定

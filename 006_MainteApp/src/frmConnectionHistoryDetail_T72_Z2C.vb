@@ -115,6 +115,8 @@ Public Class frmConnectionHistoryDetail_T72_Z2C
             Try
                 Dim _row As New DataGridViewRow()
                 _row.CreateCells(Me.dgvConnectionHistory)
+                ' Mono does not size rows to their cells (AutoSizeRowsMode) and draws no text in a row lower than the font.
+                _row.Height = Me.dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
 
                 _row.Cells(0).Value = csvHead(row)
                 _row.Cells(1).Value = csvBodyRow1(row)
@@ -220,6 +222,7 @@ Public Class frmConnectionHistoryDetail_T72_Z2C
             Try
                 Dim _row As New DataGridViewRow()
                 _row.CreateCells(Me.dgvConnectionHistory)
+                _row.Height = Me.dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
 
                 _row.Cells(0).Value = csvHead(row)
                 _row.Cells(1).Value = csvBodyRow1(row)

@@ -358,6 +358,8 @@ Public Class uctConnectionHistory
 
             Dim row As New DataGridViewRow
             row.CreateCells(dgvConnectionHistory)
+            ' Mono does not size rows to their cells (AutoSizeRowsMode) and draws no text in a row lower than the font.
+            row.Height = dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
 
             ' The cell indexes must follow the order of the Columns.Add calls above, because
             ' CreateCells builds one cell per column in that order.
@@ -411,6 +413,7 @@ Public Class uctConnectionHistory
 
             Dim row As New DataGridViewRow
             row.CreateCells(dgvConnectionHistory)
+            row.Height = dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
 
             row.Cells(0).Value = displayInfoListForMass(index).dataNo
             row.Cells(1).Value = displayInfoListForMass(index).dateString
@@ -460,6 +463,7 @@ Public Class uctConnectionHistory
 
             Dim row As New DataGridViewRow
             row.CreateCells(dgvConnectionHistory)
+            row.Height = dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
 
             row.Cells(0).Value = displayInfoListForPlus(index).dateString
             row.Cells(1).Value = displayInfoListForPlus(index).timeString
@@ -514,6 +518,7 @@ Public Class uctConnectionHistory
 
                 Dim row As New DataGridViewRow
                 row.CreateCells(dgvConnectionHistory)
+                row.Height = dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
 
                 row.Cells(0).Value = .dateString
                 row.Cells(1).Value = .timeString

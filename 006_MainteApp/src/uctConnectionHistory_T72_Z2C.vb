@@ -786,6 +786,8 @@ Public Class uctConnectionHistory_T72_Z2C
             Dim gridRow As DataGridViewRow = New DataGridViewRow
 
             gridRow.CreateCells(Me.dgvConnectionHistory)
+            ' Mono does not size rows to their cells (AutoSizeRowsMode) and draws no text in a row lower than the font.
+            gridRow.Height = Me.dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
 
             gridRow.Cells.Item(0).Value = columns(0)
             gridRow.Cells.Item(1).Value = columns(1)
@@ -875,6 +877,7 @@ Public Class uctConnectionHistory_T72_Z2C
 
             Dim gridRow As DataGridViewRow = New DataGridViewRow
             gridRow.CreateCells(Me.dgvConnectionHistory)
+            gridRow.Height = Me.dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
             gridRow.Cells.Item(0).Value = dateTime
             gridRow.Cells.Item(1).Value = itemName
             If nextLoss < 0.00 Then
@@ -935,6 +938,7 @@ Public Class uctConnectionHistory_T72_Z2C
                 Dim gridRow As DataGridViewRow = New DataGridViewRow
 
                 gridRow.CreateCells(Me.dgvConnectionHistory)
+                gridRow.Height = Me.dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
 
                 gridRow.Cells.Item(0).Value = columns(0)
                 gridRow.Cells.Item(1).Value = columns(1)
@@ -960,6 +964,7 @@ Public Class uctConnectionHistory_T72_Z2C
                 Dim gridRow As DataGridViewRow = New DataGridViewRow
 
                 gridRow.CreateCells(Me.dgvConnectionHistory)
+                gridRow.Height = Me.dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
 
                 gridRow.Cells.Item(0).Value = columns(0)
                 gridRow.Cells.Item(1).Value = columns(1)

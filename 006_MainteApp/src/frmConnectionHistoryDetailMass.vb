@@ -31,8 +31,6 @@ Public Class frmConnectionHistoryDetailMass
     Public Sub setDisplayInfo(ByVal displayInfo As clsSpliceDataLogic.spliceDataDisplayInfoForMass)
         ' The loop runs on fiberNum, so fiberLossList needs at least that many entries; rows are
         ' appended without clearing.
-        ' Mono does not size rows to their cells (AutoSizeRowsMode) and draws no text in a row lower than the font.
-        dgvSpliceDataMass.RowTemplate.Height = dgvSpliceDataMass.DefaultCellStyle.Font.Height * 3 \ 2
         For i As Integer = 0 To displayInfo.fiberNum - 1
             dgvSpliceDataMass.Rows.Add(displayInfo.fiberLossList(i).index, _
                                        displayInfo.fiberLossList(i).offset, _
@@ -41,6 +39,7 @@ Public Class frmConnectionHistoryDetailMass
                                        displayInfo.fiberLossList(i).gap, _
                                        displayInfo.fiberLossList(i).loss)
         Next
+        fitRowsToFont(dgvSpliceDataMass)
         ' Appends to the current title, e.g. "Detail" with data number 12 becomes "Detail [12]".
         Text = Text & " [" & displayInfo.dataNo & "]"
         lblIrregularL.Text = displayInfo.irregularLeft

@@ -111,8 +111,6 @@ Public Class frmConnectionHistoryDetail_T72M
                     row = New DataGridViewRow
                     '行を作成する
                     row.CreateCells(Me.dgvConnectionHistory)
-                    ' Mono does not size rows to their cells (AutoSizeRowsMode) and draws no text in a row lower than the font.
-                    row.Height = Me.dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
                     'row.Cells[0]
                     row.Cells.Item(0).Value = arrVarNames(loopCnt)
                     'row.Cells[1]
@@ -173,7 +171,6 @@ Public Class frmConnectionHistoryDetail_T72M
                 row = New DataGridViewRow
                 '行を作成する
                 row.CreateCells(Me.dgvConnectionHistory2)
-                row.Height = Me.dgvConnectionHistory2.DefaultCellStyle.Font.Height * 3 \ 2
 
                 colIndex = 0
                 '値を設定
@@ -199,7 +196,6 @@ Public Class frmConnectionHistoryDetail_T72M
                     row = New DataGridViewRow
                     '行を作成する
                     row.CreateCells(Me.dgvConnectionHistory2)
-                    row.Height = Me.dgvConnectionHistory2.DefaultCellStyle.Font.Height * 3 \ 2
 
                     colIndex = 0
                     '値を設定
@@ -234,6 +230,7 @@ Public Class frmConnectionHistoryDetail_T72M
             ' Only the first grid auto-sizes its columns.
             .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
             .AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
+            fitRowsToFont(Me.dgvConnectionHistory)
         End With
         With Me.dgvConnectionHistory2
             For Each column As DataGridViewColumn In .Columns
@@ -241,6 +238,7 @@ Public Class frmConnectionHistoryDetail_T72M
             Next column
             .Font = New System.Drawing.Font("メイリオ", 7)
             .AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
+            fitRowsToFont(Me.dgvConnectionHistory2)
         End With
 
         '画像ファイルがある場合

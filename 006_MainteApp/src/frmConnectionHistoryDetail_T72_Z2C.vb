@@ -115,8 +115,6 @@ Public Class frmConnectionHistoryDetail_T72_Z2C
             Try
                 Dim _row As New DataGridViewRow()
                 _row.CreateCells(Me.dgvConnectionHistory)
-                ' Mono does not size rows to their cells (AutoSizeRowsMode) and draws no text in a row lower than the font.
-                _row.Height = Me.dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
 
                 _row.Cells(0).Value = csvHead(row)
                 _row.Cells(1).Value = csvBodyRow1(row)
@@ -132,6 +130,7 @@ Public Class frmConnectionHistoryDetail_T72_Z2C
         ' カラム幅の自動調整
         Me.dgvConnectionHistory.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         Me.dgvConnectionHistory.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
+        fitRowsToFont(Me.dgvConnectionHistory)
 
         ' 画像枚数取得
         Dim csvNoStr As String = "0"
@@ -222,7 +221,6 @@ Public Class frmConnectionHistoryDetail_T72_Z2C
             Try
                 Dim _row As New DataGridViewRow()
                 _row.CreateCells(Me.dgvConnectionHistory)
-                _row.Height = Me.dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
 
                 _row.Cells(0).Value = csvHead(row)
                 _row.Cells(1).Value = csvBodyRow1(row)
@@ -238,6 +236,7 @@ Public Class frmConnectionHistoryDetail_T72_Z2C
         ' カラム幅の自動調整
         Me.dgvConnectionHistory.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         Me.dgvConnectionHistory.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
+        fitRowsToFont(Me.dgvConnectionHistory)
 
         ' 画像枚数取得
         Dim csvNoStr As String = "0"

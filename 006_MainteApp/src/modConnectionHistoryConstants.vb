@@ -175,4 +175,15 @@ Module modConnectionHistoryConstants
         Return ret
     End Function
 
+    ''' <summary>
+    ''' Makes every row of the grid half again as high as its font. Mono sizes rows
+    ''' (AutoSizeRowsMode) to the font's height alone, lower than the text it draws, and then
+    ''' draws no text in them.
+    ''' </summary>
+    Public Sub fitRowsToFont(ByVal grid As DataGridView)
+        For Each row As DataGridViewRow In grid.Rows
+            row.Height = grid.DefaultCellStyle.Font.Height * 3 \ 2
+        Next
+    End Sub
+
 End Module

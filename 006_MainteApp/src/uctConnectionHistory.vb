@@ -358,8 +358,6 @@ Public Class uctConnectionHistory
 
             Dim row As New DataGridViewRow
             row.CreateCells(dgvConnectionHistory)
-            ' Mono does not size rows to their cells (AutoSizeRowsMode) and draws no text in a row lower than the font.
-            row.Height = dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
 
             ' The cell indexes must follow the order of the Columns.Add calls above, because
             ' CreateCells builds one cell per column in that order.
@@ -373,6 +371,7 @@ Public Class uctConnectionHistory
             dgvConnectionHistory.Rows.Add(row)
 
         Next
+        fitRowsToFont(dgvConnectionHistory)
 
     End Sub
 
@@ -413,7 +412,6 @@ Public Class uctConnectionHistory
 
             Dim row As New DataGridViewRow
             row.CreateCells(dgvConnectionHistory)
-            row.Height = dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
 
             row.Cells(0).Value = displayInfoListForMass(index).dataNo
             row.Cells(1).Value = displayInfoListForMass(index).dateString
@@ -424,6 +422,7 @@ Public Class uctConnectionHistory
             dgvConnectionHistory.Rows.Add(row)
 
         Next
+        fitRowsToFont(dgvConnectionHistory)
 
     End Sub
 
@@ -463,7 +462,6 @@ Public Class uctConnectionHistory
 
             Dim row As New DataGridViewRow
             row.CreateCells(dgvConnectionHistory)
-            row.Height = dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
 
             row.Cells(0).Value = displayInfoListForPlus(index).dateString
             row.Cells(1).Value = displayInfoListForPlus(index).timeString
@@ -473,6 +471,7 @@ Public Class uctConnectionHistory
             dgvConnectionHistory.Rows.Add(row)
 
         Next
+        fitRowsToFont(dgvConnectionHistory)
 
     End Sub
 
@@ -518,7 +517,6 @@ Public Class uctConnectionHistory
 
                 Dim row As New DataGridViewRow
                 row.CreateCells(dgvConnectionHistory)
-                row.Height = dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
 
                 row.Cells(0).Value = .dateString
                 row.Cells(1).Value = .timeString
@@ -531,6 +529,7 @@ Public Class uctConnectionHistory
             End With
 
         Next
+        fitRowsToFont(dgvConnectionHistory)
 
     End Sub
 

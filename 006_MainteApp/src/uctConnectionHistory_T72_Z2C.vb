@@ -786,8 +786,6 @@ Public Class uctConnectionHistory_T72_Z2C
             Dim gridRow As DataGridViewRow = New DataGridViewRow
 
             gridRow.CreateCells(Me.dgvConnectionHistory)
-            ' Mono does not size rows to their cells (AutoSizeRowsMode) and draws no text in a row lower than the font.
-            gridRow.Height = Me.dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
 
             gridRow.Cells.Item(0).Value = columns(0)
             gridRow.Cells.Item(1).Value = columns(1)
@@ -805,6 +803,7 @@ Public Class uctConnectionHistory_T72_Z2C
         '' Add 550 S
         Me.dgvConnectionHistory.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
         Me.dgvConnectionHistory.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
+        fitRowsToFont(Me.dgvConnectionHistory)
         Me.dgvConnectionHistory.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.AutoSize
         '' Add 550 E
 
@@ -877,7 +876,6 @@ Public Class uctConnectionHistory_T72_Z2C
 
             Dim gridRow As DataGridViewRow = New DataGridViewRow
             gridRow.CreateCells(Me.dgvConnectionHistory)
-            gridRow.Height = Me.dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
             gridRow.Cells.Item(0).Value = dateTime
             gridRow.Cells.Item(1).Value = itemName
             If nextLoss < 0.00 Then
@@ -897,6 +895,7 @@ Public Class uctConnectionHistory_T72_Z2C
         '' Add 550 S
         Me.dgvConnectionHistory.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
         Me.dgvConnectionHistory.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
+        fitRowsToFont(Me.dgvConnectionHistory)
         Me.dgvConnectionHistory.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.AutoSize
         '' Add 550 E
 
@@ -938,7 +937,6 @@ Public Class uctConnectionHistory_T72_Z2C
                 Dim gridRow As DataGridViewRow = New DataGridViewRow
 
                 gridRow.CreateCells(Me.dgvConnectionHistory)
-                gridRow.Height = Me.dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
 
                 gridRow.Cells.Item(0).Value = columns(0)
                 gridRow.Cells.Item(1).Value = columns(1)
@@ -964,7 +962,6 @@ Public Class uctConnectionHistory_T72_Z2C
                 Dim gridRow As DataGridViewRow = New DataGridViewRow
 
                 gridRow.CreateCells(Me.dgvConnectionHistory)
-                gridRow.Height = Me.dgvConnectionHistory.DefaultCellStyle.Font.Height * 3 \ 2
 
                 gridRow.Cells.Item(0).Value = columns(0)
                 gridRow.Cells.Item(1).Value = columns(1)
@@ -978,6 +975,7 @@ Public Class uctConnectionHistory_T72_Z2C
         End If
         Me.dgvConnectionHistory.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
         Me.dgvConnectionHistory.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
+        fitRowsToFont(Me.dgvConnectionHistory)
         Me.dgvConnectionHistory.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.AutoSize
 
     End Sub

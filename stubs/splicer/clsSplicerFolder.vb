@@ -63,16 +63,18 @@ Public Class clsSplicerFolder
         put("spliceprogramPlus.csv", IO.File.ReadAllBytes(fullPath("spliceprogram.csv")), Now)
         put("SpliceProgramPlus.csv", IO.File.ReadAllBytes(fullPath("spliceprogram.csv")), Now)
         put("log/splice.log", sjis.GetBytes("splicer " & serialNo & " started" & vbCrLf), Now)
-        ' The first four splices each have an X and a Y image: flat names for the generic listing,
-        ' splice_cap/yyyy/MM/dd/ for the 72C family, and the same on the SD card (drive 1).
+        ' The first four splices each have an X and a Y image under flat names for the generic
+        ' listing, and two X/Y pairs (numbered 1 and 2) under splice_cap/yyyy/MM/dd/ for the 72C
+        ' family, the same on the SD card (drive 1).
         For i As Integer = 0 To 3
             Dim t As DateTime = spliceTime(i)
             For Each axis As String In {"x", "y"}
-                Dim img As Byte() = image(i, axis)
-                Dim capName As String = t.ToString("yyyy/MM/dd/yyyyMMddHHmmss") & "_" & (i + 1) & "_" & axis & ".jpg"
-                put(t.ToString("yyyy_MM_dd_HHmmss") & "_" & axis & ".jpg", img, t)
-                put("splice_cap/" & capName, img, t)
-                put("drive1/SPLICE_APP/" & serialNo & "/splice_cap/" & capName, img, t)
+                put(t.ToString("yyyy_MM_dd_HHmmss") & "_" & axis & ".jpg", image(i, axis, 1), t)
+                For n As Integer = 1 To 2
+                    Dim capName As String = t.ToString("yyyy/MM/dd/yyyyMMddHHmmss") & "_" & n & "_" & axis & ".jpg"
+                    put("splice_cap/" & capName, image(i, axis, n), t)
+                    put("drive1/SPLICE_APP/" & serialNo & "/splice_cap/" & capName, image(i, axis, n), t)
+                Next
             Next
         Next
     End Sub
@@ -174,7 +176,7 @@ Public Class clsSplicerFolder
 
     ''' <summary>
     ''' splicedataPlus.csv of the 72C family: a header row, a units row, then a row a splice with the
-    ''' image count in the column the type's detail reads. T-72C: date, name, loss ... image at 12;
+    ''' image count (X/Y pairs) in the column the type's detail reads. T-72C: date, name, loss ... image at 12;
     ''' Z2C (and Z2C+): image at 7; T-502S (HCA off): image at 9; T-72M: data No., fibre setting,
     ''' date, fibre number, offsets, angles, gap, loss at 9, image at 13, and a second row (first
     ''' column empty) for its second fibre.
@@ -229,14 +231,14 @@ Public Class clsSplicerFolder
         Return data
     End Function
 
-    ''' <summary>A small JPEG: a fibre across a grey field, offset by the splice number and axis.</summary>
-    Private Function image(ByVal n As Integer, ByVal axis As String) As Byte()
+    ''' <summary>A small JPEG: a fibre across a grey field, offset by the splice number and axis, labelled axis, splice and image number.</summary>
+    Private Function image(ByVal n As Integer, ByVal axis As String, ByVal number As Integer) As Byte()
         Using bmp As New Bitmap(160, 120)
             Using g As Graphics = Graphics.FromImage(bmp)
                 g.Clear(Color.FromArgb(40, 40, 40))
                 Dim y As Integer = 50 + n * 3 + If(axis = "y", 5, 0)
                 g.FillRectangle(Brushes.LightGray, 0, y, 160, 16)
-                g.DrawString(axis.ToUpper() & (n + 1), SystemFonts.DefaultFont, Brushes.White, 4, 4)
+                g.DrawString(axis.ToUpper() & (n + 1) & "-" & number, SystemFonts.DefaultFont, Brushes.White, 4, 4)
             End Using
             Using ms As New IO.MemoryStream()
                 bmp.Save(ms, ImageFormat.Jpeg)

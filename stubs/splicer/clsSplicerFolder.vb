@@ -175,7 +175,7 @@ Public Class clsSplicerFolder
     End Sub
 
     ''' <summary>
-    ''' splicedataPlus.csv of the 72C family: a header row, a units row, then a row a splice with the
+    ''' splicedataPlus.csv of the 72C family (lines end in LF, as the S/N copy splits them): a header row, a units row, then a row a splice with the
     ''' image count (X/Y pairs) in the column the type's detail reads. T-72C: date, name, loss ... image at 12;
     ''' Z2C (and Z2C+): image at 7; T-502S (HCA off): image at 9; T-72M: data No., fibre setting,
     ''' date, fibre number, offsets, angles, gap, loss at 9, image at 13, and a second row (first
@@ -198,7 +198,7 @@ Public Class clsSplicerFolder
         End If
         Dim inv As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
         Dim sb As New Text.StringBuilder()
-        sb.Append(String.Join(",", head)).Append(vbCrLf).Append(String.Join(",", units)).Append(vbCrLf)
+        sb.Append(String.Join(",", head)).Append(vbLf).Append(String.Join(",", units)).Append(vbLf)
         For i As Integer = 0 To count - 1
             Dim stamp As String = spliceTime(i).ToString("yyyy/MM/dd HH:mm:ss", inv)
             Dim images As String = If(i < 4, "2", "0")
@@ -206,7 +206,7 @@ Public Class clsSplicerFolder
             If isType("t72m") Then
                 values.AddRange({(i + 1).ToString(), "SM RIBBON", stamp, "1", "0.2", "0.1", angle(i, 0).ToString("0.0", inv), angle(i, 1).ToString("0.0", inv),
                                  "12", loss(i).ToString("0.00", inv), (100 + i).ToString(), "2000", "120", images})
-                sb.Append(String.Join(",", values)).Append(vbCrLf)
+                sb.Append(String.Join(",", values)).Append(vbLf)
                 values = New List(Of String) From {"", "", "", "2", "0.3", "0.1", angle(i + 1, 0).ToString("0.0", inv), angle(i + 1, 1).ToString("0.0", inv),
                                                    "12", loss(i + 2).ToString("0.00", inv), "", "", "", ""}
             Else
@@ -218,7 +218,7 @@ Public Class clsSplicerFolder
                 If head.Length = 13 Then values.AddRange({"15", "10"})
                 values.Add(images)
             End If
-            sb.Append(String.Join(",", values)).Append(vbCrLf)
+            sb.Append(String.Join(",", values)).Append(vbLf)
         Next
         Return sb.ToString()
     End Function

@@ -183,7 +183,8 @@ Public Class clsSplicer
 
     Private Sub sendFile(ByVal relPath As String, ByVal kind As String, ByVal sizeDigits As Integer)
         Dim path As String = folder.fullPath(relPath)
-        If relPath = "" OrElse Not IO.File.Exists(path) Then
+        ' An empty file (no splice records) cannot go as a data message (1..508 bytes a block): it is reported missing.
+        If relPath = "" OrElse Not IO.File.Exists(path) OrElse New IO.FileInfo(path).Length = 0 Then
             answer(kind & "E01")
             Return
         End If

@@ -39,6 +39,7 @@ Public Class frmConnectionHistoryDetailMass
                                        displayInfo.fiberLossList(i).gap, _
                                        displayInfo.fiberLossList(i).loss)
         Next
+        fitRowsToFont(dgvSpliceDataMass)
         ' Appends to the current title, e.g. "Detail" with data number 12 becomes "Detail [12]".
         Text = Text & " [" & displayInfo.dataNo & "]"
         lblIrregularL.Text = displayInfo.irregularLeft

@@ -130,6 +130,7 @@ Public Class frmConnectionHistoryDetail_T72_Z2C
         ' カラム幅の自動調整
         Me.dgvConnectionHistory.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         Me.dgvConnectionHistory.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
+        fitRowsToFont(Me.dgvConnectionHistory)
 
         ' 画像枚数取得
         Dim csvNoStr As String = "0"
@@ -235,6 +236,7 @@ Public Class frmConnectionHistoryDetail_T72_Z2C
         ' カラム幅の自動調整
         Me.dgvConnectionHistory.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         Me.dgvConnectionHistory.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
+        fitRowsToFont(Me.dgvConnectionHistory)
 
         ' 画像枚数取得
         Dim csvNoStr As String = "0"

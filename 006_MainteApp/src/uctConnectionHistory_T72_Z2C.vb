@@ -803,6 +803,7 @@ Public Class uctConnectionHistory_T72_Z2C
         '' Add 550 S
         Me.dgvConnectionHistory.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
         Me.dgvConnectionHistory.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
+        fitRowsToFont(Me.dgvConnectionHistory)
         Me.dgvConnectionHistory.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.AutoSize
         '' Add 550 E
 
@@ -894,6 +895,7 @@ Public Class uctConnectionHistory_T72_Z2C
         '' Add 550 S
         Me.dgvConnectionHistory.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
         Me.dgvConnectionHistory.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
+        fitRowsToFont(Me.dgvConnectionHistory)
         Me.dgvConnectionHistory.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.AutoSize
         '' Add 550 E
 
@@ -973,6 +975,7 @@ Public Class uctConnectionHistory_T72_Z2C
         End If
         Me.dgvConnectionHistory.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
         Me.dgvConnectionHistory.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
+        fitRowsToFont(Me.dgvConnectionHistory)
         Me.dgvConnectionHistory.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.AutoSize
 
     End Sub

@@ -105,19 +105,11 @@ Friend Class ImageHistoryPage
     End Sub
 End Class
 
-''' <summary>The stand-in splicer as a generic splicer (type 09): FL000*.jpg lists flat file names after a header line.</summary>
-Public Class GenericSplicerOnPty
-    Inherits SplicerOnPty
-    Public Sub New()
-        MyBase.New("09X000000123", "")
-    End Sub
-End Class
-
 ''' <summary>The stand-in splicer as a T-72C whose listing of the dated folders (splice_cap/*/*/*/*) fails.</summary>
 Public Class DatedListingFailsOnPty
     Inherits SplicerOnPty
     Public Sub New()
-        MyBase.New("73X000000123", "--error FL000splice_cap/")
+        MyBase.New("73X000000123", "--error FL000splice_cap/", "listing_")
     End Sub
 End Class
 

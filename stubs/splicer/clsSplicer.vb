@@ -112,6 +112,25 @@ Public Class clsSplicer
                 Dim done As String = If(received.Count > 0, "1", "0")
                 received.Clear()
                 Return "PU00E00:" & New String(done(0), 7)
+            Case group = "AT" OrElse command = "AF1"
+                ' AT10ppp00 starts a splice of program ppp, or an arc test in arc test mode (RM:03=016),
+                ' and arcs unless stop before arcing (SP:0001) is on; AT3 continues with the arc, AF1
+                ' arcs once more, AT2 ends.
+                If command.StartsWith("AT1") Then setParam("AT:program", command.Substring(4, Math.Min(3, command.Length - 4)))
+                If command.StartsWith("AT3") OrElse command = "AF1" OrElse (command.StartsWith("AT1") AndAlso getParam("SP:0001", "0000") <> "0001") Then
+                    arc(command = "AF1")
+                End If
+                Return statusId(command) & "E00"
+            Case command.StartsWith("TD00")
+                ' The result of the last arc test, line by line, ended by its status line.
+                If Not params.ContainsKey("TD:arcs") Then Return "TD00E01" & vbCrLf
+                Dim rnd As New Random(CInt(params("TD:arcs")))
+                Return "Program: " & getParam("AT:program", "") & vbCrLf & "Arc Count: " & params("TD:arcs") & vbCrLf &
+                       "Arc Center: " & rnd.Next(-8, 9) & " um" & vbCrLf & "Arc Power: " & rnd.Next(-3, 4).ToString("+0;-0;0") & " bit" & vbCrLf &
+                       "TD00E00" & vbCrLf
+            Case command.StartsWith("MM73")
+                ' The proof test passes.
+                Return "MM73E0"
             Case command.StartsWith("PO00")
                 received.Clear()
                 params("MM53:login") = "0"
@@ -155,8 +174,24 @@ Public Class clsSplicer
     End Function
 
     ''' <summary>
+    ''' One arc, counted (AT:arcs). In arc test mode it is the arc test that TD00 reports; otherwise it
+    ''' gives the splice its estimated loss (IP080's reply, in thousandths of a dB), which a re-arc halves.
+    ''' </summary>
+    Private Sub arc(ByVal rearc As Boolean)
+        Dim arcs As Integer = CInt(getParam("AT:arcs", "0")) + 1
+        setParam("AT:arcs", arcs.ToString())
+        If getParam("RM:03", "000") = "016" Then
+            setParam("TD:arcs", arcs.ToString())
+        ElseIf rearc Then
+            setParam("CMD:IP080", (CInt(getParam("CMD:IP080", "0")) \ 2).ToString("00000"))
+        Else
+            setParam("CMD:IP080", New Random(arcs).Next(5, 120).ToString("00000"))
+        End If
+    End Sub
+
+    ''' <summary>
     ''' The status prefix of a reply: the letters and two digits ("MM181" -> "MM18", "TD00"), one digit
-    ''' for the AT/AF/RF groups ("AT1000100" -> "AT1"), three for MM8xx/MM9xx ("MM999").
+    ''' for the AT/AF groups ("AT1000100" -> "AT1"), none for RF ("RF1001" -> "RF"), three for MM8xx/MM9xx ("MM999").
     ''' </summary>
     Private Function statusId(ByVal command As String) As String
         Dim letters As Integer = 0
@@ -164,7 +199,8 @@ Public Class clsSplicer
             letters += 1
         End While
         Dim digits As Integer = 2
-        If {"AT", "AF", "RF"}.Contains(command.Substring(0, letters)) Then digits = 1
+        If {"AT", "AF"}.Contains(command.Substring(0, letters)) Then digits = 1
+        If command.StartsWith("RF") Then digits = 0
         If command.StartsWith("MM8") OrElse command.StartsWith("MM9") Then digits = 3
         Return command.Substring(0, Math.Min(command.Length, letters + digits))
     End Function

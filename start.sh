@@ -5,17 +5,18 @@
 # starts the stand-in splicer (stubs/splicer) on a socat pty whose other end is the link COM<n> in
 # the program's folder, writes app_setting.conf when absent, runs `mono MainteApp.exe`, and stops
 # the stand-ins when the program ends.
-#   ./start.sh [--serial SN] [--firmware VER] [--variant OTHER|ST_U7C|ST_T72C] [--usb 2.0|1.1] [--com N]
+#   ./start.sh [--serial SN] [--firmware VER] [--variant OTHER|ST_U7C|ST_T72C] [--usb 2.0|1.1] [--com N] [--busy PREFIX,...]
 # --serial   the splicer's 12-character serial number; its first two characters are its type (39X000000001)
 # --firmware its firmware version, the reply to MM888 (1.30)
 # --variant  FUSION_SPLICER_VARIANT written to app_setting.conf (OTHER when the file is new;
 #            otherwise the file's value is kept unless this is given)
 # --usb      the USB speed the UsbInfo stand-in reports (2.0; 1.1 ends the program with its message)
 # --com      the COM port number of the splicer's USB serial device (3)
+# --busy     the stand-in splicer answers BUSY to the commands starting with one of these prefixes
 set -euo pipefail
 cd "$(dirname "$0")"
 root=$PWD
-serial=39X000000001 firmware=1.30 variant= usb=2.0 com=3
+serial=39X000000001 firmware=1.30 variant= usb=2.0 com=3 busy=()
 while [ $# -gt 0 ]; do
   case "$1" in
     --serial) serial=$2; shift 2 ;;
@@ -23,7 +24,8 @@ while [ $# -gt 0 ]; do
     --variant) variant=$2; shift 2 ;;
     --usb) usb=$2; shift 2 ;;
     --com) com=$2; shift 2 ;;
-    *) sed -n '8,14p' "$0" >&2; exit 2 ;;
+    --busy) busy=(--busy "$2"); shift 2 ;;
+    *) sed -n '8,15p' "$0" >&2; exit 2 ;;
   esac
 done
 case "$variant" in ""|OTHER|ST_U7C|ST_T72C) ;; *) echo "--variant takes OTHER, ST_U7C or ST_T72C" >&2; exit 2 ;; esac
@@ -76,7 +78,7 @@ pids+=($!)
 for _ in $(seq 50); do [ -e "$state/splicer-pty" ] && [ -e "$root/$app/COM$com" ] && break; sleep 0.1; done
 files=${XDG_CACHE_HOME:-$HOME/.cache}/mainteapp-stand-ins/splicer_$serial
 mono stubs/splicer/bin/Debug/splicer.exe --port "$state/splicer-pty" --dir "$files" \
-  --serial "$serial" --firmware "$firmware" --usb "$usb" &
+  --serial "$serial" --firmware "$firmware" --usb "$usb" "${busy[@]}" &
 pids+=($!)
 
 # app_setting.conf (%APPDATA% is ~/.config under Mono): offline, with the variant.

@@ -134,6 +134,7 @@ Public Class clsSplicer
             Case command.StartsWith("PO00")
                 received.Clear()
                 params("MM53:login") = "0"
+                setParam("PO:count", (CInt(getParam("PO:count", "0")) + 1).ToString())
                 Return "PO00E00"
             Case group = "SP" AndAlso command.Length >= 7
                 ' SP0nnnn reads, SP1nnnnvvvv writes a function setting.

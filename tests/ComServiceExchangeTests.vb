@@ -17,11 +17,11 @@ Public Class SplicerOnPty
     Private ReadOnly splicer As Process
 
     Public Sub New()
-        Me.New("73X000000123", "splicer_")
+        Me.New("73X000000123", "--busy MM999 --error XX")
     End Sub
 
-    ''' <summary>Another serial (type) in a folder of its own, for a derived fixture; options: the stand-in's --busy / --error.</summary>
-    Protected Sub New(ByVal serialNo As String, ByVal folderPrefix As String, Optional ByVal options As String = "--busy MM999 --error XX")
+    ''' <summary>The stand-in with another serial number (its first two characters are its type) and options, in a folder of its own.</summary>
+    Protected Sub New(ByVal serialNo As String, ByVal options As String, Optional ByVal folderPrefix As String = "splicer_")
         folder = Path.Combine(Path.GetTempPath(), folderPrefix & Process.GetCurrentProcess().Id)
         If Not ("" & Environment.GetEnvironmentVariable("LD_PRELOAD")).Contains("ptyshim") Then
             Throw New InvalidOperationException("Run the tests with LD_PRELOAD naming stubs/ptyshim/ptyshim.so " &

@@ -9,11 +9,11 @@ Public Class GenericSplicer
     Inherits SplicerOnPty
 
     Public Sub New()
-        MyBase.New("39X000000150", "operation_")
+        MyBase.New("39X000000150", "--busy MM999 --error XX", "operation_")
     End Sub
 
-    Protected Sub New(ByVal serialNo As String, ByVal folderPrefix As String, ByVal options As String)
-        MyBase.New(serialNo, folderPrefix, options)
+    Protected Sub New(ByVal serialNo As String, ByVal options As String, ByVal folderPrefix As String)
+        MyBase.New(serialNo, options, folderPrefix)
     End Sub
 
     ''' <summary>A value the stand-in keeps in its params.txt.</summary>
@@ -28,7 +28,7 @@ Public Class BusySplicer
     Inherits GenericSplicer
 
     Public Sub New()
-        MyBase.New("39X000000151", "operation_busy_", "--busy AT1")
+        MyBase.New("39X000000151", "--busy AT1", "operation_busy_")
     End Sub
 End Class
 

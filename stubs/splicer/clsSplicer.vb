@@ -10,6 +10,8 @@ Public Class clsSplicer
     Public busyPrefixes As String() = {}
     Public errorPrefixes As String() = {}
     Public firmware As String
+    ''' <summary>The SpliceProgramPlus.csv the 72C family keeps in step with the values written (else Nothing).</summary>
+    Public settingsFile As clsSpliceProgramPlus
 
     Private ReadOnly link As clsLink
     Private ReadOnly folder As clsSplicerFolder
@@ -80,6 +82,7 @@ Public Class clsSplicer
             Case "IP65"
                 answer("IP65E0:" & String.Join(",", Enumerable.Range(0, 8).Select(Function(i) (20 + 3 * i).ToString("+00000"))) & vbCrLf)
             Case Else
+                If settingsFile IsNot Nothing Then settingsFile.apply(command)
                 answer(reply(command))
         End Select
     End Sub

@@ -57,6 +57,7 @@ Public Class clsSplicerFolder
         Next
         put("spliceerrlog.bin", IO.File.ReadAllBytes(fullPath("spliceerrlog.csv")), Now)
         put("spliceprogramPlus.csv", IO.File.ReadAllBytes(fullPath("spliceprogram.csv")), Now)
+        If isType("spp72c") Then put("SpliceProgramPlus.csv", sjis.GetBytes(IO.File.ReadAllText(IO.Path.Combine(dataDir, "SpliceProgramPlus_72C.csv")).Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)), Now)
         put("SpliceProgramPlus.csv", IO.File.ReadAllBytes(fullPath("spliceprogram.csv")), Now)
         put("log/splice.log", sjis.GetBytes("splicer " & serialNo & " started" & vbCrLf), Now)
         ' Four splices, each with an X and a Y image: flat names for the generic listing, and

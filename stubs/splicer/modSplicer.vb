@@ -31,6 +31,9 @@ Module modSplicer
 
         Dim link As New clsLink(opt("port"), Not opt.ContainsKey("big-endian"))
         Dim dev As New clsSplicer(link, folder, getOpt(opt, "firmware", "1.30"))
+        If folder.isType("spp72c") Then
+            dev.settingsFile = New clsSpliceProgramPlus(folder.fullPath("SpliceProgramPlus.csv"), IO.Path.Combine(dataDir, "SpliceProgramPlus_72C.map"))
+        End If
         If opt.ContainsKey("busy") Then dev.busyPrefixes = split(opt("busy"))
         If opt.ContainsKey("error") Then dev.errorPrefixes = split(opt("error"))
         Console.WriteLine("splicer " & serialNo & " (type " & serialNo.Substring(0, 2) & ", firmware " & dev.firmware &

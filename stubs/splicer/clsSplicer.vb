@@ -129,12 +129,13 @@ Public Class clsSplicer
                 Dim key As String = "RM:" & command.Substring(4, 2)
                 If op = "01" Then setParam(key, command.Substring(6).Substring(Math.Min(1, command.Length - 6))) : Return "RM01E000"
                 Return "RM00E" & getParam(key, "000")
-            Case group = "FN"
-                ' FN01ppp reads, FN02ppp<name> sets a program name.
+            Case {"FN", "SB", "HN", "HB", "SN"}.Contains(group)
+                ' FN01ppp reads, FN02ppp<name> sets a program name; SB (abbreviated splice name), HN/HB
+                ' (heater name, abbreviated) and SN (sleeve name) likewise.
                 Dim program As String = command.Substring(4, Math.Min(3, command.Length - 4))
-                If op = "02" Then setParam("FN:" & program, command.Substring(4 + program.Length))
-                If Not params.ContainsKey("FN:" & program) Then Return "FN" & op & "E01"
-                Return "FN" & op & "E0:" & program & "=" & params("FN:" & program)
+                If op = "02" Then setParam(group & ":" & program, command.Substring(4 + program.Length))
+                If Not params.ContainsKey(group & ":" & program) Then Return group & op & "E01"
+                Return group & op & "E0:" & program & "=" & params(group & ":" & program)
             Case op = "03" AndAlso (group = "SC" OrElse group = "HC") AndAlso command.Length >= 10
                 ' Copies a program: every value and the name of program fff to ttt.
                 Dim from As String = command.Substring(4, 3), [to] As String = command.Substring(7, 3)

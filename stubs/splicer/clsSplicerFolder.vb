@@ -57,7 +57,13 @@ Public Class clsSplicerFolder
         Next
         put("spliceerrlog.bin", IO.File.ReadAllBytes(fullPath("spliceerrlog.csv")), Now)
         put("spliceprogramPlus.csv", IO.File.ReadAllBytes(fullPath("spliceprogram.csv")), Now)
-        If isType("spp72c") Then put("SpliceProgramPlus.csv", sjis.GetBytes(IO.File.ReadAllText(IO.Path.Combine(dataDir, "SpliceProgramPlus_72C.csv")).Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)), Now)
+        If isType("spp72c") Then
+            ' A splicer outside the sattn list has no attenuation rows in its file: the page adds them itself.
+            Dim attn As String() = {"Target Loss,", "Fiber Core Offset for ATTN,", "ATTN Coef.,"}
+            Dim csv As IEnumerable(Of String) = IO.File.ReadAllLines(IO.Path.Combine(dataDir, "SpliceProgramPlus_72C.csv"))
+            If Not isType("sattn") Then csv = csv.Where(Function(l) Not attn.Any(Function(a) l.StartsWith(a)))
+            put("SpliceProgramPlus.csv", sjis.GetBytes(String.Join(vbCrLf, csv) & vbCrLf), Now)
+        End If
         put("SpliceProgramPlus.csv", IO.File.ReadAllBytes(fullPath("spliceprogram.csv")), Now)
         put("log/splice.log", sjis.GetBytes("splicer " & serialNo & " started" & vbCrLf), Now)
         ' Four splices, each with an X and a Y image: flat names for the generic listing, and

@@ -1,0 +1,182 @@
+Imports System.ComponentModel
+Imports System.IO
+Imports System.Reflection
+Imports MainteApp
+Imports Xunit
+
+''' <summary>
+''' The T-72C settings page (uctSplicerSettings_T72, as frmMainteApp creates it) against the stand-in
+''' splicer (a T-72C, type 73, firmware 1.30) after startupAuth: the grids load from the splicer's
+''' SpliceProgramPlus.csv, an edit and a program copy change it, a settings copy CSV is compared and
+''' written, a CSV of another model is refused.
+''' </summary>
+<Collection("stand-in splicer")>
+Public Class SplicerSettings72CTests
+    Implements IClassFixture(Of SplicerOnPty)
+
+    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
+    Private ReadOnly splicer As SplicerOnPty
+    Private ReadOnly page As uctSplicerSettings_T72
+
+    Public Sub New(ByVal splicer As SplicerOnPty)
+        Me.splicer = splicer
+        Dim appData As String = Path.Combine(splicer.folder, "appdata")
+        Directory.CreateDirectory(Path.Combine(appData, "Fusion Splicer Maintenance Tool"))
+        File.WriteAllText(Path.Combine(appData, "Fusion Splicer Maintenance Tool", "app_setting.conf"),
+                          "[APP_SETTING]" & vbCrLf & "CENTER_SERVICE_PERMISSION=False" & vbCrLf & "FUSION_SPLICER_VARIANT=ST_T72C" & vbCrLf &
+                          "[SERIAL_COM]" & vbCrLf & "PORT_NAME=" & splicer.setting.portName & vbCrLf)
+        Dim configHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", appData)
+        Try
+            Call New clsSettingInfoAccessHelper().loadIniFile()
+            Dim frm As New frmMainteApp()
+            Assert.True(New clsStartupAuthLogic().startupAuth(frm))
+            frm.discriminateSplicer()
+            page = DirectCast(GetType(frmMainteApp).GetField("splicerSettingsControl_T72", Flags).GetValue(frm), uctSplicerSettings_T72)
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", configHome)
+            common.modUtil.initFusionSplicerType = common.modUtil.FSType.OTHER
+        End Try
+    End Sub
+
+    Private Function Invoke(ByVal target As Object, ByVal name As String, ParamArray args As Object()) As Object
+        Return target.GetType().GetMethod(name, Flags).Invoke(target, args)
+    End Function
+
+    Private Function Grid(ByVal name As String) As DataGridView
+        Return DirectCast(GetType(uctSplicerSettings_T72).GetProperty(name, Flags).GetValue(page, Nothing), DataGridView)
+    End Function
+
+    ''' <summary>Loads the page as the Splicer Settings node does; no error is shown.</summary>
+    Private Sub Load()
+        Assert.Empty(AnsweringDialogs(Sub()
+                                          page.updateData()
+                                          WaitForReload()
+                                      End Sub))
+    End Sub
+
+    ''' <summary>A row of the stand-in's SpliceProgramPlus.csv (its first line of that name).</summary>
+    Private Function SplicerRow(ByVal name As String) As String()
+        Return File.ReadAllLines(Path.Combine(splicer.folder, "files", "SpliceProgramPlus.csv")).Select(Function(l) l.Split(","c)).First(Function(f) f(0) = name)
+    End Function
+
+    ''' <summary>Runs action while a timer answers the modal dialogs it opens with their default button.</summary>
+    Private Function AnsweringDialogs(ByVal action As Action) As List(Of String)
+        Dim seen As New List(Of String)
+        Using t As New Timer With {.Interval = 300}
+            AddHandler t.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                       If f.Modal Then
+                                           seen.Add(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                                           If f.AcceptButton IsNot Nothing Then f.AcceptButton.PerformClick() Else f.Close()
+                                       End If
+                                   Next
+                               End Sub
+            t.Start()
+            action()
+        End Using
+        Return seen
+    End Function
+
+    Private Sub WaitForReload()
+        Dim worker As BackgroundWorker = DirectCast(GetType(uctSplicerSettings_T72).GetProperty("bgwUpdateData", Flags).GetValue(page, Nothing), BackgroundWorker)
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        While worker.IsBusy AndAlso sw.ElapsedMilliseconds < 20000
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        End While
+    End Sub
+
+    Private Shared Function ValidatingArgs(ByVal column As Integer, ByVal row As Integer, ByVal value As Object) As DataGridViewCellValidatingEventArgs
+        Dim ctor As ConstructorInfo = GetType(DataGridViewCellValidatingEventArgs).GetConstructors(Flags).First(Function(c) c.GetParameters().Length = 3)
+        Return DirectCast(ctor.Invoke({column, row, value}), DataGridViewCellValidatingEventArgs)
+    End Function
+
+    <Fact>
+    Public Sub TheGridsShowTheSplicersSettings()
+        Load()
+        Dim splice As DataGridView = Grid("dgvSpliceProgram")
+        ' The file keeps program numbers one lower than shown; the heater temperatures (Fahrenheit) show in Celsius.
+        Assert.Equal({"1", "2", "151"}, Enumerable.Range(4, 3).Select(Function(c) CStr(splice(c, 0).Value)).ToArray())
+        Assert.Equal(SplicerRow("Arc Power")(6), CStr(splice(6, 5).Value))
+        Assert.Equal("Degree C", CStr(Grid("dgvHeaterProgram")(1, 8).Value))
+        Assert.Equal(SplicerRow("Auto Start")(4), CStr(Grid("dgvOperationSettings")(4, 2).Value))
+    End Sub
+
+    <Fact>
+    Public Sub AnEditedValueIsWrittenAndShownAfterAReload()
+        Load()
+        Dim splice As DataGridView = Grid("dgvSpliceProgram")
+        Dim e As DataGridViewCellValidatingEventArgs = ValidatingArgs(6, 5, "Standard+4")
+        Invoke(page, "dgv_CellValidating", splice, e)
+        Assert.False(e.Cancel)
+        Assert.Equal("Standard+4", SplicerRow("Arc Power")(6))
+        Load()
+        Assert.Equal("Standard+4", CStr(Grid("dgvSpliceProgram")(6, 5).Value))
+    End Sub
+
+    <Fact>
+    Public Sub AProgramCopyAddsTheNextUserProgram()
+        Load()
+        Dim splice As DataGridView = Grid("dgvSpliceProgram")
+        splice.ClearSelection()
+        splice(6, 5).Selected = True
+        Dim copyProcess As MethodInfo = GetType(uctSplicerSettings_T72).GetMethod("programCopyProcess", Flags)
+        Dim splicePrograms As Object = [Enum].Parse(copyProcess.GetParameters()(0).ParameterType, "SP")
+        AnsweringDialogs(Sub() copyProcess.Invoke(page, {splicePrograms}))
+        WaitForReload()
+        ' Program 151 copied to 152 (kept as 151 in the file), with its values.
+        Assert.Equal("151", SplicerRow("Program Number").Last())
+        Assert.Equal(SplicerRow("Arc Power")(6), SplicerRow("Arc Power").Last())
+        Load()
+        Assert.Equal("152", CStr(Grid("dgvSpliceProgram")(7, 0).Value))
+    End Sub
+
+    ''' <summary>A setting copy CSV of the operation settings as Save CSV writes it, with values replaced.</summary>
+    Private Function SettingCsv(ByVal serial As String, ByVal ParamArray changes As String()) As String
+        Dim lines As New List(Of String) From {"Format,OperationSettings", "S/N," & serial, "Ver,1.30", "Info,1,0,0,0", "", "Operation Settings,Unit,Value"}
+        For Each row As DataGridViewRow In Grid("dgvOperationSettings").Rows
+            If Not row.Visible Then Continue For
+            Dim line As String = CStr(row.Cells(0).Value) & "," & CStr(row.Cells(1).Value) & "," & CStr(row.Cells(4).Value)
+            For Each c As String In changes
+                If line.StartsWith(c.Split(","c)(0) & ",") Then line = c
+            Next
+            lines.Add(line)
+        Next
+        Dim file As String = Path.Combine(splicer.folder, serial & "_operation.csv")
+        IO.File.WriteAllLines(file, lines)
+        Return file
+    End Function
+
+    <Fact>
+    Public Sub ASettingCopyShowsTheDifferenceAndWritesIt()
+        Load()
+        Dim before As String = SplicerRow("Arc Pause")(4)
+        Dim after As String = If(before = "ON", "OFF", "ON")
+        Dim csv As String = SettingCsv("73X000000001", "Arc Pause,," & after)
+        Assert.True(CBool(Invoke(page, "settingCopy_DispDiff", csv)))
+        Dim copy As uctSplicerSettings_SettingCopy = DirectCast(GetType(uctSplicerSettings_T72).GetField("settignCopyControl", Flags).GetValue(page), uctSplicerSettings_SettingCopy)
+        Assert.Equal(1, copy.getDiffInfoCount())
+        Assert.Equal(after & " <- " & before, CStr(Grid("dgvOperationSettings")(4, 0).Value))
+        ' The copy control's worker sends the commands, each answered "SP1E0:…".
+        Invoke(copy, "bgwSettingCopy_DoWork", New BackgroundWorker With {.WorkerReportsProgress = True}, New DoWorkEventArgs({copy.getDiffInfoByIdx(0).command}))
+        Assert.Equal(after, SplicerRow("Arc Pause")(4))
+    End Sub
+
+    <Fact>
+    Public Sub ASettingCopyOfAnotherModelIsRefused()
+        Load()
+        Dim change As String = "Auto Start,," & If(SplicerRow("Auto Start")(4) = "ON", "OFF", "ON")
+        ' The same settings from a Z2C (type 84) are refused with a message; from a T-72C they are taken.
+        Dim shown As List(Of String) = AnsweringDialogs(Sub() Assert.False(CBool(Invoke(page, "settingCopy_DispDiff", SettingCsv("84X000000001", change)))))
+        WaitForReload()
+        Assert.Single(shown)
+        Dim copy As uctSplicerSettings_SettingCopy = DirectCast(GetType(uctSplicerSettings_T72).GetField("settignCopyControl", Flags).GetValue(page), uctSplicerSettings_SettingCopy)
+        Assert.Equal(0, copy.getDiffInfoCount())
+        Assert.True(CBool(Invoke(page, "settingCopy_DispDiff", SettingCsv("73X000000001", change))))
+        Assert.Equal(1, copy.getDiffInfoCount())
+        Invoke(page, "settingCopy_CsvCancel")
+        WaitForReload()
+    End Sub
+
+End Class

@@ -3,7 +3,7 @@
 ''' <summary>
 ''' The settings file the 72C family gives by FT110SpliceProgramPlus.csv: sections Splice Program, Heater
 ''' Program (one column a program, "Program Number" holding the program number less one), Operation and
-''' Function Settings (one value column). A written value (SC02/HC02/SP1 and the name commands) is put in
+''' Function Settings (one value column). A written value (SC02/SC05/HC02/SP1 and the name commands) is put in
 ''' its row as data/SpliceProgramPlus_72C.map says, a copy (SC03/HC03) copies a program's column.
 ''' </summary>
 Public Class clsSpliceProgramPlus
@@ -37,8 +37,9 @@ Public Class clsSpliceProgramPlus
                     value = command.Substring(7)
                     col = rows(0).Length - 1
                 Else
-                    If r(1) <> "--" AndAlso (command.Length < 9 OrElse command.Substring(7, 2) <> r(1)) Then Continue For
-                    value = command.Substring(If(r(1) = "--", 7, 9))
+                    Dim item As Integer = If(r(1) = "--", 0, r(1).Length)
+                    If item > 0 AndAlso (command.Length < 7 + item OrElse command.Substring(7, item) <> r(1)) Then Continue For
+                    value = command.Substring(7 + item)
                     col = programColumn(rows, CInt(command.Substring(4, 3)))
                 End If
                 Dim row As String() = rows.FirstOrDefault(Function(x) x(0) = r(3))

@@ -62,6 +62,8 @@ Public Class clsSplicerFolder
             Dim attn As String() = {"Target Loss,", "Fiber Core Offset for ATTN,", "ATTN Coef.,"}
             Dim csv As IEnumerable(Of String) = IO.File.ReadAllLines(IO.Path.Combine(dataDir, "SpliceProgramPlus_72C.csv"))
             If Not isType("sattn") Then csv = csv.Where(Function(l) Not attn.Any(Function(a) l.StartsWith(a)))
+            ' The T-72C+ has the NanoTune rows after AIAS (the others' pages put two placeholder rows there).
+            If isType("nanotune") Then csv = csv.SelectMany(Function(l) If(l.StartsWith("AIAS,"), {l, "NanoTune,,---,---,OFF,OFF,OFF", "NanoTune Threshold,,0,9,5,5,5"}, {l}))
             put("SpliceProgramPlus.csv", sjis.GetBytes(String.Join(vbCrLf, csv) & vbCrLf), Now)
         End If
         put("SpliceProgramPlus.csv", IO.File.ReadAllBytes(fullPath("spliceprogram.csv")), Now)

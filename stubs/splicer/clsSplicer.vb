@@ -2,7 +2,7 @@
 ''' <summary>
 ''' Answers com_service's commands. Every command is answered "OK" first (or "BUSY" / "COMMAND ERROR"),
 ''' then as its kind asks: a file and its size trailer (FT01/FT11), the data message taken and
-''' acknowledged (FT00/FT10), text messages up to an end line (MM27/MM09/MM70/MM65/MM19, IP65, FL), or
+''' acknowledged (FT00/FT10), text messages up to an end line (MM27/MM70/MM65/MM19, IP65, FL), the status line and the line of MM09, or
 ''' one text reply. Values set by commands are kept in params.txt of the folder, files sent are stored
 ''' in the folder.
 ''' </summary>
@@ -75,7 +75,9 @@ Public Class clsSplicer
                     answer(line & vbCrLf)
                 Next
                 answer("FLE00" & vbCrLf)
-            Case "MM27", "MM09", "MM70", "MM65", "MM19"
+            Case "MM09"
+                imageLine(command)
+            Case "MM27", "MM70", "MM65", "MM19"
                 measure(kind, command)
             Case "IP65"
                 answer("IP65E0:" & String.Join(",", Enumerable.Range(0, 8).Select(Function(i) (20 + 3 * i).ToString("+00000"))) & vbCrLf)
@@ -172,11 +174,19 @@ Public Class clsSplicer
     ''' <summary>A measurement reported line by line, ended by its status line.</summary>
     Private Sub measure(ByVal kind As String, ByVal command As String)
         Dim rnd As New Random(command.GetHashCode())
-        Dim lines As Integer = If(kind = "MM09", 1, 3)
+        Dim lines As Integer = 3
         For i As Integer = 1 To lines
             answer(String.Join(",", Enumerable.Range(0, 9).Select(Function(n) rnd.Next(100, 240).ToString())) & vbCrLf)
         Next
         answer(kind & If(kind = "MM65", "E0", "E00") & vbCrLf)
+    End Sub
+
+    ''' <summary>MM09: the status line, then the luminance of 752 pixels along the sampling line as "n=value"
+    ''' pairs on one line: bright background, the fibre's dark shadow with its bright core in the middle.</summary>
+    Private Sub imageLine(ByVal command As String)
+        Dim rnd As New Random(command.GetHashCode())
+        Dim pairs = Enumerable.Range(0, 752).Select(Function(i) i & "=" & (If(i < 160 OrElse i > 350, 200, If(Math.Abs(i - 255) < 20, 220, 30)) + rnd.Next(0, 6)))
+        answer("MM09E00" & vbCrLf & String.Join(",", pairs) & vbCrLf)
     End Sub
 
     Private Sub sendFile(ByVal relPath As String, ByVal kind As String, ByVal sizeDigits As Integer)

@@ -23,12 +23,12 @@ Public Class clsRemoteSessions
         Public ReadOnly commands As New Queue(Of String())    ' commandtext, file name, file data (Base64)
         Public ReadOnly messages As New Queue(Of String)
 
-        ''' <summary>0 normal, 1 start requested, 2 end requested, 9 mismatch</summary>
+        ''' <summary>0 normal (a session runs), 1 start requested, 2 end requested, 9 mismatch or no session</summary>
         Public Function rcStatus() As String
             If mismatch Then Return "9"
             If endRequested Then Return "2"
             If startRequested Then Return "1"
-            Return "0"
+            Return If(active, "0", "9")
         End Function
     End Class
 

@@ -148,7 +148,7 @@ Partial Public Class clsDShowLibLogic
             Dim d As New MethodInvoker(AddressOf startGraph)
             ' Off the UI thread, the call is queued with BeginInvoke and returns before the graph
             ' starts, so isRunningCapture may still be False right after.
-            frm.BeginInvoke(d, frm)
+            frm.BeginInvoke(d)
         Else
             startGraph()
         End If

@@ -1056,7 +1056,7 @@ Public Class clsRemoteControlLogic
         ret += model.highpeek & vbLf
         ret += model.lowpeek & vbLf
         ret += model.highcave & vbLf
-        ret += model.lowcave
+        ret &= model.lowcave
 
         Return ret
     End Function

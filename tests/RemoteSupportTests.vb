@@ -1,0 +1,305 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Reflection
+Imports MainteApp
+Imports Xunit
+
+''' <summary>
+''' Remote support (uctMonitorRemote with clsRemoteControlLogic, clsRemoteControlLogic_T72 on the 72C family):
+''' the program started the way it starts (app_setting.conf, startupAuth) on the stand-in splicer, its
+''' remote-control steps run against a local HTTP peer playing the center server's operator.
+''' </summary>
+<Collection("stand-in splicer")>
+Public Class RemoteSupportTests
+
+    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+    Private Shared ReadOnly texts As New Resources.ResourceManager("MainteApp.Resources", GetType(frmMainteApp).Assembly)
+
+    ''' <summary>The stand-in splicer with another serial, in a folder of its own.</summary>
+    Private Class TypedSplicer
+        Inherits SplicerOnPty
+        Public Sub New(ByVal serialNo As String)
+            MyBase.New(serialNo, "remote_")
+        End Sub
+    End Class
+
+    ''' <summary>A local HTTP peer that answers each action (the last part of the path) with status
+    ''' 0000, or another status, and the elements the test gives for it; keeps the actions and requests.</summary>
+    Private NotInheritable Class ActionPeer
+        Implements IDisposable
+        Private ReadOnly listener As New HttpListener
+        Public ReadOnly BaseUrl As String
+        Public ReadOnly Requests As New List(Of KeyValuePair(Of String, String))
+        ''' <summary>action -> replies in turn (the last one repeats): "status|elements" or "elements"</summary>
+        Public ReadOnly Replies As New Dictionary(Of String, Queue(Of String))
+
+        Public Sub New()
+            Dim probe As New TcpListener(IPAddress.Loopback, 0)
+            probe.Start()
+            Dim port = CType(probe.LocalEndpoint, IPEndPoint).Port
+            probe.Stop()
+            BaseUrl = "http://127.0.0.1:" & port & "/"
+            listener.Prefixes.Add(BaseUrl)
+            listener.Start()
+            Dim t As New Threading.Thread(AddressOf serve) With {.IsBackground = True}
+            t.Start()
+        End Sub
+
+        Public Sub answer(ByVal action As String, ByVal ParamArray replies As String())
+            SyncLock Requests
+                Me.Replies(action) = New Queue(Of String)(replies)
+            End SyncLock
+        End Sub
+
+        Private Sub serve()
+            Try
+                While True
+                    Dim ctx = listener.GetContext()
+                    Dim body As String
+                    Using ms As New MemoryStream
+                        ctx.Request.InputStream.CopyTo(ms)
+                        body = Text.Encoding.UTF8.GetString(ms.ToArray())
+                    End Using
+                    Dim action As String = ctx.Request.Url.AbsolutePath.Split("/"c).Last()
+                    Dim reply As String = ""
+                    SyncLock Requests
+                        Requests.Add(New KeyValuePair(Of String, String)(action, body))
+                        Dim q As Queue(Of String) = Nothing
+                        If Replies.TryGetValue(action, q) AndAlso q.Count > 0 Then reply = If(q.Count > 1, q.Dequeue(), q.Peek())
+                    End SyncLock
+                    Dim status As String = "0000"
+                    If reply.Contains("|") Then status = reply.Split("|"c)(0) : reply = reply.Substring(reply.IndexOf("|"c) + 1)
+                    Dim bytes = Text.Encoding.UTF8.GetBytes("<?xml version=""1.0"" encoding=""UTF-8""?><billion><response><status>" & status &
+                        "</status><id>" & action & "</id><firmware><islatest>1</islatest></firmware>" & reply & "</response></billion>")
+                    ctx.Response.ContentType = "text/xml; charset=UTF-8"
+                    ctx.Response.OutputStream.Write(bytes, 0, bytes.Length)
+                    ctx.Response.Close()
+                End While
+            Catch ex As Exception When TypeOf ex Is HttpListenerException OrElse TypeOf ex Is ObjectDisposedException
+            End Try
+        End Sub
+
+        Public Function actions() As String()
+            SyncLock Requests
+                Return Requests.Select(Function(r) r.Key).Where(Function(a) a <> "ClientCapture").ToArray()
+            End SyncLock
+        End Function
+
+        Public Function bodies(ByVal action As String) As String()
+            SyncLock Requests
+                Return Requests.Where(Function(r) r.Key = action).Select(Function(r) r.Value).ToArray()
+            End SyncLock
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            listener.Close()
+        End Sub
+    End Class
+
+    Private Const Intervals As String = "<pollinginterval>100</pollinginterval><captureinterval>100</captureinterval><imagequality>30</imagequality>"
+
+    ''' <summary>Starts the program's main form (offline) on the splicer with BASE_URI at the peer, then lets
+    ''' the user's permission to use the center service stand.</summary>
+    Private Shared Function startForm(ByVal splicer As SplicerOnPty, ByVal fsVariant As String, ByVal peer As ActionPeer) As frmMainteApp
+        Dim appData As String = Path.Combine(splicer.folder, "appdata")
+        Directory.CreateDirectory(Path.Combine(appData, "Fusion Splicer Maintenance Tool"))
+        File.WriteAllText(Path.Combine(appData, "Fusion Splicer Maintenance Tool", "app_setting.conf"),
+                          "[APP_SETTING]" & vbCrLf & "CENTER_SERVICE_PERMISSION=False" & vbCrLf & "FUSION_SPLICER_VARIANT=" & fsVariant & vbCrLf &
+                          "BASE_URI=" & peer.BaseUrl & vbCrLf & "[SERIAL_COM]" & vbCrLf & "PORT_NAME=" & splicer.setting.portName & vbCrLf)
+        Dim configHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", appData)
+        Try
+            Dim helper As New clsSettingInfoAccessHelper()
+            helper.setIdentificationData("", "", "", "")
+            helper.loadIniFile()
+            Directory.CreateDirectory(helper.getFixedMainteAppInfo().tempFolderPath)
+            Dim frm As New frmMainteApp()
+            Assert.True(New clsStartupAuthLogic().startupAuth(frm))
+            helper.setCenterServicePermission(True)
+            helper.setCenterServiceConnected(False)
+            Return frm
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", configHome)
+        End Try
+    End Function
+
+    Private Shared Sub closeAll(ByVal frm As frmMainteApp)
+        common.modUtil.initFusionSplicerType = common.modUtil.FSType.OTHER
+        Call New com_service.clsComFusionSplicer().close()
+        frm.Dispose()
+    End Sub
+
+    Private Shared Function page(ByVal frm As frmMainteApp) As uctMonitorRemote
+        Return DirectCast(GetType(frmMainteApp).GetField("monitorRemoteControl", Flags).GetValue(frm), uctMonitorRemote)
+    End Function
+
+    ''' <summary>The page's logic for the connected model, as the page picks it.</summary>
+    Private Shared Function logic(ByVal frm As frmMainteApp) As clsRemoteControlLogic
+        Return DirectCast(GetType(uctMonitorRemote).GetField(If(frm.is72C, "remoteControlLogic_t72", "remoteControlLogic"), Flags).GetValue(page(frm)), clsRemoteControlLogic)
+    End Function
+
+    Private Shared Function run(ByVal target As Object, ByVal name As String, ByVal ParamArray args As Object()) As Object
+        Try
+            Return target.GetType().GetMethod(name, Flags).Invoke(target, args)
+        Catch ex As TargetInvocationException
+            Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
+            Return Nothing
+        End Try
+    End Function
+
+    Private Shared boxTimer As Timer
+
+    ''' <summary>Answers every message box shown on this thread with its default button, as a user who
+    ''' reads it and clicks OK; keeps their texts.</summary>
+    Private Shared Function answerMessageBoxes() As List(Of String)
+        Dim shown As New List(Of String)
+        boxTimer?.Dispose()
+        Dim timer As New Timer With {.Interval = 200}
+        boxTimer = timer
+        AddHandler timer.Tick,
+            Sub()
+                For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name.Contains("MessageBox")).ToList()
+                    shown.Add(String.Join(" ", box.GetType().GetFields(Flags).Where(Function(f) f.FieldType Is GetType(String)).Select(Function(f) CStr(f.GetValue(box)))))
+                    box.DialogResult = DialogResult.OK
+                    box.Close()
+                Next
+            End Sub
+        timer.Start()
+        Return shown
+    End Function
+
+    Public Shared ReadOnly Models As New TheoryData(Of String, String) From {{"39X000000125", "OTHER"}, {"73X000000125", "ST_T72C"}}
+
+    <Theory>
+    <MemberData(NameOf(Models))>
+    Public Sub WaitingLogsInThenPollsTheStatus(ByVal serialNo As String, ByVal fsVariant As String)
+        Using splicer As New TypedSplicer(serialNo), peer As New ActionPeer()
+            Dim frm As frmMainteApp = startForm(splicer, fsVariant, peer)
+            Try
+                peer.answer("GetRemoteControlStatus", "<rcstatus>9</rcstatus><startinterval>10000</startinterval>" & Intervals)
+                run(page(frm), "remoteControlProcess", frm)
+
+                Assert.Equal({"SerialLogin", "GetRemoteControlStatus"}, peer.actions())
+                Assert.True(DirectCast(GetType(uctMonitorRemote).GetProperty("timRemoteControl", Flags).GetValue(page(frm), Nothing), Timer).Enabled)
+            Finally
+                closeAll(frm)
+            End Try
+        End Using
+    End Sub
+
+    <Theory>
+    <MemberData(NameOf(Models))>
+    Public Sub StartIsAcceptedThenMaintenanceBegins(ByVal serialNo As String, ByVal fsVariant As String)
+        Using splicer As New TypedSplicer(serialNo), peer As New ActionPeer()
+            Dim frm As frmMainteApp = startForm(splicer, fsVariant, peer)
+            Try
+                peer.answer("RemoteControl", "<remotecontrolres>1</remotecontrolres>" & Intervals)
+                answerMessageBoxes()
+                run(logic(frm), "remoteControlStart", frm)
+
+                Assert.Equal({"RemoteControl", "MaintenanceStatus"}, peer.actions())
+                Assert.Contains("<remotecontrolreq>1</remotecontrolreq>", peer.bodies("RemoteControl")(0))
+                Assert.Contains("<maintenancestatus>1</maintenancestatus>", peer.bodies("MaintenanceStatus")(0))
+            Finally
+                closeAll(frm)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>One polling cycle of the session with the operator's command queued.</summary>
+    Private Shared Function poll(ByVal frm As frmMainteApp, ByVal peer As ActionPeer, ByVal commandText As String) As Boolean
+        peer.answer("GetRemoteControlStatus", "<rcstatus>0</rcstatus><startinterval>10000</startinterval>" & Intervals)
+        peer.answer("RemoteControl", "<remotecontrolres>0</remotecontrolres><commandtext>" & commandText & "</commandtext>" & Intervals)
+        Return CBool(run(logic(frm), "remoteCotrolMain", frm))
+    End Function
+
+    <Theory>
+    <MemberData(NameOf(Models))>
+    Public Sub SingleCommandRepliesByClientInfoMessage(ByVal serialNo As String, ByVal fsVariant As String)
+        Using splicer As New TypedSplicer(serialNo), peer As New ActionPeer()
+            Dim frm As frmMainteApp = startForm(splicer, fsVariant, peer)
+            Try
+                Assert.True(poll(frm, peer, " MM888"))
+
+                Assert.Equal({"GetRemoteControlStatus", "RemoteControl", "ClientInfoMessage"}, peer.actions())
+                Assert.Contains("MM888E1.30", peer.bodies("ClientInfoMessage")(0))
+            Finally
+                closeAll(frm)
+            End Try
+        End Using
+    End Sub
+
+    <Theory>
+    <MemberData(NameOf(Models))>
+    Public Sub CommandSetEndsWithPopupMessage(ByVal serialNo As String, ByVal fsVariant As String)
+        Using splicer As New TypedSplicer(serialNo), peer As New ActionPeer()
+            Dim frm As frmMainteApp = startForm(splicer, fsVariant, peer)
+            Try
+                Dim shown As List(Of String) = answerMessageBoxes()
+                Assert.True(poll(frm, peer, "@FUSION_SPLICE"))
+
+                Assert.Contains(texts.GetString("REMOTE_MSG_INFO_COMMANDSET_SET_FIBER"), String.Join(vbLf, shown))
+                Assert.Contains("ClientInfoMessage", peer.actions())
+                Dim popup As String = peer.bodies("ClientInfoPopupMessage").Single()
+                Assert.Contains("dB", popup)
+            Finally
+                closeAll(frm)
+            End Try
+        End Using
+    End Sub
+
+    <Theory>
+    <MemberData(NameOf(Models))>
+    Public Sub LuminanceJobRegistersItsData(ByVal serialNo As String, ByVal fsVariant As String)
+        Using splicer As New TypedSplicer(serialNo), peer As New ActionPeer()
+            Dim frm As frmMainteApp = startForm(splicer, fsVariant, peer)
+            Try
+                Assert.True(poll(frm, peer, "LMM180,MM09105240"))
+
+                Dim lines As String() = peer.bodies("LuminanceDataRegist").Single().Split(ChrW(10))
+                Assert.Contains("LUMINANCE_DATA", lines(0))
+                Assert.Equal("0", lines(1))
+            Finally
+                closeAll(frm)
+            End Try
+        End Using
+    End Sub
+
+    <Theory>
+    <MemberData(NameOf(Models))>
+    Public Sub EndFromTheServerClosesTheSession(ByVal serialNo As String, ByVal fsVariant As String)
+        Using splicer As New TypedSplicer(serialNo), peer As New ActionPeer()
+            Dim frm As frmMainteApp = startForm(splicer, fsVariant, peer)
+            Try
+                peer.answer("GetRemoteControlStatus", "<rcstatus>0</rcstatus><startinterval>10000</startinterval>" & Intervals)
+                peer.answer("RemoteControl", "<remotecontrolres>1</remotecontrolres>" & Intervals, "<remotecontrolres>2</remotecontrolres>" & Intervals)
+                Dim shown As List(Of String) = answerMessageBoxes()
+                run(logic(frm), "remoteControlMainLoop", frm)
+
+                Assert.Contains(texts.GetString("REMOTE_MSG_INFO_TERMINATED"), String.Join(vbLf, shown))
+                Assert.Equal(texts.GetString("REMOTE_MSG_INFO_STATUS_MISMATCH"), DirectCast(GetType(uctMonitorRemote).GetProperty("lblRemoteControlStatus", Flags).GetValue(page(frm), Nothing), Label).Text)
+                Assert.Equal({"RemoteControl", "MaintenanceStatus", "GetRemoteControlStatus", "RemoteControl"}, peer.actions())
+            Finally
+                closeAll(frm)
+            End Try
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("9", "REMOTE_MSG_ERR_REMOTE_CONTROL_MISMATCH")>
+    <InlineData("1003|", "REMOTE_MSG_ERR_REMOTE_CONTROL_CONNECTION_OVER")>
+    Public Sub RefusedStartShowsTheReason(ByVal reply As String, ByVal message As String)
+        Using splicer As New TypedSplicer("39X000000125"), peer As New ActionPeer()
+            Dim frm As frmMainteApp = startForm(splicer, "OTHER", peer)
+            Try
+                peer.answer("RemoteControl", If(reply.EndsWith("|"), reply, "") & "<remotecontrolres>" & reply.TrimEnd("|"c) & "</remotecontrolres>" & Intervals)
+                Dim ex = Assert.Throws(Of clsMainteAppException)(Sub() run(logic(frm), "remoteControlStart", frm))
+                Assert.Equal(texts.GetString(message), ex.Message)
+            Finally
+                closeAll(frm)
+            End Try
+        End Using
+    End Sub
+
+End Class

@@ -302,4 +302,28 @@ Public Class RemoteSupportTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub CaptureButtonShowsTheCameraSnapshot()
+        Using splicer As New TypedSplicer("39X000000125"), peer As New ActionPeer()
+            Dim frm As frmMainteApp = startForm(splicer, "OTHER", peer)
+            Dim dShow As clsDShowLibLogic = clsDShowLibLogic.getInstance()
+            Try
+                run(logic(frm), "startCameraCapture", frm)
+                Threading.Thread.Sleep(1000)
+                run(page(frm), "btnSnap_Click", Nothing, EventArgs.Empty)
+
+                Using snap As frmCameraSnap = Application.OpenForms.OfType(Of frmCameraSnap).Single()
+                    Dim image = DirectCast(DirectCast(GetType(frmCameraSnap).GetProperty("pbxSnap", Flags).GetValue(snap, Nothing), PictureBox).Image, Bitmap)
+                    ' The stand-in camera's frame: colour bars, white first, over a dark band.
+                    Assert.Equal(Color.White.ToArgb(), image.GetPixel(0, 0).ToArgb())
+                    Assert.Equal(Color.FromArgb(40, 40, 40).ToArgb(), image.GetPixel(0, image.Height - 1).ToArgb())
+                End Using
+            Finally
+                dShow.stopCapture(frm)
+                dShow.removeVideoRendererOwner(DirectCast(GetType(uctMonitorRemote).GetProperty("pnlSplicerCapture", Flags).GetValue(page(frm), Nothing), Control))
+                closeAll(frm)
+            End Try
+        End Using
+    End Sub
+
 End Class

@@ -183,6 +183,7 @@ Public Class RemoteSupportTests
                 Assert.Equal({"SerialLogin", "GetRemoteControlStatus"}, peer.actions())
                 Assert.True(DirectCast(GetType(uctMonitorRemote).GetProperty("timRemoteControl", Flags).GetValue(page(frm), Nothing), Timer).Enabled)
             Finally
+                page(frm).hideProcess()
                 closeAll(frm)
             End Try
         End Using

@@ -15,8 +15,7 @@ Public Class frmCameraSnap
     ''' <param name="bitmap">スナップショット画像</param>
     Public Sub setBitmap(ByVal bitmap As Bitmap)
         ' 画像はカメラのバッファを参照しているので、コピーを持つ
-        ' Clone copies the pixels; under libgdiplus New Bitmap(image) turns a 24bpp bitmap over a buffer transparent.
-        pbxSnap.Image = bitmap.Clone(New Rectangle(Point.Empty, bitmap.Size), bitmap.PixelFormat)
+        pbxSnap.Image = New Bitmap(bitmap)
         Me.ClientSize = bitmap.Size
     End Sub
 

@@ -440,12 +440,19 @@ Partial Public Class clsDShowLibLogic
             End If
 
             sampleGrabber.GetCurrentBuffer(size, videoBuffer)
-            ' The Bitmap is built over videoBuffer, not a copy, so that memory must stay allocated
-            ' while any returned bitmap is in use. Stride Width * 3 assumes rows of exactly three
-            ' bytes per pixel with no padding, e.g. 640 pixels wide gives 1920 bytes per row.
+            ' The frame is copied row by row into a Bitmap of its own (libgdiplus reads a 24bpp Bitmap
+            ' built over a buffer as four bytes a pixel). The rows are Width * 3 bytes with no padding,
+            ' e.g. 640 pixels wide gives 1920 bytes per row.
             ' Rotate180FlipX below amounts to a vertical flip only, because grabber RGB frames are
             ' stored bottom-up.
-            Dim bitmap As New Bitmap(videoSize.Width, videoSize.Height, videoSize.Width * 3, PixelFormat.Format24bppRgb, videoBuffer)
+            Dim bitmap As New Bitmap(videoSize.Width, videoSize.Height, PixelFormat.Format24bppRgb)
+            Dim pixels(size - 1) As Byte
+            Marshal.Copy(videoBuffer, pixels, 0, size)
+            Dim bits As BitmapData = bitmap.LockBits(New Rectangle(Point.Empty, videoSize), ImageLockMode.WriteOnly, PixelFormat.Format24bppRgb)
+            For y As Integer = 0 To videoSize.Height - 1
+                Marshal.Copy(pixels, y * videoSize.Width * 3, IntPtr.Add(bits.Scan0, y * bits.Stride), videoSize.Width * 3)
+            Next
+            bitmap.UnlockBits(bits)
 
             '上下反転
             bitmap.RotateFlip(RotateFlipType.Rotate180FlipX)

@@ -315,8 +315,9 @@ Public Class RemoteSupportTests
 
                 Using snap As frmCameraSnap = Application.OpenForms.OfType(Of frmCameraSnap).Single()
                     Dim image = DirectCast(DirectCast(GetType(frmCameraSnap).GetProperty("pbxSnap", Flags).GetValue(snap, Nothing), PictureBox).Image, Bitmap)
-                    ' The stand-in camera's frame: colour bars, white first, over a dark band.
+                    ' The stand-in camera's frame: colour bars, white then yellow first, over a dark band.
                     Assert.Equal(Color.White.ToArgb(), image.GetPixel(0, 0).ToArgb())
+                    Assert.Equal(Color.FromArgb(255, 255, 0).ToArgb(), image.GetPixel(image.Width * 3 \ 16, 0).ToArgb())
                     Assert.Equal(Color.FromArgb(40, 40, 40).ToArgb(), image.GetPixel(0, image.Height - 1).ToArgb())
                 End Using
             Finally

@@ -327,10 +327,10 @@ Public Class frmMainteApp
     Private Const DBT_DEVTYP_PORT As Integer = 3
     Private ReadOnly WM_DEVICECHANGE_WPPARAMS_DBT_CONFIGCHANGED As IntPtr
     Private ReadOnly WM_DEVICECHANGE_WPPARAMS_DBT_CUSTOMEVENT As IntPtr
-    Private ReadOnly WM_DEVICECHANGE_WPPARAMS_DBT_DEVICEARRIVAL As IntPtr
+    Private ReadOnly WM_DEVICECHANGE_WPPARAMS_DBT_DEVICEARRIVAL As New IntPtr(DBT_DEVICEARRIVAL)
     Private ReadOnly WM_DEVICECHANGE_WPPARAMS_DBT_DEVICEQUERYREMOVE As IntPtr
     Private ReadOnly WM_DEVICECHANGE_WPPARAMS_DBT_DEVICEQUERYREMOVEFAILED As IntPtr
-    Private ReadOnly WM_DEVICECHANGE_WPPARAMS_DBT_DEVICEREMOVECOMPLETE As IntPtr
+    Private ReadOnly WM_DEVICECHANGE_WPPARAMS_DBT_DEVICEREMOVECOMPLETE As New IntPtr(DBT_DEVICEREMOVECOMPLETE)
     Private ReadOnly WM_DEVICECHANGE_WPPARAMS_DBT_DEVICEREMOVEPENDING As IntPtr
     Private ReadOnly WM_DEVICECHANGE_WPPARAMS_DBT_DEVICETYPESPECIFIC As IntPtr
     Private ReadOnly WM_DEVICECHANGE_WPPARAMS_DBT_DEVNODES_CHANGED As IntPtr
@@ -352,6 +352,7 @@ Public Class frmMainteApp
             '初期化
             Call init()
             Call discriminateSplicer()
+            Call RegisterDeviceNotifications()
         Catch ex As Exception
             pbLogWriter.writeError(ex)
 

@@ -4,6 +4,9 @@
  * libuser32.so by build.sh and loaded with LD_PRELOAD; Mono's probing for "user32.dll" opens
  * "libuser32.so", the soname of the loaded library. A registration keeps the window, a copy of
  * the filter and the flags; its address is the notification handle.
+ * The host's part, sending WM_DEVICECHANGE to the registered windows, is done by the WMI stand-in
+ * (stubs/wmi DeviceChange.vb), which asks for them with DeviceNotificationWindows (not a Win32
+ * entry point: the stand-ins' own).
  */
 #include <stdlib.h>
 #include <string.h>
@@ -34,4 +37,15 @@ void *RegisterDeviceNotification(void *window, const void *filter, int flags)
     r->next = registrations;
     registrations = r;
     return r;
+}
+
+/* The windows registered for device notifications, newest first, at most max of them into
+ * windows; returns how many there are. */
+int DeviceNotificationWindows(void **windows, int max)
+{
+    registration *r;
+    int n = 0;
+    for (r = registrations; r; r = r->next, n++)
+        if (n < max) windows[n] = r->window;
+    return n;
 }

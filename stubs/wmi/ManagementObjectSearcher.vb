@@ -9,10 +9,12 @@
 '   any other class        the state file <dir>/<class>.txt, where <dir> is $WMI_STAND_IN_DIR or
 '                          <temp>/wmi-stand-in. One instance a line, its properties as
 '                          Name=Value separated by TABs; blank lines and lines starting with #
-'                          are skipped. E.g. Win32_PnPEntity.txt, written by the stand-in splicer
-'                          (device present) and the stand-in installer (driver state):
+'                          are skipped. E.g. Win32_PnPEntity.txt, written by start.sh (the
+'                          splicer's USB device plugged in or, commented out, unplugged) and the
+'                          stand-in driver installer stubs/driversetup (driver state 28 -> 0):
 '   DeviceID=USB\VID_1B58&PID_0110&MI_02\6&2A3B&0&0002<TAB>Caption=USB Serial Device (COM3)<TAB>ConfigManagerErrorCode=0
 ' Property names compare without case, as in WMI; a property an instance lacks reads as Nothing.
+' Changes of Win32_PnPEntity.txt reach registered windows as WM_DEVICECHANGE (DeviceChange.vb).
 Imports System.Text.RegularExpressions
 
 Public Class ManagementObjectSearcher

@@ -7,6 +7,7 @@ Imports System.Text.RegularExpressions
 Friend Module WmiInstances
 
     Public Function InstancesOf(className As String) As List(Of ManagementObject)
+        DeviceChange.Watch()
         Select Case className.ToUpperInvariant()
             Case "WIN32_PROCESS"
                 Return Processes()

@@ -2,7 +2,8 @@
 // monikers it returns. The machine it stands for has one camera, "USB Video Device", in
 // CLSID_VideoInputDeviceCategory and one video compressor, "Microsoft Windows Media Video 9", in
 // CLSID_VideoCompressorCategory (both names are the program's default settings); other
-// categories are empty.
+// categories are empty. With DSHOW_STAND_IN_CAMERA=none in the environment the machine has no
+// camera (the video input category is empty too).
 using System;
 using System.Collections.Generic;
 using DShowLib;
@@ -14,7 +15,8 @@ namespace DSInterface
         public int CreateClassEnumerator(ref Guid clsidDeviceClass, out IEnumMoniker ppEnumMoniker, int dwFlags)
         {
             List<DeviceMoniker> Devices = new List<DeviceMoniker>();
-            if (clsidDeviceClass == new Guid(DSConst.FilterCategoryGUID.CLSID_VideoInputDeviceCategory))
+            if (clsidDeviceClass == new Guid(DSConst.FilterCategoryGUID.CLSID_VideoInputDeviceCategory)
+                && Environment.GetEnvironmentVariable("DSHOW_STAND_IN_CAMERA") != "none")
             {
                 Devices.Add(new DeviceMoniker("USB Video Device", () => new VideoInputDevice()));
             }

@@ -6,7 +6,7 @@
 # the program's folder, writes app_setting.conf when absent, runs `mono MainteApp.exe`, and stops
 # the stand-ins when the program ends.
 #   ./start.sh [--serial SN] [--firmware VER] [--variant OTHER|ST_U7C|ST_T72C] [--usb 2.0|1.1] [--com N]
-#              [--unplugged | --plug-after S] [--driver-missing]
+#              [--unplugged | --plug-after S] [--driver-missing] [--no-camera]
 # --serial   the splicer's 12-character serial number; its first two characters are its type (39X000000001)
 # --firmware its firmware version, the reply to MM888 (1.30)
 # --variant  FUSION_SPLICER_VARIANT written to app_setting.conf (OTHER when the file is new;
@@ -18,6 +18,7 @@
 # --plug-after S   start unplugged and plug the device in after S seconds
 # --driver-missing the device announced without its driver (WMI ConfigManagerErrorCode 28, no
 #                  registry entry), DriverSetupApp.exe and DriverSetup\ (stubs/driversetup) beside MainteApp
+# --no-camera      no USB camera (stubs/DirectShow); with a camera the program ignores a USB unplug
 set -euo pipefail
 cd "$(dirname "$0")"
 root=$PWD
@@ -32,7 +33,8 @@ while [ $# -gt 0 ]; do
     --unplugged) plug_after=never; shift ;;
     --plug-after) plug_after=$2; shift 2 ;;
     --driver-missing) driver_missing=1; shift ;;
-    *) sed -n '8,20p' "$0" >&2; exit 2 ;;
+    --no-camera) export DSHOW_STAND_IN_CAMERA=none; shift ;;
+    *) sed -n '8,21p' "$0" >&2; exit 2 ;;
   esac
 done
 case "$variant" in ""|OTHER|ST_U7C|ST_T72C) ;; *) echo "--variant takes OTHER, ST_U7C or ST_T72C" >&2; exit 2 ;; esac

@@ -1,0 +1,72 @@
+Imports System.IO
+Imports System.Reflection
+Imports MainteApp
+Imports Xunit
+
+''' <summary>
+''' The connection wizard (006 frmConnectionVerification) that Main runs when checkComPort finds no
+''' port: Next on its Checking page starts the worker, which finds the splicer's USB serial device
+''' that the WMI stand-in announces (stubs/wmi, state file in $WMI_STAND_IN_DIR) and closes the form
+''' with the port name that Main then stores. And the main window's handling of WM_DEVICECHANGE,
+''' which the WMI stand-in sends to the window frmMainteApp registers at Load when the device's line
+''' in the state file goes.
+''' </summary>
+<Collection("stand-in splicer")>
+Public Class ConnectionWizardTests
+    Implements IDisposable
+
+    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "ConnectionWizardTests-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly wmiDir As String = Environment.GetEnvironmentVariable("WMI_STAND_IN_DIR")
+
+    Public Sub New()
+        Directory.CreateDirectory(dir)
+        Environment.SetEnvironmentVariable("WMI_STAND_IN_DIR", dir)
+    End Sub
+
+    Private ReadOnly pnp As String = Path.Combine(dir, "Win32_PnPEntity.txt")
+    Private Const DEVICE As String = "DeviceID=USB\VID_1B58&PID_0110&MI_02\6&2A3B&0&0002" & vbTab & "Caption=USB Serial Device (COM12)" & vbTab & "ConfigManagerErrorCode=0" & vbLf
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.SetEnvironmentVariable("DSHOW_STAND_IN_CAMERA", Nothing)
+        Environment.SetEnvironmentVariable("WMI_STAND_IN_DIR", wmiDir)
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub NextFindsTheAnnouncedSplicerAndClosesWithItsPort()
+        File.WriteAllText(pnp, DEVICE)
+        Dim wizard As New frmConnectionVerification()
+        AddHandler wizard.Shown, Sub() GetType(frmConnectionVerification).GetMethod("btnNext_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(wizard, {wizard, EventArgs.Empty})
+        Application.Run(wizard)
+        Assert.Equal("COM12", wizard.findConnectPortName)
+    End Sub
+
+    <Fact>
+    Public Sub UnplugWithThePortClosedTellsTheUserAndClosesTheMainWindow()
+        ' With no camera: the program ignores an unplug while a capture device is there.
+        Environment.SetEnvironmentVariable("DSHOW_STAND_IN_CAMERA", "none")
+        File.WriteAllText(pnp, DEVICE)
+        Assert.Equal(12, New clsCommonLogic().getUsbComNumber())
+        Dim frm As New frmMainteApp()
+        Dim captions As New List(Of String)
+        Dim answer As New Timer With {.Interval = 300}
+        Dim giveUp As Integer = 0
+        AddHandler answer.Tick, Sub()
+                                    For Each box As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                        If box IsNot frm Then captions.Add(box.Text) : box.Close()
+                                    Next
+                                    giveUp += 1
+                                    If giveUp > 60 Then frm.Close()
+                                End Sub
+        AddHandler frm.Shown, Sub()
+                                  answer.Start()
+                                  File.WriteAllText(pnp, "#" & DEVICE)
+                              End Sub
+        Application.Run(frm)
+        answer.Dispose()
+        Dim resources As New Resources.ResourceManager("MainteApp.Resources", GetType(frmMainteApp).Assembly)
+        Assert.Equal({resources.GetString("COMMON_MSG_INFO_CAPTION")}, captions.ToArray())
+        Assert.True(giveUp <= 60)
+    End Sub
+
+End Class

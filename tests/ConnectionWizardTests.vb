@@ -9,7 +9,7 @@ Imports Xunit
 ''' that the WMI stand-in announces (stubs/wmi, state file in $WMI_STAND_IN_DIR) and closes the form
 ''' with the port name that Main then stores. And the main window's handling of WM_DEVICECHANGE,
 ''' which the WMI stand-in sends to the window frmMainteApp registers at Load when the device's line
-''' in the state file goes.
+''' appears in the state file: with the port closed, the port found is set for the next command.
 ''' </summary>
 <Collection("stand-in splicer")>
 Public Class ConnectionWizardTests
@@ -27,7 +27,6 @@ Public Class ConnectionWizardTests
     Private Const DEVICE As String = "DeviceID=USB\VID_1B58&PID_0110&MI_02\6&2A3B&0&0002" & vbTab & "Caption=USB Serial Device (COM12)" & vbTab & "ConfigManagerErrorCode=0" & vbLf
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Environment.SetEnvironmentVariable("DSHOW_STAND_IN_CAMERA", Nothing)
         Environment.SetEnvironmentVariable("WMI_STAND_IN_DIR", wmiDir)
         Directory.Delete(dir, True)
     End Sub
@@ -42,31 +41,24 @@ Public Class ConnectionWizardTests
     End Sub
 
     <Fact>
-    Public Sub UnplugWithThePortClosedTellsTheUserAndClosesTheMainWindow()
-        ' With no camera: the program ignores an unplug while a capture device is there.
-        Environment.SetEnvironmentVariable("DSHOW_STAND_IN_CAMERA", "none")
-        File.WriteAllText(pnp, DEVICE)
-        Assert.Equal(12, New clsCommonLogic().getUsbComNumber())
+    Public Sub PluggingInWithThePortClosedSetsTheFoundPortOnTheMainWindow()
+        Dim settings As New clsSettingInfoAccessHelper()
+        Assert.Equal(-1, New clsCommonLogic().getUsbComNumber())
+        settings.setComPortName("")
         Dim frm As New frmMainteApp()
-        Dim captions As New List(Of String)
-        Dim answer As New Timer With {.Interval = 300}
-        Dim giveUp As Integer = 0
-        AddHandler answer.Tick, Sub()
-                                    For Each box As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                        If box IsNot frm Then captions.Add(box.Text) : box.Close()
-                                    Next
-                                    giveUp += 1
-                                    If giveUp > 60 Then frm.Close()
+        Dim watch As New Timer With {.Interval = 300}
+        Dim ticks As Integer = 0
+        AddHandler watch.Tick, Sub()
+                                    ticks += 1
+                                    If settings.getSerialComSettingInfo().portName <> "" OrElse ticks > 60 Then frm.Close()
                                 End Sub
         AddHandler frm.Shown, Sub()
-                                  answer.Start()
-                                  File.WriteAllText(pnp, "#" & DEVICE)
+                                  watch.Start()
+                                  File.WriteAllText(pnp, DEVICE)
                               End Sub
         Application.Run(frm)
-        answer.Dispose()
-        Dim resources As New Resources.ResourceManager("MainteApp.Resources", GetType(frmMainteApp).Assembly)
-        Assert.Equal({resources.GetString("COMMON_MSG_INFO_CAPTION")}, captions.ToArray())
-        Assert.True(giveUp <= 60)
+        watch.Dispose()
+        Assert.Equal("COM12", settings.getSerialComSettingInfo().portName)
     End Sub
 
 End Class

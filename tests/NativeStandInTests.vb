@@ -4,6 +4,7 @@ Imports Xunit
 
 ' common.modIniFile and common.modUtil against the stand-ins for kernel32 (stubs/win32, loaded with
 ' LD_PRELOAD), WMI (stubs/wmi, state file in $WMI_STAND_IN_DIR) and Mono's registry.
+<Collection("stand-in splicer")>
 Public Class NativeStandInTests
     Implements IDisposable
 

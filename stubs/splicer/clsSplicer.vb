@@ -3,8 +3,8 @@
 ''' Answers com_service's commands. Every command is answered "OK" first (or "BUSY" / "COMMAND ERROR"),
 ''' then as its kind asks: a file and its size trailer (FT01/FT11), the data message taken and
 ''' acknowledged (FT00/FT10), text messages up to an end line (MM27/MM09/MM70/MM65/MM19, IP65, FL), or
-''' one text reply. Values set by commands are kept in params.txt of the folder, files sent are stored
-''' in the folder.
+''' one text reply. Values set by commands are kept in params.txt of the folder (program and function
+''' values also in its program CSV files, clsProgramTable), files sent are stored in the folder.
 ''' </summary>
 Public Class clsSplicer
     Public busyPrefixes As String() = {}
@@ -15,6 +15,7 @@ Public Class clsSplicer
     Private ReadOnly folder As clsSplicerFolder
     Private ReadOnly sjis As Text.Encoding = Text.Encoding.GetEncoding("shift-jis")
     Private ReadOnly params As New SortedDictionary(Of String, String)
+    Private ReadOnly programs As clsProgramTable
     ''' <summary>Files received since the last update (PU00) or power off.</summary>
     Private ReadOnly received As New List(Of String)
     ''' <summary>The splicer's clock, set by MM60/UD00, as an offset from this machine's.</summary>
@@ -29,6 +30,7 @@ Public Class clsSplicer
         Me.link = link
         Me.folder = folder
         Me.firmware = firmware
+        programs = New clsProgramTable(folder)
         Dim saved As String = folder.fullPath("params.txt")
         For Each line As String In IO.File.ReadAllLines(If(IO.File.Exists(saved), saved, IO.Path.Combine(folder.dataDir, "params.txt")))
             If line.Contains("=") AndAlso Not line.StartsWith("#") Then params(line.Substring(0, line.IndexOf("="c))) = line.Substring(line.IndexOf("="c) + 1)
@@ -119,19 +121,25 @@ Public Class clsSplicer
             Case group = "SP" AndAlso command.Length >= 7
                 ' SP0nnnn reads, SP1nnnnvvvv writes a function setting.
                 Dim key As String = "SP:" & command.Substring(3, 4)
-                If command(2) = "1"c Then setParam(key, command.Substring(7))
-                Return "SP" & command(2) & "E0:" & command.Substring(3, 4) & "=" & getParam(key, "0000")
+                If command(2) = "1"c Then setParam(key, command.Substring(7)) : programs.write("SP", command.Substring(3, 4), command.Substring(7))
+                Return "SP" & command(2) & "E0:" & command.Substring(3, 4) & "=" & If(programs.read("SP", command.Substring(3, 4)), getParam(key, "0000"))
+            Case command.StartsWith("BM1") AndAlso command.Length >= 4
+                ' BM1n<text> sets opening title n.
+                setParam("BM1:" & command(3), command.Substring(4))
+                programs.write("BM1", command.Substring(3, 1), command.Substring(4))
+                Return "BM1E0:" & command(3) & "=" & command.Substring(4)
             Case group = "RM" AndAlso command.Length >= 6
                 ' RM00kk reads, RM01kkvvvv sets a mode value.
                 Dim key As String = "RM:" & command.Substring(4, 2)
                 If op = "01" Then setParam(key, command.Substring(6).Substring(Math.Min(1, command.Length - 6))) : Return "RM01E000"
                 Return "RM00E" & getParam(key, "000")
-            Case group = "FN"
-                ' FN01ppp reads, FN02ppp<name> sets a program name.
+            Case group = "FN", group = "SN", group = "HN"
+                ' FN01ppp reads, FN02ppp<name> sets a splice program name (SN/HN: sleeve and heater names).
                 Dim program As String = command.Substring(4, Math.Min(3, command.Length - 4))
-                If op = "02" Then setParam("FN:" & program, command.Substring(4 + program.Length))
-                If Not params.ContainsKey("FN:" & program) Then Return "FN" & op & "E01"
-                Return "FN" & op & "E0:" & program & "=" & params("FN:" & program)
+                If op = "02" Then setParam(group & ":" & program, command.Substring(4 + program.Length))
+                If op = "02" Then programs.write(group, program, command.Substring(4 + program.Length))
+                If Not params.ContainsKey(group & ":" & program) Then Return group & op & "E01"
+                Return group & op & "E0:" & program & "=" & params(group & ":" & program)
             Case op = "03" AndAlso (group = "SC" OrElse group = "HC") AndAlso command.Length >= 10
                 ' Copies a program: every value and the name of program fff to ttt.
                 Dim from As String = command.Substring(4, 3), [to] As String = command.Substring(7, 3)
@@ -148,7 +156,8 @@ Public Class clsSplicer
                 Dim keyLength As Integer = If(store = "SC01", 5, If(store = "SC04" OrElse store = "HC01", 6, command.Length - 8))
                 Dim key As String = If(isSet, command.Substring(4, keyLength), command.Substring(4))
                 If isSet Then setParam(store & ":" & key, command.Substring(4 + keyLength))
-                Return group & op & "E0:" & key & "=" & getParam(store & ":" & key, "0000")
+                If isSet Then programs.write(store, key, command.Substring(4 + keyLength))
+                Return group & op & "E0:" & key & "=" & If(programs.read(store, key), getParam(store & ":" & key, "0000"))
             Case Else
                 Return statusId(command) & "E00" & getParam("CMD:" & command, "")
         End Select

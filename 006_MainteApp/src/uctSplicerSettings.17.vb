@@ -75,4 +75,35 @@ Partial Public Class uctSplicerSettings
         Next
     End Sub
 
+    ''' <summary>
+    ''' Checks an edited splice program cell of the single-core and multi-core splicers: times, gap
+    ''' and overlap are numbers within the row's minimum (column 2) and maximum (column 3); arc power
+    ''' and arc center are "Standard+n" / "Standard-n" with a whole n within the same offsets; the
+    ''' splice ID name has at most SPLICE_ID_NAME_MAX characters. Other rows are not checked.
+    ''' </summary>
+    Private Sub spliceProgramValidatingProcess(ByVal dgv As DataGridView, ByVal e As DataGridViewCellValidatingEventArgs)
+        Dim key As String = dgv.Item(0, e.RowIndex).Value.ToString
+        Select Case key
+            Case FUSION_TIME, PREFUSION_TIME, ARC_GAP, OVER_LAP
+                If Not IsNumeric(e.FormattedValue.ToString) OrElse
+                    Convert.ToDouble(e.FormattedValue) < Convert.ToDouble(dgv.Item(SP_MIN_VALUE_COL_NUM, e.RowIndex).Value) OrElse
+                    Convert.ToDouble(dgv.Item(SP_MAX_VALUE_COL_NUM, e.RowIndex).Value) < Convert.ToDouble(e.FormattedValue) Then
+                    e.Cancel = True
+                End If
+            Case ARC_POWER, ARC_CENTER
+                Dim sValue As String = e.FormattedValue.ToString
+                Dim sOffset As String = sValue.Replace(STANDARD, "")
+                If Not (sValue.StartsWith(STANDARD & "+") OrElse sValue.StartsWith(STANDARD & "-")) OrElse Not IsNumeric(sOffset) OrElse
+                    IsDecimal(Val(sOffset)) OrElse
+                    Val(sOffset) < Val(dgv.Item(SP_MIN_VALUE_COL_NUM, e.RowIndex).Value.ToString.Replace(STANDARD, "")) OrElse
+                    Val(dgv.Item(SP_MAX_VALUE_COL_NUM, e.RowIndex).Value.ToString.Replace(STANDARD, "")) < Val(sOffset) Then
+                    e.Cancel = True
+                End If
+            Case SPLICE_ID_NAME
+                If SPLICE_ID_NAME_MAX < e.FormattedValue.ToString.Length Then
+                    e.Cancel = True
+                End If
+        End Select
+    End Sub
+
 End Class

@@ -293,14 +293,16 @@ Partial Public Class uctSplicerSettings
             ''----------------------------------------------------------------------
             ''Validating process
             ''----------------------------------------------------------------------
-            If e.RowIndex = senderGrid.NewRowIndex OrElse Not senderGrid.IsCurrentCellDirty Then
+            ' Mono never sets IsCurrentCellDirty: an edited text that differs from the shown one is a change too.
+            If e.RowIndex = senderGrid.NewRowIndex OrElse (Not senderGrid.IsCurrentCellDirty AndAlso
+                Object.Equals(senderGrid(e.ColumnIndex, e.RowIndex).EditedFormattedValue, senderGrid(e.ColumnIndex, e.RowIndex).FormattedValue)) Then
                 Return
             End If
 
             If frm.is71CPlus Then
                 spliceProgramValidatingProcessPlus(senderGrid, e)
             Else
-                uctSplicerSettings_T72.spliceProgramValidatingProcess(senderGrid, e)
+                spliceProgramValidatingProcess(senderGrid, e)
             End If
 
             ''----------------------------------------------------------------------
@@ -380,7 +382,9 @@ Partial Public Class uctSplicerSettings
             ''----------------------------------------------------------------------
             ''Validating process
             ''----------------------------------------------------------------------
-            If e.RowIndex = senderGrid.NewRowIndex OrElse Not senderGrid.IsCurrentCellDirty Then
+            ' Mono never sets IsCurrentCellDirty: an edited text that differs from the shown one is a change too.
+            If e.RowIndex = senderGrid.NewRowIndex OrElse (Not senderGrid.IsCurrentCellDirty AndAlso
+                Object.Equals(senderGrid(e.ColumnIndex, e.RowIndex).EditedFormattedValue, senderGrid(e.ColumnIndex, e.RowIndex).FormattedValue)) Then
                 Return
             End If
 
@@ -404,7 +408,9 @@ Partial Public Class uctSplicerSettings
             ''----------------------------------------------------------------------
             ''Validating process
             ''----------------------------------------------------------------------
-            If e.RowIndex = senderGrid.NewRowIndex OrElse Not senderGrid.IsCurrentCellDirty Then
+            ' Mono never sets IsCurrentCellDirty: an edited text that differs from the shown one is a change too.
+            If e.RowIndex = senderGrid.NewRowIndex OrElse (Not senderGrid.IsCurrentCellDirty AndAlso
+                Object.Equals(senderGrid(e.ColumnIndex, e.RowIndex).EditedFormattedValue, senderGrid(e.ColumnIndex, e.RowIndex).FormattedValue)) Then
                 Return
             End If
 

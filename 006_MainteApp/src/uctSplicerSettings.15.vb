@@ -62,7 +62,7 @@ Partial Public Class uctSplicerSettings
                 ' becomes "Standard+0", and -3 becomes "Standard-3". A non-numeric value makes
                 ' Convert.ToInt32 throw.
                 If 0 <= Convert.ToInt32(copyDataInfo.sArcPowerVal) Then
-                    Me.dgvSpliceProgram("col" + curColNum.ToString, Row.Index).Value = "Standard" + "+" + copyDataInfo.sArcPowerVal
+                    Me.dgvSpliceProgram("col" + curColNum.ToString, Row.Index).Value = "Standard" + "+" + Convert.ToInt32(copyDataInfo.sArcPowerVal).ToString
                 Else
                     Me.dgvSpliceProgram("col" + curColNum.ToString, Row.Index).Value = "Standard" + copyDataInfo.sArcPowerVal
                 End If
@@ -74,7 +74,7 @@ Partial Public Class uctSplicerSettings
                 Me.dgvSpliceProgram("col" + curColNum.ToString, Row.Index).Value = Me.dgvSpliceProgram(sCopyHeaderName, Row.Index).Value
             ElseIf Row.Cells(0).Value.ToString = ARC_CENTER Then
                 If 0 <= Convert.ToInt32(copyDataInfo.sArcCenterVal) Then
-                    Me.dgvSpliceProgram("col" + curColNum.ToString, Row.Index).Value = "Standard" + "+" + copyDataInfo.sArcCenterVal
+                    Me.dgvSpliceProgram("col" + curColNum.ToString, Row.Index).Value = "Standard" + "+" + Convert.ToInt32(copyDataInfo.sArcCenterVal).ToString
                 Else
                     Me.dgvSpliceProgram("col" + curColNum.ToString, Row.Index).Value = "Standard" + copyDataInfo.sArcCenterVal
                 End If

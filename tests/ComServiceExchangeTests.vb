@@ -11,12 +11,18 @@ Imports Xunit
 Public Class SplicerOnPty
     Implements IDisposable
 
-    Public ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "splicer_" & Process.GetCurrentProcess().Id)
+    Public ReadOnly folder As String
     Public ReadOnly setting As New clsComFusionSplicer.structSerialPortSettings
     Private ReadOnly socat As Process
     Private ReadOnly splicer As Process
 
     Public Sub New()
+        Me.New("73X000000123")
+    End Sub
+
+    ''' <summary>The stand-in with another serial number (its first two characters are the type), in a folder of its own.</summary>
+    Protected Sub New(ByVal serial As String)
+        folder = Path.Combine(Path.GetTempPath(), "splicer_" & Process.GetCurrentProcess().Id & If(serial = "73X000000123", "", "_" & serial))
         If Not ("" & Environment.GetEnvironmentVariable("LD_PRELOAD")).Contains("ptyshim") Then
             Throw New InvalidOperationException("Run the tests with LD_PRELOAD naming stubs/ptyshim/ptyshim.so " &
                 "(gcc -shared -fPIC -o stubs/ptyshim/ptyshim.so stubs/ptyshim/ptyshim.c -ldl).")
@@ -27,7 +33,7 @@ Public Class SplicerOnPty
         waitFor(Function() File.Exists(near) AndAlso File.Exists(far))
         Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "splicer.exe")
         splicer = Process.Start(New ProcessStartInfo("mono", """" & exe & """ --port " & far & " --dir " & Path.Combine(folder, "files") &
-                                " --serial 73X000000123 --busy MM999 --error XX") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                                " --serial " & serial & " --busy MM999 --error XX") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Dim ready As New Threading.ManualResetEvent(False)
         AddHandler splicer.OutputDataReceived, Sub(sender, e) If e.Data IsNot Nothing AndAlso e.Data.StartsWith("splicer ") Then ready.Set()
         splicer.BeginOutputReadLine()

@@ -27,7 +27,7 @@ Public Module SplicerSettingsPage
         Dim settings As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Fusion Splicer Maintenance Tool")
         Directory.CreateDirectory(settings)
         File.WriteAllText(Path.Combine(settings, "app_setting.conf"),
-                          "[APP_SETTING]" & vbCrLf & "CENTER_SERVICE_PERMISSION=False" & vbCrLf &
+                          "[APP_SETTING]" & vbCrLf & "CENTER_SERVICE_PERMISSION=False" & vbCrLf & "FUSION_SPLICER_VARIANT=OTHER" & vbCrLf &
                           "[SERIAL_COM]" & vbCrLf & "PORT_NAME=" & splicer.setting.portName & vbCrLf)
         ' The port of another stand-in may still be open.
         Call New com_service.clsComFusionSplicer().close()

@@ -4,7 +4,7 @@ Imports MainteApp
 Imports Xunit
 
 ''' <summary>The stand-in splicer as a generic single-core splicer (a 71C, type 09).</summary>
-Public Class GenericSplicerOnPty
+Public Class Type09SplicerOnPty
     Inherits SplicerOnPty
     Public Sub New()
         MyBase.New("09X000000123")
@@ -111,11 +111,11 @@ End Module
 
 <Collection("stand-in splicer")>
 Public Class SplicerSettingsGenericTests
-    Implements IClassFixture(Of GenericSplicerOnPty)
+    Implements IClassFixture(Of Type09SplicerOnPty)
 
     Private ReadOnly splicer As SplicerOnPty
 
-    Public Sub New(ByVal splicer As GenericSplicerOnPty)
+    Public Sub New(ByVal splicer As Type09SplicerOnPty)
         Me.splicer = splicer
     End Sub
 

@@ -17,12 +17,12 @@ Public Class SplicerOnPty
     Private ReadOnly splicer As Process
 
     Public Sub New()
-        Me.New("73X000000123", "--busy MM999 --error XX")
+        Me.New("73X000000123")
     End Sub
 
     ''' <summary>The stand-in with another serial number (its first two characters are its type) and options, in a folder of its own.</summary>
-    Protected Sub New(ByVal serialNo As String, ByVal options As String, Optional ByVal folderPrefix As String = "splicer_")
-        folder = Path.Combine(Path.GetTempPath(), folderPrefix & Process.GetCurrentProcess().Id)
+    Protected Sub New(ByVal serialNo As String, Optional ByVal options As String = "--busy MM999 --error XX", Optional ByVal folderPrefix As String = "splicer_")
+        folder = Path.Combine(Path.GetTempPath(), folderPrefix & serialNo & "_" & Process.GetCurrentProcess().Id)
         If Not ("" & Environment.GetEnvironmentVariable("LD_PRELOAD")).Contains("ptyshim") Then
             Throw New InvalidOperationException("Run the tests with LD_PRELOAD naming stubs/ptyshim/ptyshim.so " &
                 "(gcc -shared -fPIC -o stubs/ptyshim/ptyshim.so stubs/ptyshim/ptyshim.c -ldl).")

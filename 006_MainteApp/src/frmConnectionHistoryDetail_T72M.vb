@@ -230,6 +230,7 @@ Public Class frmConnectionHistoryDetail_T72M
             ' Only the first grid auto-sizes its columns.
             .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
             .AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
+            fitRowsToFont(Me.dgvConnectionHistory)
         End With
         With Me.dgvConnectionHistory2
             For Each column As DataGridViewColumn In .Columns
@@ -237,6 +238,7 @@ Public Class frmConnectionHistoryDetail_T72M
             Next column
             .Font = New System.Drawing.Font("メイリオ", 7)
             .AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
+            fitRowsToFont(Me.dgvConnectionHistory2)
         End With
 
         '画像ファイルがある場合

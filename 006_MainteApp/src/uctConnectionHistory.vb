@@ -371,6 +371,7 @@ Public Class uctConnectionHistory
             dgvConnectionHistory.Rows.Add(row)
 
         Next
+        fitRowsToFont(dgvConnectionHistory)
 
     End Sub
 
@@ -421,6 +422,7 @@ Public Class uctConnectionHistory
             dgvConnectionHistory.Rows.Add(row)
 
         Next
+        fitRowsToFont(dgvConnectionHistory)
 
     End Sub
 
@@ -469,6 +471,7 @@ Public Class uctConnectionHistory
             dgvConnectionHistory.Rows.Add(row)
 
         Next
+        fitRowsToFont(dgvConnectionHistory)
 
     End Sub
 
@@ -526,6 +529,7 @@ Public Class uctConnectionHistory
             End With
 
         Next
+        fitRowsToFont(dgvConnectionHistory)
 
     End Sub
 

@@ -2,19 +2,22 @@
 ''' <summary>
 ''' Answers com_service's commands. Every command is answered "OK" first (or "BUSY" / "COMMAND ERROR"),
 ''' then as its kind asks: a file and its size trailer (FT01/FT11), the data message taken and
-''' acknowledged (FT00/FT10), text messages up to an end line (MM27/MM09/MM70/MM65/MM19, IP65, FL), or
-''' one text reply. Values set by commands are kept in params.txt of the folder, files sent are stored
-''' in the folder.
+''' acknowledged (FT00/FT10), text messages up to an end line (MM27/MM70/MM65/MM19, IP65, FL), the status line and the line of MM09, or
+''' one text reply. Values set by commands are kept in params.txt of the folder (program and function
+''' values also in its program CSV files, clsProgramTable), files sent are stored in the folder.
 ''' </summary>
 Public Class clsSplicer
     Public busyPrefixes As String() = {}
     Public errorPrefixes As String() = {}
     Public firmware As String
+    ''' <summary>The SpliceProgramPlus.csv the 72C family keeps in step with the values written (else Nothing).</summary>
+    Public settingsFile As clsSpliceProgramPlus
 
     Private ReadOnly link As clsLink
     Private ReadOnly folder As clsSplicerFolder
     Private ReadOnly sjis As Text.Encoding = Text.Encoding.GetEncoding("shift-jis")
     Private ReadOnly params As New SortedDictionary(Of String, String)
+    Private ReadOnly programs As clsProgramTable
     ''' <summary>Files received since the last update (PU00) or power off.</summary>
     Private ReadOnly received As New List(Of String)
     ''' <summary>The splicer's clock, set by MM60/UD00, as an offset from this machine's.</summary>
@@ -31,6 +34,7 @@ Public Class clsSplicer
     Public Sub New(ByVal link As clsLink, ByVal folder As clsSplicerFolder, ByVal firmware As String)
         Me.link = link
         Me.folder = folder
+        programs = New clsProgramTable(folder)
         Dim saved As String = folder.fullPath("params.txt")
         For Each line As String In IO.File.ReadAllLines(If(IO.File.Exists(saved), saved, IO.Path.Combine(folder.dataDir, "params.txt")))
             If line.Contains("=") AndAlso Not line.StartsWith("#") Then params(line.Substring(0, line.IndexOf("="c))) = line.Substring(line.IndexOf("="c) + 1)
@@ -83,11 +87,14 @@ Public Class clsSplicer
                     answer(line & vbCrLf)
                 Next
                 answer("FLE00" & vbCrLf)
-            Case "MM27", "MM09", "MM70", "MM65", "MM19"
+            Case "MM09"
+                imageLine(command)
+            Case "MM27", "MM70", "MM65", "MM19"
                 measure(kind, command)
             Case "IP65"
                 answer("IP65E0:" & String.Join(",", Enumerable.Range(0, 8).Select(Function(i) (20 + 3 * i).ToString("+00000"))) & vbCrLf)
             Case Else
+                If settingsFile IsNot Nothing Then settingsFile.apply(command)
                 answer(reply(command))
         End Select
     End Sub
@@ -114,6 +121,8 @@ Public Class clsSplicer
                 Dim path As String = folder.fullPath("splicedataPlus.csv")
                 If Not IO.File.Exists(path) Then Return "MM54E11"
                 Dim data As Byte() = IO.File.ReadAllBytes(path)
+                ' Only the header and units rows: no splice data.
+                If IO.File.ReadAllLines(path).Count(Function(l) l <> "") <= 2 Then Return "MM54E10"
                 Return "MM54E00" & data.Length.ToString("X8") & xor8(data).ToString("X2")
             Case command Like "MM88[1-6]"
                 ' The version of one part (kernel, RFS, application, font, -, u-boot), set by an update.
@@ -124,26 +133,53 @@ Public Class clsSplicer
                 Return "MM51E000001" & count.ToString("0000")
             Case command.StartsWith("PU00")
                 Return update(command)
+            Case group = "AT" OrElse command = "AF1"
+                ' AT10ppp00 starts a splice of program ppp, or an arc test in arc test mode (RM:03=016),
+                ' and arcs unless stop before arcing (SP:0001) is on; AT3 continues with the arc, AF1
+                ' arcs once more, AT2 ends.
+                If command.StartsWith("AT1") Then setParam("AT:program", command.Substring(4, Math.Min(3, command.Length - 4)))
+                If command.StartsWith("AT3") OrElse command = "AF1" OrElse (command.StartsWith("AT1") AndAlso getParam("SP:0001", "0000") <> "0001") Then
+                    arc(command = "AF1")
+                End If
+                Return statusId(command) & "E00"
+            Case command.StartsWith("TD00")
+                ' The result of the last arc test, line by line, ended by its status line.
+                If Not params.ContainsKey("TD:arcs") Then Return "TD00E01" & vbCrLf
+                Dim rnd As New Random(CInt(params("TD:arcs")))
+                Return "Program: " & getParam("AT:program", "") & vbCrLf & "Arc Count: " & params("TD:arcs") & vbCrLf &
+                       "Arc Center: " & rnd.Next(-8, 9) & " um" & vbCrLf & "Arc Power: " & rnd.Next(-3, 4).ToString("+0;-0;0") & " bit" & vbCrLf &
+                       "TD00E00" & vbCrLf
+            Case command.StartsWith("MM73")
+                ' The proof test passes.
+                Return "MM73E0"
             Case command.StartsWith("PO00")
                 received.Clear()
                 params("MM53:login") = "0"
+                setParam("PO:count", (CInt(getParam("PO:count", "0")) + 1).ToString())
                 Return "PO00E00"
             Case group = "SP" AndAlso command.Length >= 7
                 ' SP0nnnn reads, SP1nnnnvvvv writes a function setting.
                 Dim key As String = "SP:" & command.Substring(3, 4)
-                If command(2) = "1"c Then setParam(key, command.Substring(7))
-                Return "SP" & command(2) & "E0:" & command.Substring(3, 4) & "=" & getParam(key, "0000")
+                If command(2) = "1"c Then setParam(key, command.Substring(7)) : programs.write("SP", command.Substring(3, 4), command.Substring(7))
+                Return "SP" & command(2) & "E0:" & command.Substring(3, 4) & "=" & If(programs.read("SP", command.Substring(3, 4)), getParam(key, "0000"))
+            Case command.StartsWith("BM1") AndAlso command.Length >= 4
+                ' BM1n<text> sets opening title n.
+                setParam("BM1:" & command(3), command.Substring(4))
+                programs.write("BM1", command.Substring(3, 1), command.Substring(4))
+                Return "BM1E0:" & command(3) & "=" & command.Substring(4)
             Case group = "RM" AndAlso command.Length >= 6
                 ' RM00kk reads, RM01kkvvvv sets a mode value.
                 Dim key As String = "RM:" & command.Substring(4, 2)
                 If op = "01" Then setParam(key, command.Substring(6).Substring(Math.Min(1, command.Length - 6))) : Return "RM01E000"
                 Return "RM00E" & getParam(key, "000")
-            Case group = "FN"
-                ' FN01ppp reads, FN02ppp<name> sets a program name.
+            Case {"FN", "SB", "HN", "HB", "SN"}.Contains(group)
+                ' FN01ppp reads, FN02ppp<name> sets a program name; SB (abbreviated splice name), HN/HB
+                ' (heater name, abbreviated) and SN (sleeve name) likewise.
                 Dim program As String = command.Substring(4, Math.Min(3, command.Length - 4))
-                If op = "02" Then setParam("FN:" & program, command.Substring(4 + program.Length))
-                If Not params.ContainsKey("FN:" & program) Then Return "FN" & op & "E01"
-                Return "FN" & op & "E0:" & program & "=" & params("FN:" & program)
+                If op = "02" Then setParam(group & ":" & program, command.Substring(4 + program.Length))
+                If op = "02" Then programs.write(group, program, command.Substring(4 + program.Length))
+                If Not params.ContainsKey(group & ":" & program) Then Return group & op & "E01"
+                Return group & op & "E0:" & program & "=" & params(group & ":" & program)
             Case op = "03" AndAlso (group = "SC" OrElse group = "HC") AndAlso command.Length >= 10
                 ' Copies a program: every value and the name of program fff to ttt.
                 Dim from As String = command.Substring(4, 3), [to] As String = command.Substring(7, 3)
@@ -160,15 +196,32 @@ Public Class clsSplicer
                 Dim keyLength As Integer = If(store = "SC01", 5, If(store = "SC04" OrElse store = "HC01", 6, If(group = "MC", 4, command.Length - 8)))
                 Dim key As String = If(isSet, command.Substring(4, keyLength), command.Substring(4))
                 If isSet Then setParam(store & ":" & key, command.Substring(4 + keyLength))
-                Return group & op & "E0:" & key & "=" & getParam(store & ":" & key, "0000")
+                If isSet Then programs.write(store, key, command.Substring(4 + keyLength))
+                Return group & op & "E0:" & key & "=" & If(programs.read(store, key), getParam(store & ":" & key, "0000"))
             Case Else
                 Return statusId(command) & "E00" & getParam("CMD:" & command, "")
         End Select
     End Function
 
     ''' <summary>
+    ''' One arc, counted (AT:arcs). In arc test mode it is the arc test that TD00 reports; otherwise it
+    ''' gives the splice its estimated loss (IP080's reply, in thousandths of a dB), which a re-arc halves.
+    ''' </summary>
+    Private Sub arc(ByVal rearc As Boolean)
+        Dim arcs As Integer = CInt(getParam("AT:arcs", "0")) + 1
+        setParam("AT:arcs", arcs.ToString())
+        If getParam("RM:03", "000") = "016" Then
+            setParam("TD:arcs", arcs.ToString())
+        ElseIf rearc Then
+            setParam("CMD:IP080", (CInt(getParam("CMD:IP080", "0")) \ 2).ToString("00000"))
+        Else
+            setParam("CMD:IP080", New Random(arcs).Next(5, 120).ToString("00000"))
+        End If
+    End Sub
+
+    ''' <summary>
     ''' The status prefix of a reply: the letters and two digits ("MM181" -> "MM18", "TD00"), one digit
-    ''' for the AT/AF/RF groups ("AT1000100" -> "AT1"), three for MM8xx/MM9xx ("MM999") but MM93x.
+    ''' for the AT/AF groups ("AT1000100" -> "AT1"), none for RF ("RF1001" -> "RF"), three for MM8xx/MM9xx ("MM999") but MM93x.
     ''' </summary>
     Private Function statusId(ByVal command As String) As String
         Dim letters As Integer = 0
@@ -176,7 +229,8 @@ Public Class clsSplicer
             letters += 1
         End While
         Dim digits As Integer = 2
-        If {"AT", "AF", "RF"}.Contains(command.Substring(0, letters)) Then digits = 1
+        If {"AT", "AF"}.Contains(command.Substring(0, letters)) Then digits = 1
+        If command.StartsWith("RF") Then digits = 0
         If command.StartsWith("MM8") OrElse command.StartsWith("MM9") Then digits = 3
         If command.StartsWith("MM93") Then digits = 2 ' MM931 -> MM93E0, as the software update page reads it
         Return command.Substring(0, Math.Min(command.Length, letters + digits))
@@ -219,11 +273,19 @@ Public Class clsSplicer
     ''' <summary>A measurement reported line by line, ended by its status line.</summary>
     Private Sub measure(ByVal kind As String, ByVal command As String)
         Dim rnd As New Random(command.GetHashCode())
-        Dim lines As Integer = If(kind = "MM09", 1, 3)
+        Dim lines As Integer = 3
         For i As Integer = 1 To lines
             answer(String.Join(",", Enumerable.Range(0, 9).Select(Function(n) rnd.Next(100, 240).ToString())) & vbCrLf)
         Next
         answer(kind & If(kind = "MM65", "E0", "E00") & vbCrLf)
+    End Sub
+
+    ''' <summary>MM09: the status line, then the luminance of 752 pixels along the sampling line as "n=value"
+    ''' pairs on one line: bright background, the fibre's dark shadow with its bright core in the middle.</summary>
+    Private Sub imageLine(ByVal command As String)
+        Dim rnd As New Random(command.GetHashCode())
+        Dim pairs = Enumerable.Range(0, 752).Select(Function(i) i & "=" & (If(i < 160 OrElse i > 350, 200, If(Math.Abs(i - 255) < 20, 220, 30)) + rnd.Next(0, 6)))
+        answer("MM09E00" & vbCrLf & String.Join(",", pairs) & vbCrLf)
     End Sub
 
     Private Sub sendFile(ByVal relPath As String, ByVal kind As String, ByVal sizeDigits As Integer)

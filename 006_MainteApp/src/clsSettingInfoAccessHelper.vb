@@ -46,7 +46,7 @@ Public Class clsSettingInfoAccessHelper
 			settingInfo.fixedMainteAppInfo.videoCodec = clsApplicationIniUtil.getVideoCodec(applicationSettingFilePath, settingInfo.fixedMainteAppInfo.videoCodec)
 			' ベースURL
 			settingInfo.fixedMainteAppInfo.baseUrl = clsApplicationIniUtil.getBaseUri(applicationSettingFilePath, settingInfo.fixedMainteAppInfo.baseUrl)
-			settingInfo.fixedMainteAppInfo.captureDevice = settingInfo.fixedMainteAppInfo.captureDevice
+			settingInfo.fixedMainteAppInfo.captureDevice = clsApplicationIniUtil.getCaptureDevice(applicationSettingFilePath, settingInfo.fixedMainteAppInfo.captureDevice)
 			' COMデバイス名
 			settingInfo.fixedMainteAppInfo.comDevice = clsApplicationIniUtil.getComDeviceName(applicationSettingFilePath, settingInfo.fixedMainteAppInfo.comDevice)
 

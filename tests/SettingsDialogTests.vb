@@ -151,6 +151,31 @@ Public Class SettingsDialogTests
     End Sub
 
     <Fact>
+    Public Sub SystemProxyButtonTakesTheHttpEntryOfTheInternetSettings()
+        Const keyName As String = "Software\Microsoft\Windows\CurrentVersion\Internet Settings"
+        Using key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(keyName)
+            Dim oldServer = key.GetValue("ProxyServer")
+            Dim oldEnable = key.GetValue("ProxyEnable")
+            Try
+                key.SetValue("ProxyServer", "http=proxy.example:3128;https=secure.example:443;")
+                key.SetValue("ProxyEnable", 1, Microsoft.Win32.RegistryValueKind.DWord)
+                withSettings("PROXY_ENABLED=True" & vbCrLf & "PROXY_URI=old.example:8080" & vbCrLf & "CENTER_SERVICE_PERMISSION=False" & vbCrLf,
+                             Sub(helper, confPath)
+                                 Using settings As New frmSettings(New frmMainteApp())
+                                     Assert.Equal("old.example", ctl(Of TextBox)(settings, "txtProxyServerAddress").Text)
+                                     Assert.Empty(click(settings, "btnProxy_Click"))
+                                     Assert.Equal("proxy.example", ctl(Of TextBox)(settings, "txtProxyServerAddress").Text)
+                                     Assert.Equal("3128", ctl(Of TextBox)(settings, "txtProxyPort").Text)
+                                 End Using
+                             End Sub)
+            Finally
+                If oldServer Is Nothing Then key.DeleteValue("ProxyServer", False) Else key.SetValue("ProxyServer", oldServer)
+                If oldEnable Is Nothing Then key.DeleteValue("ProxyEnable", False) Else key.SetValue("ProxyEnable", oldEnable)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CaptureDeviceChosenInTheDialogIsReadBackAtTheNextStart()
         withSettings("CAPTURE_DEVICE=Unplugged Camera" & vbCrLf & "CENTER_SERVICE_PERMISSION=False" & vbCrLf,
                      Sub(helper, confPath)

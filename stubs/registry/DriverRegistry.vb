@@ -4,6 +4,9 @@
 ' Mono keeps HKLM under /etc/mono/registry/LocalMachine (needs write access there).
 '   mono DriverRegistry.exe <Version>   entry with that Version (16842752 = the current driver)
 '   mono DriverRegistry.exe none        no entry (the Uninstall key itself is kept)
+' It also stands in for the user's Internet Settings proxy (HKCU\Software\Microsoft\Windows\
+' CurrentVersion\Internet Settings, under ~/.mono/registry), which frmSettings' btnProxy reads:
+'   mono DriverRegistry.exe proxy <ProxyServer> <ProxyEnable>   e.g. proxy http=10.0.0.1:3128 1
 Imports Microsoft.Win32
 
 Module DriverRegistry
@@ -12,8 +15,15 @@ Module DriverRegistry
 
     Function Main(args As String()) As Integer
         Dim version As Integer
+        If args.Length = 3 AndAlso args(0) = "proxy" AndAlso Integer.TryParse(args(2), version) Then
+            Using settings As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings")
+                settings.SetValue("ProxyServer", args(1), RegistryValueKind.String)
+                settings.SetValue("ProxyEnable", version, RegistryValueKind.DWord)
+            End Using
+            Return 0
+        End If
         If args.Length <> 1 OrElse Not (args(0) = "none" OrElse Integer.TryParse(args(0), version)) Then
-            Console.Error.WriteLine("usage: mono DriverRegistry.exe <Version> | none")
+            Console.Error.WriteLine("usage: mono DriverRegistry.exe <Version> | none | proxy <ProxyServer> <ProxyEnable>")
             Return 2
         End If
         Using uninstall As RegistryKey = Registry.LocalMachine.CreateSubKey(UninstallKey)

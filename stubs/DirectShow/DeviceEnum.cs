@@ -3,7 +3,8 @@
 // CLSID_VideoInputDeviceCategory and one video compressor, "Microsoft Windows Media Video 9", in
 // CLSID_VideoCompressorCategory (both names are the program's default settings); other
 // categories are empty. With DSHOW_STAND_IN_CAMERA=none in the environment the machine has no
-// camera (the video input category is empty too).
+// camera (the video input category is empty too); with any other value it has a second camera of
+// that name.
 using System;
 using System.Collections.Generic;
 using DShowLib;
@@ -15,10 +16,12 @@ namespace DSInterface
         public int CreateClassEnumerator(ref Guid clsidDeviceClass, out IEnumMoniker ppEnumMoniker, int dwFlags)
         {
             List<DeviceMoniker> Devices = new List<DeviceMoniker>();
-            if (clsidDeviceClass == new Guid(DSConst.FilterCategoryGUID.CLSID_VideoInputDeviceCategory)
-                && Environment.GetEnvironmentVariable("DSHOW_STAND_IN_CAMERA") != "none")
+            string camera = Environment.GetEnvironmentVariable("DSHOW_STAND_IN_CAMERA");
+            if (clsidDeviceClass == new Guid(DSConst.FilterCategoryGUID.CLSID_VideoInputDeviceCategory) && camera != "none")
             {
                 Devices.Add(new DeviceMoniker("USB Video Device", () => new VideoInputDevice()));
+                if (!string.IsNullOrEmpty(camera))
+                    Devices.Add(new DeviceMoniker(camera, () => new VideoInputDevice()));
             }
             else if (clsidDeviceClass == new Guid(DSConst.FilterCategoryGUID.CLSID_VideoCompressorCategory))
             {

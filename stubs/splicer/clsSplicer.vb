@@ -105,6 +105,7 @@ Public Class clsSplicer
                     Return command.Substring(0, 4) & "E01"
                 End If
                 clockOffset = t - Now
+                setParam("clock:" & command.Substring(0, 4), t.ToString("yyyy/MM/dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture))
                 Return command.Substring(0, 4) & "E00"
             Case command.StartsWith("MM54")
                 ' Makes the splice data file fetched next by FT110splicedataPlus.csv and gives its size.

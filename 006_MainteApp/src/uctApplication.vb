@@ -979,7 +979,7 @@ Public Class uctApplication
                     Else
                         ' A leading NUL character is removed from the first field before the date
                         ' is handled.
-                        If row(0).StartsWith(vbNullChar) Then
+                        If row(0).StartsWith(vbNullChar, StringComparison.Ordinal) Then
                             row(0) = row(0).Substring(1)
                         End If
 

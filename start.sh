@@ -6,7 +6,7 @@
 # the program's folder, writes app_setting.conf when absent, runs `mono MainteApp.exe`, and stops
 # the stand-ins when the program ends.
 #   ./start.sh [--serial SN] [--firmware VER] [--variant OTHER|ST_U7C|ST_T72C] [--usb 2.0|1.1] [--com N]
-#              [--busy PREFIXES] [--splices N] [--server [PORT]] [--server-set KEY=VALUE]...
+#              [--busy PREFIXES] [--splices N] [--bid BID] [--server [PORT]] [--server-set KEY=VALUE]...
 #              [--unplugged | --plug-after S] [--driver-missing] [--no-camera]
 # --serial   the splicer's 12-character serial number; its first two characters are its type (39X000000001)
 # --firmware its firmware version, the reply to MM888 (1.30)
@@ -16,6 +16,7 @@
 # --com      the COM port number of the splicer's USB serial device (3)
 # --busy     the stand-in splicer answers BUSY to commands starting with one of these (comma-separated) prefixes
 # --splices  the splice records the stand-in splicer holds, written anew (12 when not given; 0: an empty history)
+# --bid      the 16-character BID in the stand-in splicer's identification data, written anew (B<serial>000)
 # --server   online: starts the server stand-in (stubs/server) on 127.0.0.1:PORT (8080) and writes
 #            BASE_URI=http://127.0.0.1:PORT/ and CENTER_SERVICE_PERMISSION=True to app_setting.conf
 # --server-set  a server.conf line for the server stand-in (repeatable), e.g. 'mainteapl.*=1.001'
@@ -28,7 +29,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 root=$PWD
-serial=39X000000001 firmware=1.30 variant= usb=2.0 com=3 busy=() splices=() server= server_args=() plug_after=0 driver_missing=
+serial=39X000000001 firmware=1.30 variant= usb=2.0 com=3 busy=() splices=() bid=() server= server_args=() plug_after=0 driver_missing=
 while [ $# -gt 0 ]; do
   case "$1" in
     --serial) serial=$2; shift 2 ;;
@@ -38,13 +39,14 @@ while [ $# -gt 0 ]; do
     --com) com=$2; shift 2 ;;
     --busy) busy=(--busy "$2"); shift 2 ;;
     --splices) splices=(--splices "$2"); shift 2 ;;
+    --bid) bid=(--bid "$2"); shift 2 ;;
     --server) server=8080; shift; if [[ ${1:-} =~ ^[0-9]+$ ]]; then server=$1; shift; fi ;;
     --server-set) server_args+=(--set "$2"); shift 2 ;;
     --unplugged) plug_after=never; shift ;;
     --plug-after) plug_after=$2; shift 2 ;;
     --driver-missing) driver_missing=1; shift ;;
     --no-camera) export DSHOW_STAND_IN_CAMERA=none; shift ;;
-    *) sed -n '8,27p' "$0" >&2; exit 2 ;;
+    *) sed -n '8,28p' "$0" >&2; exit 2 ;;
   esac
 done
 case "$variant" in ""|OTHER|ST_U7C|ST_T72C) ;; *) echo "--variant takes OTHER, ST_U7C or ST_T72C" >&2; exit 2 ;; esac
@@ -113,7 +115,7 @@ plug() {
   dev_pids+=($!)
   for _ in $(seq 50); do [ -e "$state/splicer-pty" ] && [ -e "$root/$app/COM$com" ] && break; sleep 0.1; done
   mono stubs/splicer/bin/Debug/splicer.exe --port "$state/splicer-pty" --dir "$files" \
-    --serial "$serial" --firmware "$firmware" --usb "$usb" ${busy[@]+"${busy[@]}"} ${splices[@]+"${splices[@]}"} &
+    --serial "$serial" --firmware "$firmware" --usb "$usb" ${busy[@]+"${busy[@]}"} ${splices[@]+"${splices[@]}"} ${bid[@]+"${bid[@]}"} &
   dev_pids+=($!)
   if [ -s "$pnp" ]; then
     sed -i 's/^#//' "$pnp"

@@ -16,6 +16,8 @@ Public Class clsSplicerFolder
     ''' <summary>Splice records held (--splices); when that is given, the splice data files are written anew.</summary>
     Public splices As Integer = 12
     Public rewriteSplices As Boolean = False
+    ''' <summary>True when --bid is given: the identification files are written anew.</summary>
+    Public rewriteIdentification As Boolean = False
 
     Public Sub New(ByVal root As String, ByVal dataDir As String, ByVal serialNo As String, ByVal bid As String)
         Me.root = root
@@ -48,7 +50,7 @@ Public Class clsSplicerFolder
         IO.Directory.CreateDirectory(root)
         Dim ident As Byte() = identification()
         For Each name As String In {"Splicer1", "Splicer2", "Splicer3", "system_data/Splicer.bin"}
-            put(name, ident, Now)
+            put(name, ident, Now, rewriteIdentification)
         Next
         Dim layout As Integer = If(isType("plus144"), 144, If(isType("mass192"), 192, 94))
         put("splicedata.bin", spliceData(layout, splices), Now, rewriteSplices)

@@ -2,7 +2,7 @@
 ' of a pty pair made by socat, it speaks com_service's block framing and command kinds and holds its
 ' files in a folder built at start (clsSplicerFolder).
 ' Options: --port PATH (required) --dir FOLDER (splicer_files) --serial 12 chars (39X000000001; its
-' first two characters are the type) --bid 16 chars --firmware VER (1.30) --usb 2.0|1.1
+' first two characters are the type) --bid 16 chars (written anew when given) --firmware VER (1.30) --usb 2.0|1.1
 ' --busy [PREFIX,...] (answer BUSY; no list: every command) --error PREFIX,... (answer COMMAND ERROR)
 ' --big-endian (block lengths big-endian, as IS_LITTLE_ENDIAN=False) --splices N (splice records held, 12;
 ' when given, the splice data files are written anew, so 0 empties the history).
@@ -28,6 +28,7 @@ Module modSplicer
         Dim dataDir As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data")
         Dim folder As New clsSplicerFolder(IO.Path.GetFullPath(getOpt(opt, "dir", "splicer_files")), dataDir, serialNo,
                                            getOpt(opt, "bid", ("B" & serialNo).PadRight(16, "0"c)))
+        folder.rewriteIdentification = opt.ContainsKey("bid")
         If opt.ContainsKey("splices") Then folder.splices = CInt(opt("splices")) : folder.rewriteSplices = True
         folder.build()
 

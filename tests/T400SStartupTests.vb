@@ -66,16 +66,26 @@ Public Module StartupRunner
             Call New com_service.clsComFusionSplicer().close()
         End Try
     End Function
+
+    ''' <summary>Forgets the splicer of the run, as a new program knows none.</summary>
+    Public Sub forgetSplicer()
+        Call New clsSettingInfoAccessHelper().setIdentificationData("", "", "", "")
+    End Sub
 End Module
 
 <Collection("stand-in splicer")>
 Public Class T400SStartupTests
+    Implements IDisposable
     Implements IClassFixture(Of T400SWithWrongBid)
 
     Private ReadOnly dev As T400SWithWrongBid
 
     Public Sub New(ByVal dev As T400SWithWrongBid)
         Me.dev = dev
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        forgetSplicer()
     End Sub
 
     <Fact>
@@ -113,12 +123,17 @@ End Class
 
 <Collection("stand-in splicer")>
 Public Class DiagnosticSerialTests
+    Implements IDisposable
     Implements IClassFixture(Of ErrCodeTestSplicer)
 
     Private ReadOnly dev As ErrCodeTestSplicer
 
     Public Sub New(ByVal dev As ErrCodeTestSplicer)
         Me.dev = dev
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        forgetSplicer()
     End Sub
 
     <Fact>

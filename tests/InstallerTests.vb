@@ -21,6 +21,7 @@ Public Class InstallerTests
         File.WriteAllText(Path.Combine(toolDir, "update", "firmware", "package.zip"), "zip")
         Dim exe As String = GetType(clsCustomActionInstaller).Assembly.Location
         Dim saved As String() = {Environment.GetEnvironmentVariable("XDG_CONFIG_HOME"), Environment.GetEnvironmentVariable("ComSpec")}
+        Dim cultures As Globalization.CultureInfo() = {Threading.Thread.CurrentThread.CurrentCulture, Threading.Thread.CurrentThread.CurrentUICulture}
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", appData)
         Environment.SetEnvironmentVariable("ComSpec", Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "stubs", "installerhost", "cmd.sh")))
         Try
@@ -38,6 +39,8 @@ Public Class InstallerTests
         Finally
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", saved(0))
             Environment.SetEnvironmentVariable("ComSpec", saved(1))
+            Threading.Thread.CurrentThread.CurrentCulture = cultures(0)
+            Threading.Thread.CurrentThread.CurrentUICulture = cultures(1)
             Directory.Delete(appData, True)
         End Try
     End Sub

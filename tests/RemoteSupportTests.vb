@@ -125,6 +125,9 @@ Public Class RemoteSupportTests
     End Function
 
     Private Shared Sub closeAll(ByVal frm As frmMainteApp)
+        ' The answering timer would otherwise go on closing the next tests' message boxes.
+        boxTimer?.Dispose()
+        boxTimer = Nothing
         common.modUtil.initFusionSplicerType = common.modUtil.FSType.OTHER
         Call New com_service.clsComFusionSplicer().close()
         frm.Dispose()

@@ -76,7 +76,7 @@ Public Class ComServiceExchangeTests
 
     Private Function run(ByVal command As String, Optional ByVal filePath As String = "", Optional ByVal drive As String = "0") As clsCmdResInfo
         ' Each exchange runs on a new thread, as the program's workers do, and logs into a folder of its own.
-        Dim res As clsCmdResInfo = Nothing
+        Dim res As clsCmdResInfo = Nothing, log As common.clsLogWriter = common.modUtil.pbLogWriter
         Dim worker As New Threading.Thread(
             Sub()
                 common.modUtil.pbLogWriter = New common.clsLogWriter(Path.Combine(splicer.folder, "log" & Threading.Interlocked.Increment(logCount)))
@@ -84,6 +84,7 @@ Public Class ComServiceExchangeTests
             End Sub)
         worker.Start()
         worker.Join()
+        common.modUtil.pbLogWriter = log
         Return res
     End Function
 

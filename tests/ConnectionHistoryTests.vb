@@ -29,32 +29,6 @@ Friend Module ConnectionHistoryTestUtil
     Public Sub Run(ByVal target As Object, ByVal method As String, ParamArray ByVal args As Object())
         target.GetType().GetMethod(method, Flags).Invoke(target, args)
     End Sub
-
-    ''' <summary>Starts the program against the splicer under the variant; the caller ends with Finish.</summary>
-    Public Function Start(ByVal splicer As SplicerOnPty, ByVal fsVariant As String) As frmMainteApp
-        Dim appData As String = Path.Combine(splicer.folder, "appdata")
-        Directory.CreateDirectory(Path.Combine(appData, "Fusion Splicer Maintenance Tool"))
-        File.WriteAllText(Path.Combine(appData, "Fusion Splicer Maintenance Tool", "app_setting.conf"),
-                          "[APP_SETTING]" & vbCrLf & "CENTER_SERVICE_PERMISSION=False" & vbCrLf & "FUSION_SPLICER_VARIANT=" & fsVariant & vbCrLf &
-                          "[SERIAL_COM]" & vbCrLf & "PORT_NAME=" & splicer.setting.portName & vbCrLf)
-        Dim configHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", appData)
-        Try
-            Call New clsSettingInfoAccessHelper().loadIniFile()
-            ' A new process knows no splicer yet (an earlier test's type would be kept over detection).
-            Call New clsSettingInfoAccessHelper().setIdentificationData("", "", "", "")
-            Dim frm As New frmMainteApp()
-            Assert.True(New clsStartupAuthLogic().startupAuth(frm))
-            Return frm
-        Finally
-            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", configHome)
-        End Try
-    End Function
-
-    Public Sub Finish()
-        common.modUtil.initFusionSplicerType = common.modUtil.FSType.OTHER
-        Call New com_service.clsComFusionSplicer().close()
-    End Sub
 End Module
 
 <Collection("stand-in splicer")>
@@ -69,7 +43,7 @@ Public Class ConnectionHistoryTests
 
     ''' <summary>The page with the splicer's history read as the page's worker reads it (FT01010).</summary>
     Private Function ListedPage(ByRef frm As frmMainteApp) As Object
-        frm = Start(splicer, "OTHER")
+        frm = StartProgram(splicer, "OTHER")
         Dim page As Object = Member(frm, "connectionHistoryControl")
         Run(page, "bgwUpdateData_DoWork", Nothing, New DoWorkEventArgs(Nothing))
         Return page
@@ -85,7 +59,7 @@ Public Class ConnectionHistoryTests
             Dim cells As String() = grid.Rows(1).Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.Value)).ToArray()
             Assert.Equal({"0002", Today.AddDays(-1).ToString("dd/MM/yyyy"), "11:07", "Cladding alignment", "DS AUTO", "SPLICE 2"}, cells)
         Finally
-            Finish()
+            EndProgram(Nothing)
         End Try
     End Sub
 
@@ -102,7 +76,7 @@ Public Class ConnectionHistoryTests
             Assert.StartsWith("S/N,Data No.,Date,Time,", lines(0).TrimStart(ChrW(&HFEFF)))
             Assert.Equal("19X000000123,0001," & Today.ToString("dd/MM/yyyy") & ",10:00,Core alignment,SM AUTO,SPLICE 1,0.1,0.2,0.1,0.0,0.0,0.0,0.0,100,0.010", lines(1))
         Finally
-            Finish()
+            EndProgram(Nothing)
         End Try
     End Sub
 
@@ -120,7 +94,7 @@ Public Class ConnectionHistoryTests
                 Assert.Equal("0.3", DirectCast(Member(detail, "lblAngleRight"), Label).Text)
             End Using
         Finally
-            Finish()
+            EndProgram(Nothing)
         End Try
     End Sub
 End Class
@@ -138,7 +112,7 @@ Public Class ConnectionHistoryT72CTests
     <Fact>
     Public Sub T72CListShowsTheSplicerCsvRows()
         Try
-            Dim frm As frmMainteApp = Start(splicer, "ST_T72C")
+            Dim frm As frmMainteApp = StartProgram(splicer, "ST_T72C")
             Dim page As Object = Member(frm, "connectionHistoryControl_T72C_Z2C")
             ' What "Show List" runs for the internal memory: MM540, then FT110splicedataPlus.csv.
             Run(page, "bgwUpdateData_DoWork", Member(page, "bgwUpdateData"), New DoWorkEventArgs(Nothing))
@@ -147,7 +121,7 @@ Public Class ConnectionHistoryT72CTests
             Dim cells As String() = grid.Rows(0).Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.Value)).ToArray()
             Assert.Equal({Today.AddHours(10).ToString("yyyy/MM/dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture), "SM AUTO", "0.01 dB"}, cells)
         Finally
-            Finish()
+            EndProgram(Nothing)
         End Try
     End Sub
 End Class

@@ -33,25 +33,8 @@ Public Class ErrorLogTests
 
     ''' <summary>Starts the program's main form on the splicer and gives its error log page.</summary>
     Private Shared Function startPage(ByVal splicer As SplicerOnPty, ByVal fsVariant As String) As uctErrorLog
-        Dim appData As String = Path.Combine(splicer.folder, "appdata")
-        Directory.CreateDirectory(Path.Combine(appData, "Fusion Splicer Maintenance Tool"))
-        File.WriteAllText(Path.Combine(appData, "Fusion Splicer Maintenance Tool", "app_setting.conf"),
-                          "[APP_SETTING]" & vbCrLf & "CENTER_SERVICE_PERMISSION=False" & vbCrLf & "FUSION_SPLICER_VARIANT=" & fsVariant & vbCrLf &
-                          "[SERIAL_COM]" & vbCrLf & "PORT_NAME=" & splicer.setting.portName & vbCrLf)
-        Dim configHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", appData)
-        Try
-            Dim helper As New clsSettingInfoAccessHelper()
-            ' A program starts knowing no splicer; one test process runs several.
-            helper.setIdentificationData("", "", "", "")
-            helper.loadIniFile()
-            Directory.CreateDirectory(helper.getFixedMainteAppInfo().tempFolderPath)
-            Dim frm As New frmMainteApp()
-            Assert.True(New clsStartupAuthLogic().startupAuth(frm))
-            Return DirectCast(GetType(frmMainteApp).GetField("errorLogControl", Flags).GetValue(frm), uctErrorLog)
-        Finally
-            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", configHome)
-        End Try
+        Dim frm As frmMainteApp = StartProgram(splicer, fsVariant)
+        Return DirectCast(GetType(frmMainteApp).GetField("errorLogControl", Flags).GetValue(frm), uctErrorLog)
     End Function
 
     ''' <summary>What the page's worker does when the page is shown: fetch the log and fill the grid.</summary>
@@ -64,9 +47,7 @@ Public Class ErrorLogTests
     End Sub
 
     Private Shared Sub closeAll(ByVal page As uctErrorLog)
-        common.modUtil.initFusionSplicerType = common.modUtil.FSType.OTHER
-        Call New com_service.clsComFusionSplicer().close()
-        page.FindForm()?.Dispose()
+        EndProgram(page.FindForm())
     End Sub
 
     Private Shared Function grid(ByVal page As uctErrorLog) As DataGridView

@@ -18,22 +18,12 @@ Friend Class ImageHistoryPage
     Public ReadOnly dialogs As New List(Of String)
     Private ReadOnly host As New Form
     Private WithEvents answer As New Timer With {.Interval = 200}
+    ''' <summary>The log writer before the page's own (its folder goes with the splicer's).</summary>
+    Private ReadOnly log As common.clsLogWriter = common.modUtil.pbLogWriter
 
     Public Sub New(ByVal splicer As SplicerOnPty, ByVal create As Func(Of frmMainteApp, UserControl), Optional ByVal is71CPlus As Boolean = False)
-        Dim appData As String = Path.Combine(splicer.folder, "appdata")
-        Directory.CreateDirectory(Path.Combine(appData, "Fusion Splicer Maintenance Tool"))
-        File.WriteAllText(Path.Combine(appData, "Fusion Splicer Maintenance Tool", "app_setting.conf"),
-                          "[APP_SETTING]" & vbCrLf & "CENTER_SERVICE_PERMISSION=False" & vbCrLf &
-                          "[SERIAL_COM]" & vbCrLf & "PORT_NAME=" & splicer.setting.portName & vbCrLf)
-        Dim configHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", appData)
-        Try
-            Call New clsSettingInfoAccessHelper().loadIniFile()
-        Finally
-            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", configHome)
-        End Try
+        WithSettings(splicer, Nothing, "CENTER_SERVICE_PERMISSION=False")
         common.modUtil.pbLogWriter = New common.clsLogWriter(Path.Combine(splicer.folder, "log-image-history"))
-        Directory.CreateDirectory(tempFolder)
         frm = New frmMainteApp()
         frm.is71CPlus = is71CPlus
         Dim handle As IntPtr = frm.Handle
@@ -102,6 +92,7 @@ Friend Class ImageHistoryPage
         host.Dispose()
         frm.Dispose()
         Call New com_service.clsComFusionSplicer().close()
+        common.modUtil.pbLogWriter = log
     End Sub
 End Class
 

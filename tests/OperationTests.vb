@@ -84,24 +84,7 @@ Public Class OperationTests
 
     ''' <summary>Starts the program on the stand-in, sends the setup commands and opens the page (answering its dialog Yes).</summary>
     Private Function openPage(ByVal dev As SplicerOnPty, ByRef frm As frmMainteApp, ByVal ParamArray setup As String()) As uctOperation
-        Dim appData As String = Path.Combine(dev.folder, "appdata")
-        Directory.CreateDirectory(Path.Combine(appData, "Fusion Splicer Maintenance Tool"))
-        File.WriteAllText(Path.Combine(appData, "Fusion Splicer Maintenance Tool", "app_setting.conf"),
-                          "[APP_SETTING]" & vbCrLf & "CENTER_SERVICE_PERMISSION=False" & vbCrLf & "FUSION_SPLICER_VARIANT=OTHER" & vbCrLf & "VIDEO_CODEC=" & videoCodec & vbCrLf &
-                          "[SERIAL_COM]" & vbCrLf & "PORT_NAME=" & dev.setting.portName & vbCrLf)
-        Dim configHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", appData)
-        Try
-            Dim helper As New clsSettingInfoAccessHelper()
-            ' A new program knows no splicer yet: a type left by another start would be kept as the setting.
-            helper.setIdentificationData("", "", "", "")
-            helper.loadIniFile()
-            Directory.CreateDirectory(helper.getFixedMainteAppInfo().tempFolderPath)
-            frm = New frmMainteApp()
-            Assert.True(New clsStartupAuthLogic().startupAuth(frm))
-        Finally
-            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", configHome)
-        End Try
+        frm = StartProgram(dev, "OTHER", "VIDEO_CODEC=" & videoCodec)
         frm.discriminateSplicer()
         Assert.NotEqual(IntPtr.Zero, frm.Handle)
         For Each command As String In setup
@@ -126,10 +109,7 @@ Public Class OperationTests
         End If
         answering?.Stop()
         Threading.SynchronizationContext.SetSynchronizationContext(outerContext)
-        common.modUtil.initFusionSplicerType = common.modUtil.FSType.OTHER
-        Call New clsSettingInfoAccessHelper().setIdentificationData("", "", "", "")
-        Call New com_service.clsComFusionSplicer().close()
-        frm?.Dispose()
+        EndProgram(frm)
     End Sub
 
     Private Shared Function member(ByVal page As uctOperation, ByVal name As String) As Object

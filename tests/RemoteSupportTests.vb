@@ -102,35 +102,18 @@ Public Class RemoteSupportTests
     ''' <summary>Starts the program's main form (offline) on the splicer with BASE_URI at the peer, then lets
     ''' the user's permission to use the center service stand.</summary>
     Private Shared Function startForm(ByVal splicer As SplicerOnPty, ByVal fsVariant As String, ByVal peer As ActionPeer) As frmMainteApp
-        Dim appData As String = Path.Combine(splicer.folder, "appdata")
-        Directory.CreateDirectory(Path.Combine(appData, "Fusion Splicer Maintenance Tool"))
-        File.WriteAllText(Path.Combine(appData, "Fusion Splicer Maintenance Tool", "app_setting.conf"),
-                          "[APP_SETTING]" & vbCrLf & "CENTER_SERVICE_PERMISSION=False" & vbCrLf & "FUSION_SPLICER_VARIANT=" & fsVariant & vbCrLf &
-                          "BASE_URI=" & peer.BaseUrl & vbCrLf & "[SERIAL_COM]" & vbCrLf & "PORT_NAME=" & splicer.setting.portName & vbCrLf)
-        Dim configHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", appData)
-        Try
-            Dim helper As New clsSettingInfoAccessHelper()
-            helper.setIdentificationData("", "", "", "")
-            helper.loadIniFile()
-            Directory.CreateDirectory(helper.getFixedMainteAppInfo().tempFolderPath)
-            Dim frm As New frmMainteApp()
-            Assert.True(New clsStartupAuthLogic().startupAuth(frm))
-            helper.setCenterServicePermission(True)
-            helper.setCenterServiceConnected(False)
-            Return frm
-        Finally
-            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", configHome)
-        End Try
+        Dim frm As frmMainteApp = StartProgram(splicer, fsVariant, "BASE_URI=" & peer.BaseUrl)
+        Dim helper As New clsSettingInfoAccessHelper()
+        helper.setCenterServicePermission(True)
+        helper.setCenterServiceConnected(False)
+        Return frm
     End Function
 
     Private Shared Sub closeAll(ByVal frm As frmMainteApp)
         ' The answering timer would otherwise go on closing the next tests' message boxes.
         boxTimer?.Dispose()
         boxTimer = Nothing
-        common.modUtil.initFusionSplicerType = common.modUtil.FSType.OTHER
-        Call New com_service.clsComFusionSplicer().close()
-        frm.Dispose()
+        EndProgram(frm)
     End Sub
 
     Private Shared Function page(ByVal frm As frmMainteApp) As uctMonitorRemote

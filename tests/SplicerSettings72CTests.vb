@@ -20,21 +20,11 @@ Public Class SplicerSettings72CTests
 
     Public Sub New(ByVal splicer As SplicerOnPty)
         Me.splicer = splicer
-        Dim appData As String = Path.Combine(splicer.folder, "appdata")
-        Directory.CreateDirectory(Path.Combine(appData, "Fusion Splicer Maintenance Tool"))
-        File.WriteAllText(Path.Combine(appData, "Fusion Splicer Maintenance Tool", "app_setting.conf"),
-                          "[APP_SETTING]" & vbCrLf & "CENTER_SERVICE_PERMISSION=False" & vbCrLf & "FUSION_SPLICER_VARIANT=ST_T72C" & vbCrLf &
-                          "[SERIAL_COM]" & vbCrLf & "PORT_NAME=" & splicer.setting.portName & vbCrLf)
-        Dim configHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", appData)
         Try
-            Call New clsSettingInfoAccessHelper().loadIniFile()
-            Dim frm As New frmMainteApp()
-            Assert.True(New clsStartupAuthLogic().startupAuth(frm))
+            Dim frm As frmMainteApp = StartProgram(splicer, "ST_T72C")
             frm.discriminateSplicer()
             page = DirectCast(GetType(frmMainteApp).GetField("splicerSettingsControl_T72", Flags).GetValue(frm), uctSplicerSettings_T72)
         Finally
-            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", configHome)
             common.modUtil.initFusionSplicerType = common.modUtil.FSType.OTHER
         End Try
     End Sub

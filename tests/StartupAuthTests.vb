@@ -18,21 +18,10 @@ Public Class StartupAuthTests
     End Sub
 
     Private Function startupAuth(ByVal fsVariant As String, ByRef frm As frmMainteApp) As Boolean
-        Dim appData As String = Path.Combine(splicer.folder, "appdata")
-        Directory.CreateDirectory(Path.Combine(appData, "Fusion Splicer Maintenance Tool"))
-        File.WriteAllText(Path.Combine(appData, "Fusion Splicer Maintenance Tool", "app_setting.conf"),
-                          "[APP_SETTING]" & vbCrLf & "CENTER_SERVICE_PERMISSION=False" & vbCrLf & "FUSION_SPLICER_VARIANT=" & fsVariant & vbCrLf &
-                          "[SERIAL_COM]" & vbCrLf & "PORT_NAME=" & splicer.setting.portName & vbCrLf)
-        Dim configHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", appData)
         Try
-            Call New clsSettingInfoAccessHelper().loadIniFile()
-            frm = New frmMainteApp()
-            Return New clsStartupAuthLogic().startupAuth(frm)
+            Return ProgramStart.StartupAuth(splicer, fsVariant, frm)
         Finally
-            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", configHome)
-            common.modUtil.initFusionSplicerType = common.modUtil.FSType.OTHER
-            Call New com_service.clsComFusionSplicer().close()
+            EndProgram(Nothing)
         End Try
     End Function
 

@@ -3,8 +3,8 @@
 ''' Answers com_service's commands. Every command is answered "OK" first (or "BUSY" / "COMMAND ERROR"),
 ''' then as its kind asks: a file and its size trailer (FT01/FT11), the data message taken and
 ''' acknowledged (FT00/FT10), text messages up to an end line (MM27/MM70/MM65/MM19, IP65, FL), the status line and the line of MM09, or
-''' one text reply. Values set by commands are kept in params.txt of the folder, files sent are stored
-''' in the folder.
+''' one text reply. Values set by commands are kept in params.txt of the folder (program and function
+''' values also in its program CSV files, clsProgramTable), files sent are stored in the folder.
 ''' </summary>
 Public Class clsSplicer
     Public busyPrefixes As String() = {}
@@ -17,6 +17,7 @@ Public Class clsSplicer
     Private ReadOnly folder As clsSplicerFolder
     Private ReadOnly sjis As Text.Encoding = Text.Encoding.GetEncoding("shift-jis")
     Private ReadOnly params As New SortedDictionary(Of String, String)
+    Private ReadOnly programs As clsProgramTable
     ''' <summary>Files received since the last update (PU00) or power off.</summary>
     Private ReadOnly received As New List(Of String)
     ''' <summary>The splicer's clock, set by MM60/UD00, as an offset from this machine's.</summary>
@@ -26,15 +27,20 @@ Public Class clsSplicer
         {"006", "LanguageData.bin"}, {"007", "system_data/Splicer.bin"}, {"010", "splicedata.bin"}, {"011", "sensor.bin"},
         {"012", "spliceerrlog.bin"}, {"013", "deviceerrlog.bin"}, {"014", "spliceprogram.csv"}, {"015", "spliceprogramPlus.csv"},
         {"016", "splicedataPlus.bin"}, {"201", "Splicer1"}, {"202", "Splicer2"}, {"203", "Splicer3"}, {"400", "splicedata.bin"}}
+    ''' <summary>The version command of the part an update file installs, by the start of its name.</summary>
+    Private ReadOnly partCommands As New Dictionary(Of String, String) From {
+        {"uimage", "MM881"}, {"rootfs", "MM882"}, {"app", "MM883"}, {"font", "MM884"}, {"u-boot", "MM886"}, {"ubl", "MM886"}}
 
     Public Sub New(ByVal link As clsLink, ByVal folder As clsSplicerFolder, ByVal firmware As String)
         Me.link = link
         Me.folder = folder
-        Me.firmware = firmware
+        programs = New clsProgramTable(folder)
         Dim saved As String = folder.fullPath("params.txt")
         For Each line As String In IO.File.ReadAllLines(If(IO.File.Exists(saved), saved, IO.Path.Combine(folder.dataDir, "params.txt")))
             If line.Contains("=") AndAlso Not line.StartsWith("#") Then params(line.Substring(0, line.IndexOf("="c))) = line.Substring(line.IndexOf("="c) + 1)
         Next
+        ' Without --firmware, the firmware an update (PU00) installed, else 1.30.
+        Me.firmware = If(firmware, getParam("MM888", "1.30"))
     End Sub
 
     Public Sub serve()
@@ -68,7 +74,11 @@ Public Class clsSplicer
             Case "FT00", "FT10"
                 receiveFile(command)
             Case "FT04"
-                Dim path As String = folder.fullPath(drivePath(command.Substring(4)))
+                Dim rel As String = drivePath(command.Substring(4))
+                ' A part's file may be named by its number (01.bin: the file FT0001 sent).
+                Dim number As String = IO.Path.GetFileNameWithoutExtension(rel)
+                If number.Length = 2 AndAlso IsNumeric(number) AndAlso ft01Names.ContainsKey("0" & number) Then rel = ft01Names("0" & number)
+                Dim path As String = folder.fullPath(rel)
                 Dim found As Boolean = IO.File.Exists(path)
                 If found Then IO.File.Delete(path)
                 answer(If(found, "FT04E00", "FT04E01"))
@@ -114,11 +124,15 @@ Public Class clsSplicer
                 ' Only the header and units rows: no splice data.
                 If IO.File.ReadAllLines(path).Count(Function(l) l <> "") <= 2 Then Return "MM54E10"
                 Return "MM54E00" & data.Length.ToString("X8") & xor8(data).ToString("X2")
+            Case command Like "MM88[1-6]"
+                ' The version of one part (kernel, RFS, application, font, -, u-boot), set by an update.
+                Return command & "E" & getParam(command, firmware.PadRight(5, "0"c)) & vbCrLf
+            Case command = "MM51"
+                ' Information number and the number of splices with capture images.
+                Dim count As Integer = IO.Directory.GetFiles(folder.fullPath("splice_cap"), "*_x.jpg", IO.SearchOption.AllDirectories).Length
+                Return "MM51E000001" & count.ToString("0000")
             Case command.StartsWith("PU00")
-                ' Each part of the update is reported done ("1") when files were sent for it.
-                Dim done As String = If(received.Count > 0, "1", "0")
-                received.Clear()
-                Return "PU00E00:" & New String(done(0), 7)
+                Return update(command)
             Case group = "AT" OrElse command = "AF1"
                 ' AT10ppp00 starts a splice of program ppp, or an arc test in arc test mode (RM:03=016),
                 ' and arcs unless stop before arcing (SP:0001) is on; AT3 continues with the arc, AF1
@@ -146,8 +160,13 @@ Public Class clsSplicer
             Case group = "SP" AndAlso command.Length >= 7
                 ' SP0nnnn reads, SP1nnnnvvvv writes a function setting.
                 Dim key As String = "SP:" & command.Substring(3, 4)
-                If command(2) = "1"c Then setParam(key, command.Substring(7))
-                Return "SP" & command(2) & "E0:" & command.Substring(3, 4) & "=" & getParam(key, "0000")
+                If command(2) = "1"c Then setParam(key, command.Substring(7)) : programs.write("SP", command.Substring(3, 4), command.Substring(7))
+                Return "SP" & command(2) & "E0:" & command.Substring(3, 4) & "=" & If(programs.read("SP", command.Substring(3, 4)), getParam(key, "0000"))
+            Case command.StartsWith("BM1") AndAlso command.Length >= 4
+                ' BM1n<text> sets opening title n.
+                setParam("BM1:" & command(3), command.Substring(4))
+                programs.write("BM1", command.Substring(3, 1), command.Substring(4))
+                Return "BM1E0:" & command(3) & "=" & command.Substring(4)
             Case group = "RM" AndAlso command.Length >= 6
                 ' RM00kk reads, RM01kkvvvv sets a mode value.
                 Dim key As String = "RM:" & command.Substring(4, 2)
@@ -158,6 +177,7 @@ Public Class clsSplicer
                 ' (heater name, abbreviated) and SN (sleeve name) likewise.
                 Dim program As String = command.Substring(4, Math.Min(3, command.Length - 4))
                 If op = "02" Then setParam(group & ":" & program, command.Substring(4 + program.Length))
+                If op = "02" Then programs.write(group, program, command.Substring(4 + program.Length))
                 If Not params.ContainsKey(group & ":" & program) Then Return group & op & "E01"
                 Return group & op & "E0:" & program & "=" & params(group & ":" & program)
             Case op = "03" AndAlso (group = "SC" OrElse group = "HC") AndAlso command.Length >= 10
@@ -173,10 +193,11 @@ Public Class clsSplicer
                 ' (SC01 3+2, SC04 and HC01 3+3 digits); elsewhere the value is the last 4 characters.
                 Dim store As String = group & If(op = "01" OrElse op = "02", "01", "04")
                 Dim isSet As Boolean = op = "02" OrElse op = "05"
-                Dim keyLength As Integer = If(store = "SC01", 5, If(store = "SC04" OrElse store = "HC01", 6, command.Length - 8))
+                Dim keyLength As Integer = If(store = "SC01", 5, If(store = "SC04" OrElse store = "HC01", 6, If(group = "MC", 4, command.Length - 8)))
                 Dim key As String = If(isSet, command.Substring(4, keyLength), command.Substring(4))
                 If isSet Then setParam(store & ":" & key, command.Substring(4 + keyLength))
-                Return group & op & "E0:" & key & "=" & getParam(store & ":" & key, "0000")
+                If isSet Then programs.write(store, key, command.Substring(4 + keyLength))
+                Return group & op & "E0:" & key & "=" & If(programs.read(store, key), getParam(store & ":" & key, "0000"))
             Case Else
                 Return statusId(command) & "E00" & getParam("CMD:" & command, "")
         End Select
@@ -200,7 +221,7 @@ Public Class clsSplicer
 
     ''' <summary>
     ''' The status prefix of a reply: the letters and two digits ("MM181" -> "MM18", "TD00"), one digit
-    ''' for the AT/AF groups ("AT1000100" -> "AT1"), none for RF ("RF1001" -> "RF"), three for MM8xx/MM9xx ("MM999").
+    ''' for the AT/AF groups ("AT1000100" -> "AT1"), none for RF ("RF1001" -> "RF"), three for MM8xx/MM9xx ("MM999") but MM93x.
     ''' </summary>
     Private Function statusId(ByVal command As String) As String
         Dim letters As Integer = 0
@@ -211,8 +232,43 @@ Public Class clsSplicer
         If {"AT", "AF"}.Contains(command.Substring(0, letters)) Then digits = 1
         If command.StartsWith("RF") Then digits = 0
         If command.StartsWith("MM8") OrElse command.StartsWith("MM9") Then digits = 3
+        If command.StartsWith("MM93") Then digits = 2 ' MM931 -> MM93E0, as the software update page reads it
         Return command.Substring(0, Math.Min(command.Length, letters + digits))
     End Function
+
+    ''' <summary>
+    ''' PU000nn installs the file sent for part nn (FT00nn), PU00000 / PU00003 every file sent since the last
+    ''' update; each part is reported done ("1") when a file was sent for it. A file whose first line is
+    ''' VERSION=v sets the version of its part (MM881-MM886, by its name); the application's is also the
+    ''' firmware MM888 reports, kept in params.txt for the next start.
+    ''' </summary>
+    Private Function update(ByVal command As String) As String
+        Dim all As Boolean = command = "PU00000" OrElse command = "PU00003"
+        Dim code As String = "0" & command.Substring(Math.Min(5, command.Length))
+        Dim part As String = If(ft01Names.ContainsKey(code), ft01Names(code), code & ".bin")
+        Dim files As List(Of String) = received.Where(Function(n) all OrElse n = part).ToList()
+        For Each name As String In files
+            install(name)
+            received.Remove(name)
+        Next
+        If all Then Return "PU00E00:" & New String(If(files.Count > 0, "1"c, "0"c), 7)
+        Return If(files.Count > 0, "PU00E00", "PU00E01")
+    End Function
+
+    Private Sub install(ByVal name As String)
+        Dim path As String = folder.fullPath(name)
+        Dim first As String = If(IO.File.Exists(path), IO.File.ReadLines(path).FirstOrDefault(), Nothing)
+        If first Is Nothing OrElse Not first.StartsWith("VERSION=") Then Return
+        Dim file As String = IO.Path.GetFileName(name).ToLowerInvariant()
+        Dim part = partCommands.FirstOrDefault(Function(p) file.StartsWith(p.Key))
+        If part.Key Is Nothing Then Return
+        setParam(part.Value, first.Substring(8).Trim())
+        If part.Value = "MM883" Then
+            firmware = first.Substring(8).Trim()
+            setParam("MM888", firmware)
+        End If
+        Console.WriteLine("   installed " & name & ": " & part.Value & " " & first.Substring(8).Trim())
+    End Sub
 
     ''' <summary>A measurement reported line by line, ended by its status line.</summary>
     Private Sub measure(ByVal kind As String, ByVal command As String)

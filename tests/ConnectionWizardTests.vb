@@ -44,6 +44,8 @@ Public Class ConnectionWizardTests
     Public Sub PluggingInWithThePortClosedSetsTheFoundPortOnTheMainWindow()
         Dim settings As New clsSettingInfoAccessHelper()
         Assert.Equal(-1, New clsCommonLogic().getUsbComNumber())
+        ' The port an earlier test used may still be open.
+        Call New com_service.clsComFusionSplicer().close()
         settings.setComPortName("")
         Dim frm As New frmMainteApp()
         Dim watch As New Timer With {.Interval = 300}

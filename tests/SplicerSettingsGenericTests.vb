@@ -21,25 +21,11 @@ Public Module SplicerSettingsPage
     Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
 
     Public Function connect(ByVal splicer As SplicerOnPty) As frmMainteApp
-        Dim configHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(splicer.folder, "appdata"))
-        ' Mono keeps the folder it found first, so the settings go where it looks now.
-        Dim settings As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Fusion Splicer Maintenance Tool")
-        Directory.CreateDirectory(settings)
-        File.WriteAllText(Path.Combine(settings, "app_setting.conf"),
-                          "[APP_SETTING]" & vbCrLf & "CENTER_SERVICE_PERMISSION=False" & vbCrLf & "FUSION_SPLICER_VARIANT=OTHER" & vbCrLf &
-                          "[SERIAL_COM]" & vbCrLf & "PORT_NAME=" & splicer.setting.portName & vbCrLf)
         ' The port of another stand-in may still be open.
         Call New com_service.clsComFusionSplicer().close()
-        Try
-            Call New clsSettingInfoAccessHelper().loadIniFile()
-            Dim frm As New frmMainteApp()
-            Assert.True(New clsStartupAuthLogic().startupAuth(frm))
-            frm.discriminateSplicer()
-            Return frm
-        Finally
-            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", configHome)
-        End Try
+        Dim frm As frmMainteApp = StartProgram(splicer, "OTHER")
+        frm.discriminateSplicer()
+        Return frm
     End Function
 
     ''' <summary>The page on a shown form, loaded by its worker.</summary>

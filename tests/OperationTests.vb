@@ -147,11 +147,11 @@ Public Class OperationTests
     Public Sub OpenFillsTheProgramsFromTheSplicerAndStartsTheCamera()
         Dim frm As frmMainteApp = Nothing, page As uctOperation = Nothing
         Try
-            page = openPage(splicer, frm, "RM01010002", "RM01030016")
+            page = openPage(splicer, frm, "RM01010151", "RM01030016")
             Dim splice As ComboBox = DirectCast(member(page, "cmbSpliceProgram"), ComboBox)
             Dim heater As ComboBox = DirectCast(member(page, "cmbHeaterProgram"), ComboBox)
-            ' The 71C+ list (FT01015): program names from the Name row, the splicer's program 002 selected.
-            Assert.Equal({"SM AUTO", "ATTN 8DB"}, splice.Items.Cast(Of String)())
+            ' The 71C+ list (FT01015): program names from the Name row, the splicer's program 151 (file number 150) selected.
+            Assert.Equal({"SM AUTO", "ATTN 8DB", "USER SM"}, splice.Items.Cast(Of String)())
             Assert.Equal(1, splice.SelectedIndex)
             Assert.Equal({"STANDARD", "MICRO"}, heater.Items.Cast(Of String)())
             Assert.Equal(0, heater.SelectedIndex)
@@ -182,7 +182,7 @@ Public Class OperationTests
     Public Sub ArcTestPrintsTheResultAndReturnsToSpliceMode()
         Dim frm As frmMainteApp = Nothing, page As uctOperation = Nothing
         Try
-            page = openPage(splicer, frm, "RM01030016")
+            page = openPage(splicer, frm, "RM01010001", "RM01030016")
             answers.Enqueue("OK") : answers.Enqueue("OK")
             runWorker(page, "bgwArcTest", 0)
             Assert.Contains("Arc Count: " & splicer.param("TD:arcs") & vbCrLf, messages(page))
@@ -214,7 +214,7 @@ Public Class OperationTests
         Try
             page = openPage(splicer, frm, "RM01010001", "RM01030016")
             DirectCast(member(page, "cmbSpliceProgram"), ComboBox).SelectedIndex = 1
-            Assert.Equal("002", splicer.param("RM:01"))
+            Assert.Equal("151", splicer.param("RM:01"))
             Assert.Equal("000", splicer.param("RM:03"))
         Finally
             closePage(page, frm)

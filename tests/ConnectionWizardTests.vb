@@ -52,12 +52,11 @@ Public Class ConnectionWizardTests
         Dim ticks As Integer = 0
         AddHandler watch.Tick, Sub()
                                     ticks += 1
+                                    ' Plugged in once the stand-in's watcher (every 0.5 s) has seen this test's empty device list.
+                                    If ticks = 3 Then File.WriteAllText(pnp, DEVICE)
                                     If settings.getSerialComSettingInfo().portName <> "" OrElse ticks > 60 Then frm.Close()
                                 End Sub
-        AddHandler frm.Shown, Sub()
-                                  watch.Start()
-                                  File.WriteAllText(pnp, DEVICE)
-                              End Sub
+        AddHandler frm.Shown, Sub() watch.Start()
         Application.Run(frm)
         watch.Dispose()
         Assert.Equal("COM12", settings.getSerialComSettingInfo().portName)

@@ -182,7 +182,8 @@ Public Class OperationTests
     Public Sub ArcTestPrintsTheResultAndReturnsToSpliceMode()
         Dim frm As frmMainteApp = Nothing, page As uctOperation = Nothing
         Try
-            page = openPage(splicer, frm, "RM01010001", "RM01030016")
+            ' No stop before arcing (SP1 0001 0000): the arc follows AT1 at once.
+            page = openPage(splicer, frm, "SP100010000", "RM01010001", "RM01030016")
             answers.Enqueue("OK") : answers.Enqueue("OK")
             runWorker(page, "bgwArcTest", 0)
             Assert.Contains("Arc Count: " & splicer.param("TD:arcs") & vbCrLf, messages(page))

@@ -44,18 +44,19 @@ Public Class ConnectionWizardTests
     Public Sub PluggingInWithThePortClosedSetsTheFoundPortOnTheMainWindow()
         Dim settings As New clsSettingInfoAccessHelper()
         Assert.Equal(-1, New clsCommonLogic().getUsbComNumber())
+        ' The port an earlier test used may still be open.
+        Call New com_service.clsComFusionSplicer().close()
         settings.setComPortName("")
         Dim frm As New frmMainteApp()
         Dim watch As New Timer With {.Interval = 300}
         Dim ticks As Integer = 0
         AddHandler watch.Tick, Sub()
                                     ticks += 1
+                                    ' Plugged in once the stand-in's watcher (every 0.5 s) has seen this test's empty device list.
+                                    If ticks = 3 Then File.WriteAllText(pnp, DEVICE)
                                     If settings.getSerialComSettingInfo().portName <> "" OrElse ticks > 60 Then frm.Close()
                                 End Sub
-        AddHandler frm.Shown, Sub()
-                                  watch.Start()
-                                  File.WriteAllText(pnp, DEVICE)
-                              End Sub
+        AddHandler frm.Shown, Sub() watch.Start()
         Application.Run(frm)
         watch.Dispose()
         Assert.Equal("COM12", settings.getSerialComSettingInfo().portName)

@@ -84,24 +84,7 @@ Public Class OperationTests
 
     ''' <summary>Starts the program on the stand-in, sends the setup commands and opens the page (answering its dialog Yes).</summary>
     Private Function openPage(ByVal dev As SplicerOnPty, ByRef frm As frmMainteApp, ByVal ParamArray setup As String()) As uctOperation
-        Dim appData As String = Path.Combine(dev.folder, "appdata")
-        Directory.CreateDirectory(Path.Combine(appData, "Fusion Splicer Maintenance Tool"))
-        File.WriteAllText(Path.Combine(appData, "Fusion Splicer Maintenance Tool", "app_setting.conf"),
-                          "[APP_SETTING]" & vbCrLf & "CENTER_SERVICE_PERMISSION=False" & vbCrLf & "FUSION_SPLICER_VARIANT=OTHER" & vbCrLf & "VIDEO_CODEC=" & videoCodec & vbCrLf &
-                          "[SERIAL_COM]" & vbCrLf & "PORT_NAME=" & dev.setting.portName & vbCrLf)
-        Dim configHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", appData)
-        Try
-            Dim helper As New clsSettingInfoAccessHelper()
-            ' A new program knows no splicer yet: a type left by another start would be kept as the setting.
-            helper.setIdentificationData("", "", "", "")
-            helper.loadIniFile()
-            Directory.CreateDirectory(helper.getFixedMainteAppInfo().tempFolderPath)
-            frm = New frmMainteApp()
-            Assert.True(New clsStartupAuthLogic().startupAuth(frm))
-        Finally
-            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", configHome)
-        End Try
+        frm = StartProgram(dev, "OTHER", "VIDEO_CODEC=" & videoCodec)
         frm.discriminateSplicer()
         Assert.NotEqual(IntPtr.Zero, frm.Handle)
         For Each command As String In setup
@@ -126,10 +109,7 @@ Public Class OperationTests
         End If
         answering?.Stop()
         Threading.SynchronizationContext.SetSynchronizationContext(outerContext)
-        common.modUtil.initFusionSplicerType = common.modUtil.FSType.OTHER
-        Call New clsSettingInfoAccessHelper().setIdentificationData("", "", "", "")
-        Call New com_service.clsComFusionSplicer().close()
-        frm?.Dispose()
+        EndProgram(frm)
     End Sub
 
     Private Shared Function member(ByVal page As uctOperation, ByVal name As String) As Object
@@ -167,11 +147,11 @@ Public Class OperationTests
     Public Sub OpenFillsTheProgramsFromTheSplicerAndStartsTheCamera()
         Dim frm As frmMainteApp = Nothing, page As uctOperation = Nothing
         Try
-            page = openPage(splicer, frm, "RM01010002", "RM01030016")
+            page = openPage(splicer, frm, "RM01010151", "RM01030016")
             Dim splice As ComboBox = DirectCast(member(page, "cmbSpliceProgram"), ComboBox)
             Dim heater As ComboBox = DirectCast(member(page, "cmbHeaterProgram"), ComboBox)
-            ' The 71C+ list (FT01015): program names from the Name row, the splicer's program 002 selected.
-            Assert.Equal({"SM AUTO", "ATTN 8DB"}, splice.Items.Cast(Of String)())
+            ' The 71C+ list (FT01015): program names from the Name row, the splicer's program 151 (file number 150) selected.
+            Assert.Equal({"SM AUTO", "ATTN 8DB", "USER SM"}, splice.Items.Cast(Of String)())
             Assert.Equal(1, splice.SelectedIndex)
             Assert.Equal({"STANDARD", "MICRO"}, heater.Items.Cast(Of String)())
             Assert.Equal(0, heater.SelectedIndex)
@@ -202,7 +182,8 @@ Public Class OperationTests
     Public Sub ArcTestPrintsTheResultAndReturnsToSpliceMode()
         Dim frm As frmMainteApp = Nothing, page As uctOperation = Nothing
         Try
-            page = openPage(splicer, frm, "RM01030016")
+            ' No stop before arcing (SP1 0001 0000): the arc follows AT1 at once.
+            page = openPage(splicer, frm, "SP100010000", "RM01010001", "RM01030016")
             answers.Enqueue("OK") : answers.Enqueue("OK")
             runWorker(page, "bgwArcTest", 0)
             Assert.Contains("Arc Count: " & splicer.param("TD:arcs") & vbCrLf, messages(page))
@@ -234,7 +215,7 @@ Public Class OperationTests
         Try
             page = openPage(splicer, frm, "RM01010001", "RM01030016")
             DirectCast(member(page, "cmbSpliceProgram"), ComboBox).SelectedIndex = 1
-            Assert.Equal("002", splicer.param("RM:01"))
+            Assert.Equal("151", splicer.param("RM:01"))
             Assert.Equal("000", splicer.param("RM:03"))
         Finally
             closePage(page, frm)

@@ -31,7 +31,7 @@ Public Module StartupRunner
         Return Path.Combine(dev.folder, "appdata", "Fusion Splicer Maintenance Tool")
     End Function
 
-    Public Function startupAuth(ByVal dev As SplicerOnPty, ByVal fsVariant As String, ByVal answer As String, ByVal shown As List(Of String)) As Boolean
+    Public Function startupAuthAnswering(ByVal dev As SplicerOnPty, ByVal fsVariant As String, ByVal answer As String, ByVal shown As List(Of String)) As Boolean
         Directory.CreateDirectory(toolFolder(dev))
         File.WriteAllText(Path.Combine(toolFolder(dev), "app_setting.conf"),
                           "[APP_SETTING]" & vbCrLf & "CENTER_SERVICE_PERMISSION=False" & vbCrLf & "FUSION_SPLICER_VARIANT=" & fsVariant & vbCrLf &
@@ -95,7 +95,7 @@ Public Class T400SStartupTests
         File.WriteAllBytes(Path.Combine(backPath, "20261201103000_1_x.jpg"), {&HFF, &HD8, &HFF, &HD9})
         Dim shown As New List(Of String)
 
-        Assert.True(startupAuth(dev, "ST_U7C", "Yes", shown))
+        Assert.True(startupAuthAnswering(dev, "ST_U7C", "Yes", shown))
 
         Dim ident As Byte() = File.ReadAllBytes(Path.Combine(dev.folder, "files", "system_data", "Splicer.bin"))
         Assert.Equal(T400SWithWrongBid.TableBid, Text.Encoding.ASCII.GetString(ident, 240, 16))
@@ -111,10 +111,10 @@ Public Class T400SStartupTests
         Directory.CreateDirectory(backPath)
         File.WriteAllBytes(Path.Combine(backPath, "20261202103000_1_y.jpg"), {1, 2, 3})
 
-        Assert.True(startupAuth(dev, "ST_U7C", "Cancel", New List(Of String)))
+        Assert.True(startupAuthAnswering(dev, "ST_U7C", "Cancel", New List(Of String)))
         Assert.True(File.Exists(Path.Combine(backPath, "20261202103000_1_y.jpg")))
 
-        Assert.True(startupAuth(dev, "ST_U7C", "No", New List(Of String)))
+        Assert.True(startupAuthAnswering(dev, "ST_U7C", "No", New List(Of String)))
         Assert.False(Directory.Exists(backPath))
         Assert.False(File.Exists(Path.Combine(dev.folder, "files", "splice_cap", "20261202103000_1_y.jpg")))
     End Sub
@@ -141,7 +141,7 @@ Public Class DiagnosticSerialTests
         Dim file As String = Path.Combine(toolFolder(dev), "errcode_table_test.txt")
         If IO.File.Exists(file) Then IO.File.Delete(file)
 
-        Assert.True(startupAuth(dev, "ST_T72C", "OK", New List(Of String)))
+        Assert.True(startupAuthAnswering(dev, "ST_T72C", "OK", New List(Of String)))
 
         Dim lines As String() = IO.File.ReadAllLines(file)
         Assert.Equal("FusionSplicer Type:73", lines(4))

@@ -57,7 +57,11 @@ Public Class SoftwareUpdateTests
         Public Sub Dispose() Implements IDisposable.Dispose
             Call New com_service.clsComFusionSplicer().close()
             For Each p As Process In processes
-                If Not p.HasExited Then p.Kill()
+                ' socat may end by itself between the check and the kill, when its other side closes
+                Try
+                    If Not p.HasExited Then p.Kill()
+                Catch ex As ComponentModel.Win32Exception
+                End Try
                 p.WaitForExit()
             Next
             Directory.Delete(folder, True)

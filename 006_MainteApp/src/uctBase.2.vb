@@ -155,6 +155,13 @@ Partial Class uctBase
 
     End Sub
     ''' <summary>
+    ''' 編集されたセルか（CellValidating）。Mono は IsCurrentCellDirty を立てないので、表示中の値と異なる入力も編集とする
+    ''' </summary>
+    Protected Shared Function isCellEdited(ByVal dgv As DataGridView, ByVal e As DataGridViewCellValidatingEventArgs) As Boolean
+        Return e.RowIndex <> dgv.NewRowIndex AndAlso (dgv.IsCurrentCellDirty OrElse CStr(e.FormattedValue) <> CStr(dgv(e.ColumnIndex, e.RowIndex).FormattedValue))
+    End Function
+
+    ''' <summary>
     ''' COMMAND送信
     ''' </summary>
     ''' <param name="sCommand"></param>

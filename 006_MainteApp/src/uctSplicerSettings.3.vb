@@ -293,9 +293,7 @@ Partial Public Class uctSplicerSettings
             ''----------------------------------------------------------------------
             ''Validating process
             ''----------------------------------------------------------------------
-            ' Mono never sets IsCurrentCellDirty: an edited text that differs from the shown one is a change too.
-            If e.RowIndex = senderGrid.NewRowIndex OrElse (Not senderGrid.IsCurrentCellDirty AndAlso
-                Object.Equals(senderGrid(e.ColumnIndex, e.RowIndex).EditedFormattedValue, senderGrid(e.ColumnIndex, e.RowIndex).FormattedValue)) Then
+            If Not isCellEdited(senderGrid, e) Then
                 Return
             End If
 
@@ -382,9 +380,7 @@ Partial Public Class uctSplicerSettings
             ''----------------------------------------------------------------------
             ''Validating process
             ''----------------------------------------------------------------------
-            ' Mono never sets IsCurrentCellDirty: an edited text that differs from the shown one is a change too.
-            If e.RowIndex = senderGrid.NewRowIndex OrElse (Not senderGrid.IsCurrentCellDirty AndAlso
-                Object.Equals(senderGrid(e.ColumnIndex, e.RowIndex).EditedFormattedValue, senderGrid(e.ColumnIndex, e.RowIndex).FormattedValue)) Then
+            If Not isCellEdited(senderGrid, e) Then
                 Return
             End If
 
@@ -408,9 +404,7 @@ Partial Public Class uctSplicerSettings
             ''----------------------------------------------------------------------
             ''Validating process
             ''----------------------------------------------------------------------
-            ' Mono never sets IsCurrentCellDirty: an edited text that differs from the shown one is a change too.
-            If e.RowIndex = senderGrid.NewRowIndex OrElse (Not senderGrid.IsCurrentCellDirty AndAlso
-                Object.Equals(senderGrid(e.ColumnIndex, e.RowIndex).EditedFormattedValue, senderGrid(e.ColumnIndex, e.RowIndex).FormattedValue)) Then
+            If Not isCellEdited(senderGrid, e) Then
                 Return
             End If
 

@@ -409,9 +409,7 @@ Partial Public Class uctSplicerSettings_Z2C
         Handles dgvSpliceProgram.CellValidating, dgvHeaterProgram.CellValidating, dgvOperationSettings.CellValidating, dgvFunction.CellValidating
         Try
             Dim dgv As DataGridView = DirectCast(sender, DataGridView)
-            ' An entry is sent when it differs from the value shown (Mono's grid does not mark a typed
-            ' entry dirty before it is validated).
-            If e.RowIndex = dgv.NewRowIndex OrElse Not (dgv.IsCurrentCellDirty OrElse CStr(e.FormattedValue) <> CStr(dgv(e.ColumnIndex, e.RowIndex).FormattedValue)) Then Return
+            If Not isCellEdited(dgv, e) Then Return
 
             If dgv Is dgvSpliceProgram Then
                 uctSplicerSettings_T72.spliceProgramValidatingProcess(dgv, e)

@@ -179,11 +179,28 @@ Public Class OperationTests
     End Sub
 
     <Fact>
+    Public Sub SpliceWithStopBeforeArcingArcsOnAT3()
+        Dim frm As frmMainteApp = Nothing, page As uctOperation = Nothing
+        Try
+            ' Stop before arcing turned on through the splicer's function setting.
+            page = openPage(splicer, frm, "SP100010001", "RM01030000")
+            Dim arcs As String = splicer.param("AT:arcs")
+            answers.Enqueue("OK") : answers.Enqueue("No") : answers.Enqueue("OK")
+            runWorker(page, "bgwSplice", 0)
+            Assert.Contains(res.GetString("OPERATION_MSG_INFO_STOP_BEFORE_ARCING"), messages(page))
+            Assert.Equal(CInt(If(arcs, "0")) + 1, CInt(splicer.param("AT:arcs")))
+            Assert.EndsWith(res.GetString("OPERATION_MSG_INFO_SPLICE_COMPLETE") & vbCrLf, messages(page))
+        Finally
+            If page IsNot Nothing Then Call New clsComServiceHelper().doCommand("SP100010000", Nothing, Nothing, Nothing, Nothing, "0")
+            closePage(page, frm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ArcTestPrintsTheResultAndReturnsToSpliceMode()
         Dim frm As frmMainteApp = Nothing, page As uctOperation = Nothing
         Try
-            ' No stop before arcing (SP1 0001 0000): the arc follows AT1 at once.
-            page = openPage(splicer, frm, "SP100010000", "RM01010001", "RM01030016")
+            page = openPage(splicer, frm, "RM01010001", "RM01030016")
             answers.Enqueue("OK") : answers.Enqueue("OK")
             runWorker(page, "bgwArcTest", 0)
             Assert.Contains("Arc Count: " & splicer.param("TD:arcs") & vbCrLf, messages(page))

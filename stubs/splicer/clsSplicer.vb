@@ -136,10 +136,10 @@ Public Class clsSplicer
                 Return update(command)
             Case group = "AT" OrElse command = "AF1"
                 ' AT10ppp00 starts a splice of program ppp, or an arc test in arc test mode (RM:03=016),
-                ' and arcs unless stop before arcing (SP:0001) is on; AT3 continues with the arc, AF1
-                ' arcs once more, AT2 ends.
+                ' and arcs unless stop before arcing (function setting 0001, as SP00001 answers it) is on;
+                ' AT3 continues with the arc, AF1 arcs once more, AT2 ends.
                 If command.StartsWith("AT1") Then setParam("AT:program", command.Substring(4, Math.Min(3, command.Length - 4)))
-                If command.StartsWith("AT3") OrElse command = "AF1" OrElse (command.StartsWith("AT1") AndAlso getParam("SP:0001", "0000") <> "0001") Then
+                If command.StartsWith("AT3") OrElse command = "AF1" OrElse (command.StartsWith("AT1") AndAlso functionSetting("0001") <> "0001") Then
                     arc(command = "AF1")
                 End If
                 Return statusId(command) & "E00"
@@ -162,7 +162,7 @@ Public Class clsSplicer
                 ' SP0nnnn reads, SP1nnnnvvvv writes a function setting.
                 Dim key As String = "SP:" & command.Substring(3, 4)
                 If command(2) = "1"c Then setParam(key, command.Substring(7)) : programs.write("SP", command.Substring(3, 4), command.Substring(7))
-                Return "SP" & command(2) & "E0:" & command.Substring(3, 4) & "=" & If(programs.read("SP", command.Substring(3, 4)), getParam(key, "0000"))
+                Return "SP" & command(2) & "E0:" & command.Substring(3, 4) & "=" & functionSetting(command.Substring(3, 4))
             Case command.StartsWith("BM1") AndAlso command.Length >= 4
                 ' BM1n<text> sets opening title n.
                 setParam("BM1:" & command(3), command.Substring(4))
@@ -208,6 +208,11 @@ Public Class clsSplicer
     ''' One arc, counted (AT:arcs). In arc test mode it is the arc test that TD00 reports; otherwise it
     ''' gives the splice its estimated loss (IP080's reply, in thousandths of a dB), which a re-arc halves.
     ''' </summary>
+    ''' <summary>Function setting nnnn: its cell in the program CSV where one holds it, else the value SP1 set (params).</summary>
+    Private Function functionSetting(ByVal number As String) As String
+        Return If(programs.read("SP", number), getParam("SP:" & number, "0000"))
+    End Function
+
     Private Sub arc(ByVal rearc As Boolean)
         Dim arcs As Integer = CInt(getParam("AT:arcs", "0")) + 1
         setParam("AT:arcs", arcs.ToString())

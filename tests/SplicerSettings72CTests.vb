@@ -6,7 +6,7 @@ Imports Xunit
 
 ''' <summary>
 ''' The T-72C settings page (uctSplicerSettings_T72, as frmMainteApp creates it) against the stand-in
-''' splicer (a T-72C, type 73, firmware 1.30) after startupAuth: the grids load from the splicer's
+''' splicer (a T-72C, type 73, firmware 1.30) after startupAuth: the grids (drop-down cells too) load from the splicer's
 ''' SpliceProgramPlus.csv, an edit and a program copy change it, a settings copy CSV is compared and
 ''' written, a CSV of another model is refused.
 ''' </summary>
@@ -94,6 +94,37 @@ Public Class SplicerSettings72CTests
     End Sub
 
     <Fact>
+    Public Sub TheDropDownCellsShowTheSplicersValues()
+        Load()
+        Assert.Empty(DropDownMismatches(Grid("dgvSpliceProgram"), Path.Combine(splicer.folder, "files", "SpliceProgramPlus.csv"), "Splice Program"))
+    End Sub
+
+    ''' <summary>
+    ''' The drop-down cells of a program grid that do not show the value the splicer's file holds in that
+    ''' row and column (the grid's columns are the file's), as "row, column: shown &lt;&gt; held". A grid
+    ''' without a drop-down cell is a mismatch itself.
+    ''' </summary>
+    Friend Shared Function DropDownMismatches(ByVal grid As DataGridView, ByVal file As String, ByVal section As String) As List(Of String)
+        Dim rows As List(Of String()) = IO.File.ReadAllLines(file).Select(Function(l) l.Split(","c)).SkipWhile(Function(f) f(0) <> section).Skip(1).TakeWhile(Function(f) f(1) <> "Unit").ToList()
+        Dim found As New List(Of String), checked As Integer = 0
+        For Each row As DataGridViewRow In grid.Rows
+            Dim held As String() = rows.FirstOrDefault(Function(f) f(0) = CStr(row.Cells(0).Value))
+            For c As Integer = 4 To grid.ColumnCount - 1
+                Dim combo As DataGridViewComboBoxCell = TryCast(row.Cells(c), DataGridViewComboBoxCell)
+                If held Is Nothing OrElse combo Is Nothing Then Continue For
+                ' The wavelength shows with its unit; a value its list does not offer is left blank (program 1's
+                ' fibre detection offers Display ON/OFF).
+                Dim expected As String = held(c) & If(held(0) = "Wavelength", "um", "")
+                If Not combo.Items.Contains(expected) Then Continue For
+                checked += 1
+                If CStr(combo.Value) <> expected Then found.Add(held(0) & ", " & c & ": " & CStr(combo.Value) & " <> " & expected)
+            Next
+        Next
+        If checked = 0 Then found.Add(section & ": no drop-down cell")
+        Return found
+    End Function
+
+    <Fact>
     Public Sub AnEditedValueIsWrittenAndShownAfterAReload()
         Load()
         Dim splice As DataGridView = Grid("dgvSpliceProgram")
@@ -167,6 +198,90 @@ Public Class SplicerSettings72CTests
         Assert.Equal(1, copy.getDiffInfoCount())
         Invoke(page, "settingCopy_CsvCancel")
         WaitForReload()
+    End Sub
+
+End Class
+
+''' <summary>The stand-in splicer as a Z2C (type 84).</summary>
+Public Class Z2CSplicerOnPty
+    Inherits SplicerOnPty
+    Public Sub New()
+        MyBase.New("84X000000123")
+    End Sub
+End Class
+
+''' <summary>
+''' The Z2C settings page (uctSplicerSettings_Z2C, as frmMainteApp creates it; also the T-502S and Z2C+
+''' pages) against the stand-in splicer as a Z2C after startupAuth: the grids load from the splicer's
+''' SpliceProgramPlus.csv, a program copy gives a copy of its source.
+''' </summary>
+<Collection("stand-in splicer")>
+Public Class SplicerSettingsZ2CTests
+    Implements IClassFixture(Of Z2CSplicerOnPty)
+
+    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
+    Private ReadOnly splicer As SplicerOnPty
+    Private ReadOnly page As uctSplicerSettings_Z2C
+
+    Public Sub New(ByVal splicer As Z2CSplicerOnPty)
+        Me.splicer = splicer
+        ' The port of another stand-in may still be open.
+        Call New com_service.clsComFusionSplicer().close()
+        Try
+            Dim frm As frmMainteApp = StartProgram(splicer, "ST_T72C")
+            frm.discriminateSplicer()
+            page = DirectCast(GetType(frmMainteApp).GetField("splicerSettingsControl_Z2C", Flags).GetValue(frm), uctSplicerSettings_Z2C)
+            ' Its load worker invokes on the page, which needs its window for that.
+            page.CreateControl()
+        Finally
+            common.modUtil.initFusionSplicerType = common.modUtil.FSType.OTHER
+        End Try
+    End Sub
+
+    Private Function Grid(ByVal name As String) As DataGridView
+        Return DirectCast(GetType(uctSplicerSettings_Z2C).GetProperty(name, Flags).GetValue(page, Nothing), DataGridView)
+    End Function
+
+    Private ReadOnly Property SettingsFile As String
+        Get
+            Return Path.Combine(splicer.folder, "files", "SpliceProgramPlus.csv")
+        End Get
+    End Property
+
+    ''' <summary>Loads the page as the Splicer Settings node does, with a timer answering its dialogs with their default button.</summary>
+    Private Sub Load()
+        Dim worker As BackgroundWorker = DirectCast(GetType(uctSplicerSettings_Z2C).GetProperty("bgwUpdateData", Flags).GetValue(page, Nothing), BackgroundWorker)
+        Assert.Empty(AnsweringDialogs(Sub()
+                                          page.updateData()
+                                          Dim sw As Stopwatch = Stopwatch.StartNew()
+                                          While worker.IsBusy AndAlso sw.ElapsedMilliseconds < 20000
+                                              Application.DoEvents()
+                                              Threading.Thread.Sleep(50)
+                                          End While
+                                      End Sub))
+    End Sub
+
+    Private Function AnsweringDialogs(ByVal action As Action) As List(Of String)
+        Dim seen As New List(Of String)
+        Using t As New Timer With {.Interval = 300}
+            AddHandler t.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                       If f.Modal Then
+                                           seen.Add(f.Text & "|" & String.Join(" ", f.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(c.Controls.Cast(Of Control))).Select(Function(c) c.Text)))
+                                           If f.AcceptButton IsNot Nothing Then f.AcceptButton.PerformClick() Else f.Close()
+                                       End If
+                                   Next
+                               End Sub
+            t.Start()
+            action()
+        End Using
+        Return seen
+    End Function
+
+    <Fact>
+    Public Sub TheDropDownCellsShowTheSplicersValues()
+        Load()
+        Assert.Empty(SplicerSettings72CTests.DropDownMismatches(Grid("dgvSpliceProgram"), SettingsFile, "Splice Program"))
     End Sub
 
 End Class

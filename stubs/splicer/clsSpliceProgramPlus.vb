@@ -4,7 +4,9 @@
 ''' The settings file the 72C family gives by FT110SpliceProgramPlus.csv: sections Splice Program, Heater
 ''' Program (one column a program, "Program Number" holding the program number less one), Operation and
 ''' Function Settings (one value column). A written value (SC02/SC05/HC02/SP1 and the name commands) is put in
-''' its row as data/SpliceProgramPlus_72C.map says, a copy (SC03/HC03) copies a program's column.
+''' its row as data/SpliceProgramPlus_72C.map says (a program without a column gets one first, its other values
+''' the first program's), a copy (SC03/HC03) copies a program's column; a read (SC01/HC01) answers from the row
+''' its write (SC02/HC02) sets.
 ''' </summary>
 Public Class clsSpliceProgramPlus
     Private ReadOnly path As String
@@ -40,7 +42,8 @@ Public Class clsSpliceProgramPlus
                     Dim item As Integer = If(r(1) = "--", 0, r(1).Length)
                     If item > 0 AndAlso (command.Length < 7 + item OrElse command.Substring(7, item) <> r(1)) Then Continue For
                     value = command.Substring(7 + item)
-                    col = programColumn(rows, CInt(command.Substring(4, 3)))
+                    col = addedColumn(lines, r(2), CInt(command.Substring(4, 3)))
+                    rows = section(lines, r(2))
                 End If
                 Dim row As String() = rows.FirstOrDefault(Function(x) x(0) = r(3))
                 If row Is Nothing OrElse col < 0 OrElse col >= row.Length Then Exit For
@@ -50,6 +53,41 @@ Public Class clsSpliceProgramPlus
         End If
         IO.File.WriteAllText(path, String.Join(vbCrLf, lines.Select(Function(l) String.Join(",", l))) & vbCrLf, sjis)
     End Sub
+
+    ''' <summary>
+    ''' The value a read (SC01 ppp ii, HC01 ppp ii 0) gives from the row its write (SC02, HC02) sets, as
+    ''' the write sends it; Nothing when the map has no row for it or the cell holds no value of its kind.
+    ''' </summary>
+    Public Function read(ByVal command As String) As String
+        If command.Length < 9 OrElse Not (command.StartsWith("SC01") OrElse command.StartsWith("HC01")) Then Return Nothing
+        Dim lines As List(Of String()) = IO.File.ReadAllLines(path, sjis).Select(Function(l) l.Split(","c)).ToList()
+        For Each r As String() In rules.Where(Function(x) x(0) = command.Substring(0, 2) & "02" AndAlso x(1) = command.Substring(7, 2))
+            Dim rows As List(Of String()) = section(lines, r(2))
+            Dim col As Integer = programColumn(rows, CInt(command.Substring(4, 3)))
+            Dim row As String() = rows.FirstOrDefault(Function(x) x(0) = r(3))
+            If row Is Nothing OrElse col < 0 OrElse col >= row.Length Then Return Nothing
+            Return code(row(col), r(4))
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>A value as the file shows it in the command's form (4 digits), Nothing when it is none of its kind ("----").</summary>
+    Private Shared Function code(ByVal shown As String, ByVal kind As String) As String
+        Dim inv As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
+        Dim number As Double
+        Select Case kind.Split(" "c)(0)
+            Case "std"
+                If Not shown.StartsWith("Standard") OrElse Not Double.TryParse(shown.Substring(8), Globalization.NumberStyles.Float, inv, number) Then Return Nothing
+                Return (CInt(number) + 100).ToString("0000")
+            Case "x100", "x10", "int"
+                If Not Double.TryParse(shown, Globalization.NumberStyles.Float, inv, number) Then Return Nothing
+                Return CInt(number * If(kind = "x100", 100, If(kind = "x10", 10, 1))).ToString("0000")
+            Case "list"
+                Dim index As Integer = Array.IndexOf(kind.Substring(5).Split(","c), shown)
+                Return If(index < 0, Nothing, index.ToString("0000"))
+        End Select
+        Return Nothing
+    End Function
 
     ''' <summary>A command value as the file shows it.</summary>
     Private Shared Function shown(ByVal value As String, ByVal kind As String) As String
@@ -63,7 +101,8 @@ Public Class clsSpliceProgramPlus
             Case "x10"
                 Return (CInt(value) / 10).ToString("0.0", inv)
             Case "int"
-                Return CInt(value).ToString()
+                ' A heater copy sends durations signed (HC02 ppp ii 0+0020).
+                Return CInt(value.Replace("+", "")).ToString()
             Case "list"
                 Return kind.Substring(5).Split(","c)(CInt(value))
         End Select
@@ -86,6 +125,14 @@ Public Class clsSpliceProgramPlus
             If numbers(c) = (n - 1).ToString() Then Return c
         Next
         Return -1
+    End Function
+
+    ''' <summary>The column of program n in a section, added first (with the first program's values) when it has none; -1 without programs.</summary>
+    Private Shared Function addedColumn(ByVal lines As List(Of String()), ByVal name As String, ByVal n As Integer) As Integer
+        Dim numbers As String() = section(lines, name).FirstOrDefault(Function(x) x(0) = "Program Number")
+        If numbers Is Nothing OrElse numbers.Length < 5 Then Return -1
+        If programColumn(section(lines, name), n) < 0 Then copy(lines, name, CInt(numbers(4)) + 1, n)
+        Return programColumn(section(lines, name), n)
     End Function
 
     ''' <summary>Copies program from to program to, replacing its column or adding one at the end.</summary>

@@ -198,7 +198,9 @@ Public Class clsSplicer
                 Dim key As String = If(isSet, command.Substring(4, keyLength), command.Substring(4))
                 If isSet Then setParam(store & ":" & key, command.Substring(4 + keyLength))
                 If isSet Then programs.write(store, key, command.Substring(4 + keyLength))
-                Return group & op & "E0:" & key & "=" & If(programs.read(store, key), getParam(store & ":" & key, "0000"))
+                ' The 72C family reads SC01/HC01 from its SpliceProgramPlus.csv where the map names the row.
+                Dim held As String = If(isSet OrElse settingsFile Is Nothing, Nothing, settingsFile.read(command))
+                Return group & op & "E0:" & key & "=" & If(held, If(programs.read(store, key), getParam(store & ":" & key, "0000")))
             Case Else
                 Return statusId(command) & "E00" & getParam("CMD:" & command, "")
         End Select

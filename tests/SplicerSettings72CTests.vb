@@ -261,13 +261,14 @@ Public Class SplicerSettingsZ2CTests
                                       End Sub))
     End Sub
 
+    ''' <summary>Runs action while a timer answers the modal dialogs it opens with their default button; gives their titles.</summary>
     Private Function AnsweringDialogs(ByVal action As Action) As List(Of String)
         Dim seen As New List(Of String)
         Using t As New Timer With {.Interval = 300}
             AddHandler t.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                        If f.Modal Then
-                                           seen.Add(f.Text & "|" & String.Join(" ", f.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(c.Controls.Cast(Of Control))).Select(Function(c) c.Text)))
+                                           seen.Add(f.Text)
                                            If f.AcceptButton IsNot Nothing Then f.AcceptButton.PerformClick() Else f.Close()
                                        End If
                                    Next
@@ -282,6 +283,46 @@ Public Class SplicerSettingsZ2CTests
     Public Sub TheDropDownCellsShowTheSplicersValues()
         Load()
         Assert.Empty(SplicerSettings72CTests.DropDownMismatches(Grid("dgvSpliceProgram"), SettingsFile, "Splice Program"))
+    End Sub
+
+    ''' <summary>The rows of a program section of the splicer's file, its header row first.</summary>
+    Private Function SplicerSection(ByVal name As String) As List(Of String())
+        Return File.ReadAllLines(SettingsFile).Select(Function(l) l.Split(","c)).SkipWhile(Function(f) f(0) <> name).
+            TakeWhile(Function(f) f(0) = name OrElse f(1) <> "Unit").ToList()
+    End Function
+
+    ''' <summary>Runs a copy of the page on the column of program n of a grid, its dialog accepted as it opens, and waits for the reload.</summary>
+    Private Sub CopyProgram(ByVal copyProcess As String, ByVal gridName As String, ByVal n As String)
+        Load()
+        Dim dgv As DataGridView = Grid(gridName)
+        dgv.ClearSelection()
+        dgv(Enumerable.Range(0, dgv.ColumnCount).First(Function(c) CStr(dgv(c, 0).Value) = n), 9).Selected = True
+        Assert.Empty(AnsweringDialogs(Sub() GetType(uctSplicerSettings_Z2C).GetMethod(copyProcess, Flags).Invoke(page, {dgv})).Where(Function(d) d.StartsWith("Error")))
+        Load()
+    End Sub
+
+    <Fact>
+    Public Sub ASpliceProgramCopyHoldsItsSourcesValues()
+        CopyProgram("spliceProgramCopyProcess", "dgvSpliceProgram", "151")
+        ' The new program (kept as 151, one less) is the last column; the drop-down values and the fibre
+        ' pulling values (read from the splicer while fibre pulling is off) are its source's. Rows the source
+        ' does not use ("----") take the dialog's number.
+        Dim rows As List(Of String()) = SplicerSection("Splice Program")
+        Dim source As Integer = Array.IndexOf(rows(1), "150")
+        Assert.Equal("151", rows(1).Last())
+        Assert.Empty(rows.Skip(2).Where(Function(f) f(source) <> "----" AndAlso f(source) <> f.Last()).Select(Function(f) f(0) & ": " & f.Last() & " <> " & f(source)))
+        Assert.Equal("152", CStr(Grid("dgvSpliceProgram")(Grid("dgvSpliceProgram").ColumnCount - 1, 0).Value))
+    End Sub
+
+    <Fact>
+    Public Sub AHeaterProgramCopyIsKept()
+        CopyProgram("heaterProgramCopyProcess", "dgvHeaterProgram", "51")
+        ' The copy writes each value of the new program 52 (kept as 51); the preheating rows it does not send.
+        Dim rows As List(Of String()) = SplicerSection("Heater Program")
+        Dim source As Integer = Array.IndexOf(rows(1), "50")
+        Assert.Equal("51", rows(1).Last())
+        Assert.Empty(rows.Skip(2).Where(Function(f) Not f(0).StartsWith("Preheating") AndAlso f(source) <> f.Last()).Select(Function(f) f(0) & ": " & f.Last() & " <> " & f(source)))
+        Assert.Equal("52", CStr(Grid("dgvHeaterProgram")(Grid("dgvHeaterProgram").ColumnCount - 1, 0).Value))
     End Sub
 
 End Class

@@ -6,7 +6,7 @@ Imports Xunit
 
 ''' <summary>
 ''' The T-72C settings page (uctSplicerSettings_T72, as frmMainteApp creates it) against the stand-in
-''' splicer (a T-72C, type 73, firmware 1.30) after startupAuth: the grids load from the splicer's
+''' splicer (a T-72C, type 73, firmware 1.30) after startupAuth: the grids (drop-down cells too) load from the splicer's
 ''' SpliceProgramPlus.csv, an edit and a program copy change it, a settings copy CSV is compared and
 ''' written, a CSV of another model is refused.
 ''' </summary>
@@ -94,6 +94,37 @@ Public Class SplicerSettings72CTests
     End Sub
 
     <Fact>
+    Public Sub TheDropDownCellsShowTheSplicersValues()
+        Load()
+        Assert.Empty(DropDownMismatches(Grid("dgvSpliceProgram"), Path.Combine(splicer.folder, "files", "SpliceProgramPlus.csv"), "Splice Program"))
+    End Sub
+
+    ''' <summary>
+    ''' The drop-down cells of a program grid that do not show the value the splicer's file holds in that
+    ''' row and column (the grid's columns are the file's), as "row, column: shown &lt;&gt; held". A grid
+    ''' without a drop-down cell is a mismatch itself.
+    ''' </summary>
+    Friend Shared Function DropDownMismatches(ByVal grid As DataGridView, ByVal file As String, ByVal section As String) As List(Of String)
+        Dim rows As List(Of String()) = IO.File.ReadAllLines(file).Select(Function(l) l.Split(","c)).SkipWhile(Function(f) f(0) <> section).Skip(1).TakeWhile(Function(f) f(1) <> "Unit").ToList()
+        Dim found As New List(Of String), checked As Integer = 0
+        For Each row As DataGridViewRow In grid.Rows
+            Dim held As String() = rows.FirstOrDefault(Function(f) f(0) = CStr(row.Cells(0).Value))
+            For c As Integer = 4 To grid.ColumnCount - 1
+                Dim combo As DataGridViewComboBoxCell = TryCast(row.Cells(c), DataGridViewComboBoxCell)
+                If held Is Nothing OrElse combo Is Nothing Then Continue For
+                ' The wavelength shows with its unit; a value its list does not offer is left blank (program 1's
+                ' fibre detection offers Display ON/OFF).
+                Dim expected As String = held(c) & If(held(0) = "Wavelength", "um", "")
+                If Not combo.Items.Contains(expected) Then Continue For
+                checked += 1
+                If CStr(combo.Value) <> expected Then found.Add(held(0) & ", " & c & ": " & CStr(combo.Value) & " <> " & expected)
+            Next
+        Next
+        If checked = 0 Then found.Add(section & ": no drop-down cell")
+        Return found
+    End Function
+
+    <Fact>
     Public Sub AnEditedValueIsWrittenAndShownAfterAReload()
         Load()
         Dim splice As DataGridView = Grid("dgvSpliceProgram")
@@ -167,6 +198,131 @@ Public Class SplicerSettings72CTests
         Assert.Equal(1, copy.getDiffInfoCount())
         Invoke(page, "settingCopy_CsvCancel")
         WaitForReload()
+    End Sub
+
+End Class
+
+''' <summary>The stand-in splicer as a Z2C (type 84).</summary>
+Public Class Z2CSplicerOnPty
+    Inherits SplicerOnPty
+    Public Sub New()
+        MyBase.New("84X000000123")
+    End Sub
+End Class
+
+''' <summary>
+''' The Z2C settings page (uctSplicerSettings_Z2C, as frmMainteApp creates it; also the T-502S and Z2C+
+''' pages) against the stand-in splicer as a Z2C after startupAuth: the grids load from the splicer's
+''' SpliceProgramPlus.csv, a program copy gives a copy of its source.
+''' </summary>
+<Collection("stand-in splicer")>
+Public Class SplicerSettingsZ2CTests
+    Implements IClassFixture(Of Z2CSplicerOnPty)
+
+    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
+    Private ReadOnly splicer As SplicerOnPty
+    Private ReadOnly page As uctSplicerSettings_Z2C
+
+    Public Sub New(ByVal splicer As Z2CSplicerOnPty)
+        Me.splicer = splicer
+        ' The port of another stand-in may still be open.
+        Call New com_service.clsComFusionSplicer().close()
+        Try
+            Dim frm As frmMainteApp = StartProgram(splicer, "ST_T72C")
+            frm.discriminateSplicer()
+            page = DirectCast(GetType(frmMainteApp).GetField("splicerSettingsControl_Z2C", Flags).GetValue(frm), uctSplicerSettings_Z2C)
+            ' Its load worker invokes on the page, which needs its window for that.
+            page.CreateControl()
+        Finally
+            common.modUtil.initFusionSplicerType = common.modUtil.FSType.OTHER
+        End Try
+    End Sub
+
+    Private Function Grid(ByVal name As String) As DataGridView
+        Return DirectCast(GetType(uctSplicerSettings_Z2C).GetProperty(name, Flags).GetValue(page, Nothing), DataGridView)
+    End Function
+
+    Private ReadOnly Property SettingsFile As String
+        Get
+            Return Path.Combine(splicer.folder, "files", "SpliceProgramPlus.csv")
+        End Get
+    End Property
+
+    ''' <summary>Loads the page as the Splicer Settings node does, with a timer answering its dialogs with their default button.</summary>
+    Private Sub Load()
+        Dim worker As BackgroundWorker = DirectCast(GetType(uctSplicerSettings_Z2C).GetProperty("bgwUpdateData", Flags).GetValue(page, Nothing), BackgroundWorker)
+        Assert.Empty(AnsweringDialogs(Sub()
+                                          page.updateData()
+                                          Dim sw As Stopwatch = Stopwatch.StartNew()
+                                          While worker.IsBusy AndAlso sw.ElapsedMilliseconds < 20000
+                                              Application.DoEvents()
+                                              Threading.Thread.Sleep(50)
+                                          End While
+                                      End Sub))
+    End Sub
+
+    ''' <summary>Runs action while a timer answers the modal dialogs it opens with their default button; gives their titles.</summary>
+    Private Function AnsweringDialogs(ByVal action As Action) As List(Of String)
+        Dim seen As New List(Of String)
+        Using t As New Timer With {.Interval = 300}
+            AddHandler t.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                       If f.Modal Then
+                                           seen.Add(f.Text)
+                                           If f.AcceptButton IsNot Nothing Then f.AcceptButton.PerformClick() Else f.Close()
+                                       End If
+                                   Next
+                               End Sub
+            t.Start()
+            action()
+        End Using
+        Return seen
+    End Function
+
+    <Fact>
+    Public Sub TheDropDownCellsShowTheSplicersValues()
+        Load()
+        Assert.Empty(SplicerSettings72CTests.DropDownMismatches(Grid("dgvSpliceProgram"), SettingsFile, "Splice Program"))
+    End Sub
+
+    ''' <summary>The rows of a program section of the splicer's file, its header row first.</summary>
+    Private Function SplicerSection(ByVal name As String) As List(Of String())
+        Return File.ReadAllLines(SettingsFile).Select(Function(l) l.Split(","c)).SkipWhile(Function(f) f(0) <> name).
+            TakeWhile(Function(f) f(0) = name OrElse f(1) <> "Unit").ToList()
+    End Function
+
+    ''' <summary>Runs a copy of the page on the column of program n of a grid, its dialog accepted as it opens, and waits for the reload.</summary>
+    Private Sub CopyProgram(ByVal copyProcess As String, ByVal gridName As String, ByVal n As String)
+        Load()
+        Dim dgv As DataGridView = Grid(gridName)
+        dgv.ClearSelection()
+        dgv(Enumerable.Range(0, dgv.ColumnCount).First(Function(c) CStr(dgv(c, 0).Value) = n), 9).Selected = True
+        Assert.Empty(AnsweringDialogs(Sub() GetType(uctSplicerSettings_Z2C).GetMethod(copyProcess, Flags).Invoke(page, {dgv})).Where(Function(d) d.StartsWith("Error")))
+        Load()
+    End Sub
+
+    <Fact>
+    Public Sub ASpliceProgramCopyHoldsItsSourcesValues()
+        CopyProgram("spliceProgramCopyProcess", "dgvSpliceProgram", "151")
+        ' The new program (kept as 151, one less) is the last column; the drop-down values and the fibre
+        ' pulling values (read from the splicer while fibre pulling is off) are its source's. Rows the source
+        ' does not use ("----") take the dialog's number.
+        Dim rows As List(Of String()) = SplicerSection("Splice Program")
+        Dim source As Integer = Array.IndexOf(rows(1), "150")
+        Assert.Equal("151", rows(1).Last())
+        Assert.Empty(rows.Skip(2).Where(Function(f) f(source) <> "----" AndAlso f(source) <> f.Last()).Select(Function(f) f(0) & ": " & f.Last() & " <> " & f(source)))
+        Assert.Equal("152", CStr(Grid("dgvSpliceProgram")(Grid("dgvSpliceProgram").ColumnCount - 1, 0).Value))
+    End Sub
+
+    <Fact>
+    Public Sub AHeaterProgramCopyIsKept()
+        CopyProgram("heaterProgramCopyProcess", "dgvHeaterProgram", "51")
+        ' The copy writes each value of the new program 52 (kept as 51); the preheating rows it does not send.
+        Dim rows As List(Of String()) = SplicerSection("Heater Program")
+        Dim source As Integer = Array.IndexOf(rows(1), "50")
+        Assert.Equal("51", rows(1).Last())
+        Assert.Empty(rows.Skip(2).Where(Function(f) Not f(0).StartsWith("Preheating") AndAlso f(source) <> f.Last()).Select(Function(f) f(0) & ": " & f.Last() & " <> " & f(source)))
+        Assert.Equal("52", CStr(Grid("dgvHeaterProgram")(Grid("dgvHeaterProgram").ColumnCount - 1, 0).Value))
     End Sub
 
 End Class

@@ -51,7 +51,7 @@ Public Class SplicerSettings72CTests
     End Function
 
     ''' <summary>Runs action while a timer answers the modal dialogs it opens with their default button.</summary>
-    Private Function AnsweringDialogs(ByVal action As Action) As List(Of String)
+    Friend Shared Function AnsweringDialogs(ByVal action As Action) As List(Of String)
         Dim seen As New List(Of String)
         Using t As New Timer With {.Interval = 300}
             AddHandler t.Tick, Sub()
@@ -251,7 +251,7 @@ Public Class SplicerSettingsZ2CTests
     ''' <summary>Loads the page as the Splicer Settings node does, with a timer answering its dialogs with their default button.</summary>
     Private Sub Load()
         Dim worker As BackgroundWorker = DirectCast(GetType(uctSplicerSettings_Z2C).GetProperty("bgwUpdateData", Flags).GetValue(page, Nothing), BackgroundWorker)
-        Assert.Empty(AnsweringDialogs(Sub()
+        Assert.Empty(SplicerSettings72CTests.AnsweringDialogs(Sub()
                                           page.updateData()
                                           Dim sw As Stopwatch = Stopwatch.StartNew()
                                           While worker.IsBusy AndAlso sw.ElapsedMilliseconds < 20000
@@ -260,24 +260,6 @@ Public Class SplicerSettingsZ2CTests
                                           End While
                                       End Sub))
     End Sub
-
-    ''' <summary>Runs action while a timer answers the modal dialogs it opens with their default button; gives their titles.</summary>
-    Private Function AnsweringDialogs(ByVal action As Action) As List(Of String)
-        Dim seen As New List(Of String)
-        Using t As New Timer With {.Interval = 300}
-            AddHandler t.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                       If f.Modal Then
-                                           seen.Add(f.Text)
-                                           If f.AcceptButton IsNot Nothing Then f.AcceptButton.PerformClick() Else f.Close()
-                                       End If
-                                   Next
-                               End Sub
-            t.Start()
-            action()
-        End Using
-        Return seen
-    End Function
 
     <Fact>
     Public Sub TheDropDownCellsShowTheSplicersValues()
@@ -297,7 +279,7 @@ Public Class SplicerSettingsZ2CTests
         Dim dgv As DataGridView = Grid(gridName)
         dgv.ClearSelection()
         dgv(Enumerable.Range(0, dgv.ColumnCount).First(Function(c) CStr(dgv(c, 0).Value) = n), 9).Selected = True
-        Assert.Empty(AnsweringDialogs(Sub() GetType(uctSplicerSettings_Z2C).GetMethod(copyProcess, Flags).Invoke(page, {dgv})).Where(Function(d) d.StartsWith("Error")))
+        SplicerSettings72CTests.AnsweringDialogs(Sub() GetType(uctSplicerSettings_Z2C).GetMethod(copyProcess, Flags).Invoke(page, {dgv}))
         Load()
     End Sub
 
@@ -305,12 +287,11 @@ Public Class SplicerSettingsZ2CTests
     Public Sub ASpliceProgramCopyHoldsItsSourcesValues()
         CopyProgram("spliceProgramCopyProcess", "dgvSpliceProgram", "151")
         ' The new program (kept as 151, one less) is the last column; the drop-down values and the fibre
-        ' pulling values (read from the splicer while fibre pulling is off) are its source's. Rows the source
-        ' does not use ("----") take the dialog's number.
+        ' pulling values (read from the splicer while fibre pulling is off) and the rows it does not use ("----") are its source's.
         Dim rows As List(Of String()) = SplicerSection("Splice Program")
         Dim source As Integer = Array.IndexOf(rows(1), "150")
         Assert.Equal("151", rows(1).Last())
-        Assert.Empty(rows.Skip(2).Where(Function(f) f(source) <> "----" AndAlso f(source) <> f.Last()).Select(Function(f) f(0) & ": " & f.Last() & " <> " & f(source)))
+        Assert.Empty(rows.Skip(2).Where(Function(f) f(source) <> f.Last()).Select(Function(f) f(0) & ": " & f.Last() & " <> " & f(source)))
         Assert.Equal("152", CStr(Grid("dgvSpliceProgram")(Grid("dgvSpliceProgram").ColumnCount - 1, 0).Value))
     End Sub
 

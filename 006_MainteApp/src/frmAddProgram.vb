@@ -7,7 +7,7 @@ Imports common.clsCommon
 ''' <summary>
 ''' Copy dialog for a program column. Each s&lt;Item&gt;Val property of the copy data becomes one
 ''' row: a combo box when comboBox&lt;Item&gt; holds choices, a number box when n&lt;Item&gt;Min and
-''' n&lt;Item&gt;Max give a range, otherwise a text box (n&lt;Item&gt;Max then limits its length). The
+''' n&lt;Item&gt;Max give a range and the value is a number, otherwise a text box (n&lt;Item&gt;Max then limits its length). The
 ''' other copy dialogs inherit this one with their own copy data.
 ''' </summary>
 Public Class frmAddProgram
@@ -118,17 +118,17 @@ Public Class frmAddProgram
                 cmb.Items.AddRange(choices)
                 cmb.Text = text
                 input = cmb
-            ElseIf getValue("n" & item & "Min") IsNot Nothing AndAlso getValue("n" & item & "Max") IsNot Nothing Then
+            ElseIf getValue("n" & item & "Min") IsNot Nothing AndAlso getValue("n" & item & "Max") IsNot Nothing AndAlso
+                   Decimal.TryParse(text, NumberStyles.Number, CultureInfo.InvariantCulture, Nothing) Then
                 Dim nud As New NumericUpDown
-                Dim value As Decimal
-                Dim isNumber As Boolean = Decimal.TryParse(text, NumberStyles.Number, CultureInfo.InvariantCulture, value)
                 ' The number of decimals shown is the one the grid's value was written with.
-                If isNumber AndAlso text.IndexOf("."c) >= 0 Then nud.DecimalPlaces = text.Length - text.IndexOf("."c) - 1
+                If text.IndexOf("."c) >= 0 Then nud.DecimalPlaces = text.Length - text.IndexOf("."c) - 1
                 nud.Maximum = CDec(getValue("n" & item & "Max"))
                 nud.Minimum = CDec(getValue("n" & item & "Min"))
-                If isNumber Then nud.Value = Math.Min(nud.Maximum, Math.Max(nud.Minimum, value))
+                nud.Value = Math.Min(nud.Maximum, Math.Max(nud.Minimum, Decimal.Parse(text, NumberStyles.Number, CultureInfo.InvariantCulture)))
                 input = nud
             Else
+                ' A value that is no number (a row the program does not use, "----") is kept as its text.
                 Dim txt As New TextBox
                 If getValue("n" & item & "Max") IsNot Nothing Then txt.MaxLength = CInt(getValue("n" & item & "Max"))
                 txt.Text = text

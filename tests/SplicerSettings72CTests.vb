@@ -179,6 +179,7 @@ Public Class SplicerSettings72CTests
         Dim copy As uctSplicerSettings_SettingCopy = DirectCast(GetType(uctSplicerSettings_T72).GetField("settignCopyControl", Flags).GetValue(page), uctSplicerSettings_SettingCopy)
         Assert.Equal(1, copy.getDiffInfoCount())
         Assert.Equal(after & " <- " & before, CStr(Grid("dgvOperationSettings")(4, 0).Value))
+        Assert.Equal(Grid("dgvOperationSettings").ColumnCount, Grid("dgvOperationSettings").Rows(0).Cells.Count)
         ' The copy control's worker sends the commands, each answered "SP1E0:…".
         Invoke(copy, "bgwSettingCopy_DoWork", New BackgroundWorker With {.WorkerReportsProgress = True}, New DoWorkEventArgs({copy.getDiffInfoByIdx(0).command}))
         Assert.Equal(after, SplicerRow("Arc Pause")(4))

@@ -162,6 +162,15 @@ Partial Class uctBase
     End Function
 
     ''' <summary>
+    ''' Puts a new cell in place of the cell at (column, row). Mono inserts a cell set by index instead of
+    ''' replacing it, so the old cell, pushed one place right, is dropped.
+    ''' </summary>
+    Protected Shared Sub replaceCell(ByVal dgv As DataGridView, ByVal column As Integer, ByVal row As Integer, ByVal cell As DataGridViewCell)
+        dgv(column, row) = cell
+        If dgv.Rows(row).Cells.Count > dgv.Columns.Count Then dgv.Rows(row).Cells.RemoveAt(column + 1)
+    End Sub
+
+    ''' <summary>
     ''' COMMAND送信
     ''' </summary>
     ''' <param name="sCommand"></param>

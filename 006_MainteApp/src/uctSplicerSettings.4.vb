@@ -687,9 +687,7 @@ Partial Public Class uctSplicerSettings
 
                         Else
                             ' 空のコンボボックスを表示
-                            dgv(col.Index, row.Index) = combo
-                            ' Mono inserts a cell set by index instead of replacing it: the old cell is dropped.
-                            If row.Cells.Count > dgv.Columns.Count Then row.Cells.RemoveAt(col.Index + 1)
+                            replaceCell(dgv, col.Index, row.Index, combo)
 
                             ' Matching uses object equality. A value that is not in the list and
                             ' is not one of the CSV codes below leaves the cell blank.

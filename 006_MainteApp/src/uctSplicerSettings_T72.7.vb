@@ -192,7 +192,7 @@ Partial Public Class uctSplicerSettings_T72
                 dgCell.Style.BackColor = Color.Aqua
                 ' This shows the new value first, for example "15 <- 10" when 10 is changed to 15.
                 dgCell.Value = diff.aft_val & " <- " & diff.bfr_val
-                dgv(diff.clm_idx, diff.row_idx) = dgCell
+                replaceCell(dgv, diff.clm_idx, diff.row_idx, dgCell)
             End With
         Next
 

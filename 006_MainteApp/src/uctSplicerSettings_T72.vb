@@ -553,9 +553,7 @@ Partial Public Class uctSplicerSettings_T72
                         End If
                         '2015/01/28 ADD END
 
-                        dgv.Item(col.Index, row.Index) = cellCombo
-                        ' Mono inserts a cell set by index instead of replacing it: the old cell is dropped.
-                        If row.Cells.Count > dgv.Columns.Count Then row.Cells.RemoveAt(col.Index + 1)
+                        replaceCell(dgv, col.Index, row.Index, cellCombo)
 
                         'Clb復元時の正しい値設定
                         'In case can't set to combobox, combobox doesn't show correct value

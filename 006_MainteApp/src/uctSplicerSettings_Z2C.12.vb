@@ -315,9 +315,7 @@ Partial Public Class uctSplicerSettings_Z2C
                 Dim cellCombo As New DataGridViewComboBoxCell
                 cellCombo.Items.AddRange(comboBoxList(row.Cells(0).Value.ToString))
                 cellCombo.DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing
-                dgv.Item(col.Index, row.Index) = cellCombo
-                ' Mono inserts a cell set by index instead of replacing it: the old cell is dropped.
-                If row.Cells.Count > dgv.Columns.Count Then row.Cells.RemoveAt(col.Index + 1)
+                replaceCell(dgv, col.Index, row.Index, cellCombo)
                 ' A value outside the choices leaves the combo empty rather than failing to draw.
                 If cellCombo.Items.Contains(setVal) Then dgv.Item(col.Index, row.Index).Value = setVal
             Next

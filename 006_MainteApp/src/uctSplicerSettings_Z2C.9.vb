@@ -91,7 +91,7 @@ Partial Public Class uctSplicerSettings_Z2C
                 aftChangedCell.Style.BackColor = Color.Aqua
                 ' The new value is shown first and the old one after it, e.g. "15 <- 10".
                 aftChangedCell.Value = diffInfo.aft_val & " <- " & diffInfo.bfr_val
-                dgv(diffInfo.clm_idx, diffInfo.row_idx) = aftChangedCell
+                replaceCell(dgv, diffInfo.clm_idx, diffInfo.row_idx, aftChangedCell)
             End With
         Next
         pbLogWriter.writeDebug("settingCopy_DispDiffCell(OK)dgv=" & dgv.Name)

@@ -41,7 +41,7 @@ Public Class SplicerSettings72CTests
     Private Sub Load()
         Assert.Empty(AnsweringDialogs(Sub()
                                           page.updateData()
-                                          WaitForReload()
+                                          WaitForReload(page)
                                       End Sub))
     End Sub
 
@@ -68,8 +68,9 @@ Public Class SplicerSettings72CTests
         Return seen
     End Function
 
-    Private Sub WaitForReload()
-        Dim worker As BackgroundWorker = DirectCast(GetType(uctSplicerSettings_T72).GetProperty("bgwUpdateData", Flags).GetValue(page, Nothing), BackgroundWorker)
+    ''' <summary>Waits while a settings page's load worker runs (at most 20 s).</summary>
+    Friend Shared Sub WaitForReload(ByVal page As Control)
+        Dim worker As BackgroundWorker = DirectCast(page.GetType().GetProperty("bgwUpdateData", Flags).GetValue(page, Nothing), BackgroundWorker)
         Dim sw As Stopwatch = Stopwatch.StartNew()
         While worker.IsBusy AndAlso sw.ElapsedMilliseconds < 20000
             Application.DoEvents()
@@ -145,7 +146,7 @@ Public Class SplicerSettings72CTests
         Dim copyProcess As MethodInfo = GetType(uctSplicerSettings_T72).GetMethod("programCopyProcess", Flags)
         Dim splicePrograms As Object = [Enum].Parse(copyProcess.GetParameters()(0).ParameterType, "SP")
         AnsweringDialogs(Sub() copyProcess.Invoke(page, {splicePrograms}))
-        WaitForReload()
+        WaitForReload(page)
         ' Program 151 copied to 152 (kept as 151 in the file), with its values.
         Assert.Equal("151", SplicerRow("Program Number").Last())
         Assert.Equal(SplicerRow("Arc Power")(6), SplicerRow("Arc Power").Last())
@@ -191,14 +192,14 @@ Public Class SplicerSettings72CTests
         Dim change As String = "Auto Start,," & If(SplicerRow("Auto Start")(4) = "ON", "OFF", "ON")
         ' The same settings from a Z2C (type 84) are refused with a message; from a T-72C they are taken.
         Dim shown As List(Of String) = AnsweringDialogs(Sub() Assert.False(CBool(Invoke(page, "settingCopy_DispDiff", SettingCsv("84X000000001", change)))))
-        WaitForReload()
+        WaitForReload(page)
         Assert.Single(shown)
         Dim copy As uctSplicerSettings_SettingCopy = DirectCast(GetType(uctSplicerSettings_T72).GetField("settignCopyControl", Flags).GetValue(page), uctSplicerSettings_SettingCopy)
         Assert.Equal(0, copy.getDiffInfoCount())
         Assert.True(CBool(Invoke(page, "settingCopy_DispDiff", SettingCsv("73X000000001", change))))
         Assert.Equal(1, copy.getDiffInfoCount())
         Invoke(page, "settingCopy_CsvCancel")
-        WaitForReload()
+        WaitForReload(page)
     End Sub
 
 End Class
@@ -251,15 +252,10 @@ Public Class SplicerSettingsZ2CTests
 
     ''' <summary>Loads the page as the Splicer Settings node does, with a timer answering its dialogs with their default button.</summary>
     Private Sub Load()
-        Dim worker As BackgroundWorker = DirectCast(GetType(uctSplicerSettings_Z2C).GetProperty("bgwUpdateData", Flags).GetValue(page, Nothing), BackgroundWorker)
         Assert.Empty(SplicerSettings72CTests.AnsweringDialogs(Sub()
-                                          page.updateData()
-                                          Dim sw As Stopwatch = Stopwatch.StartNew()
-                                          While worker.IsBusy AndAlso sw.ElapsedMilliseconds < 20000
-                                              Application.DoEvents()
-                                              Threading.Thread.Sleep(50)
-                                          End While
-                                      End Sub))
+                                                                  page.updateData()
+                                                                  SplicerSettings72CTests.WaitForReload(page)
+                                                              End Sub))
     End Sub
 
     <Fact>

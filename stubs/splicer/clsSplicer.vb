@@ -206,15 +206,15 @@ Public Class clsSplicer
         End Select
     End Function
 
-    ''' <summary>
-    ''' One arc, counted (AT:arcs). In arc test mode it is the arc test that TD00 reports; otherwise it
-    ''' gives the splice its estimated loss (IP080's reply, in thousandths of a dB), which a re-arc halves.
-    ''' </summary>
     ''' <summary>Function setting nnnn: its cell in the program CSV where one holds it, else the value SP1 set (params).</summary>
     Private Function functionSetting(ByVal number As String) As String
         Return If(programs.read("SP", number), getParam("SP:" & number, "0000"))
     End Function
 
+    ''' <summary>
+    ''' One arc, counted (AT:arcs). In arc test mode it is the arc test that TD00 reports; otherwise it
+    ''' gives the splice its estimated loss (IP080's reply, in thousandths of a dB), which a re-arc halves.
+    ''' </summary>
     Private Sub arc(ByVal rearc As Boolean)
         Dim arcs As Integer = CInt(getParam("AT:arcs", "0")) + 1
         setParam("AT:arcs", arcs.ToString())

@@ -99,21 +99,23 @@ Public Class RemoteSupportTests
 
     Private Const Intervals As String = "<pollinginterval>100</pollinginterval><captureinterval>100</captureinterval><imagequality>30</imagequality>"
 
-    ''' <summary>Starts the program's main form (offline) on the splicer with BASE_URI at the peer, then lets
-    ''' the user's permission to use the center service stand.</summary>
-    Private Shared Function startForm(ByVal splicer As SplicerOnPty, ByVal fsVariant As String, ByVal peer As ActionPeer) As frmMainteApp
-        Dim frm As frmMainteApp = StartProgram(splicer, fsVariant, "BASE_URI=" & peer.BaseUrl)
-        Dim helper As New clsSettingInfoAccessHelper()
-        helper.setCenterServicePermission(True)
-        helper.setCenterServiceConnected(False)
-        Return frm
-    End Function
-
-    Private Shared Sub closeAll(ByVal frm As frmMainteApp)
-        ' The answering timer would otherwise go on closing the next tests' message boxes.
-        boxTimer?.Dispose()
-        boxTimer = Nothing
-        EndProgram(frm)
+    ''' <summary>Runs body on the program's main form started (offline) on a stand-in splicer of that serial, with
+    ''' BASE_URI at a new peer and the user's permission to use the center service standing; then ends it all.</summary>
+    Private Shared Sub inSession(ByVal serialNo As String, ByVal fsVariant As String, ByVal body As Action(Of frmMainteApp, ActionPeer))
+        Using splicer As New TypedSplicer(serialNo), peer As New ActionPeer()
+            Dim frm As frmMainteApp = StartProgram(splicer, fsVariant, "BASE_URI=" & peer.BaseUrl)
+            Dim helper As New clsSettingInfoAccessHelper()
+            helper.setCenterServicePermission(True)
+            helper.setCenterServiceConnected(False)
+            Try
+                body(frm, peer)
+            Finally
+                ' The answering timer would otherwise go on closing the next tests' message boxes.
+                boxTimer?.Dispose()
+                boxTimer = Nothing
+                EndProgram(frm)
+            End Try
+        End Using
     End Sub
 
     Private Shared Function page(ByVal frm As frmMainteApp) As uctMonitorRemote
@@ -160,27 +162,25 @@ Public Class RemoteSupportTests
     <Theory>
     <MemberData(NameOf(Models))>
     Public Sub WaitingLogsInThenPollsTheStatus(ByVal serialNo As String, ByVal fsVariant As String)
-        Using splicer As New TypedSplicer(serialNo), peer As New ActionPeer()
-            Dim frm As frmMainteApp = startForm(splicer, fsVariant, peer)
-            Try
-                peer.answer("GetRemoteControlStatus", "<rcstatus>9</rcstatus><startinterval>10000</startinterval>" & Intervals)
-                run(page(frm), "remoteControlProcess", frm)
+        inSession(serialNo, fsVariant,
+            Sub(frm, peer)
+                Try
+                    peer.answer("GetRemoteControlStatus", "<rcstatus>9</rcstatus><startinterval>10000</startinterval>" & Intervals)
+                    run(page(frm), "remoteControlProcess", frm)
 
-                Assert.Equal({"SerialLogin", "GetRemoteControlStatus"}, peer.actions())
-                Assert.True(DirectCast(GetType(uctMonitorRemote).GetProperty("timRemoteControl", Flags).GetValue(page(frm), Nothing), Timer).Enabled)
-            Finally
-                page(frm).hideProcess()
-                closeAll(frm)
-            End Try
-        End Using
+                    Assert.Equal({"SerialLogin", "GetRemoteControlStatus"}, peer.actions())
+                    Assert.True(DirectCast(GetType(uctMonitorRemote).GetProperty("timRemoteControl", Flags).GetValue(page(frm), Nothing), Timer).Enabled)
+                Finally
+                    page(frm).hideProcess()
+                End Try
+            End Sub)
     End Sub
 
     <Theory>
     <MemberData(NameOf(Models))>
     Public Sub StartIsAcceptedThenMaintenanceBegins(ByVal serialNo As String, ByVal fsVariant As String)
-        Using splicer As New TypedSplicer(serialNo), peer As New ActionPeer()
-            Dim frm As frmMainteApp = startForm(splicer, fsVariant, peer)
-            Try
+        inSession(serialNo, fsVariant,
+            Sub(frm, peer)
                 peer.answer("RemoteControl", "<remotecontrolres>1</remotecontrolres>" & Intervals)
                 answerMessageBoxes()
                 run(logic(frm), "remoteControlStart", frm)
@@ -188,10 +188,7 @@ Public Class RemoteSupportTests
                 Assert.Equal({"RemoteControl", "MaintenanceStatus"}, peer.actions())
                 Assert.Contains("<remotecontrolreq>1</remotecontrolreq>", peer.bodies("RemoteControl")(0))
                 Assert.Contains("<maintenancestatus>1</maintenancestatus>", peer.bodies("MaintenanceStatus")(0))
-            Finally
-                closeAll(frm)
-            End Try
-        End Using
+            End Sub)
     End Sub
 
     ''' <summary>One polling cycle of the session with the operator's command queued.</summary>
@@ -204,25 +201,20 @@ Public Class RemoteSupportTests
     <Theory>
     <MemberData(NameOf(Models))>
     Public Sub SingleCommandRepliesByClientInfoMessage(ByVal serialNo As String, ByVal fsVariant As String)
-        Using splicer As New TypedSplicer(serialNo), peer As New ActionPeer()
-            Dim frm As frmMainteApp = startForm(splicer, fsVariant, peer)
-            Try
+        inSession(serialNo, fsVariant,
+            Sub(frm, peer)
                 Assert.True(poll(frm, peer, " MM888"))
 
                 Assert.Equal({"GetRemoteControlStatus", "RemoteControl", "ClientInfoMessage"}, peer.actions())
                 Assert.Contains("MM888E1.30", peer.bodies("ClientInfoMessage")(0))
-            Finally
-                closeAll(frm)
-            End Try
-        End Using
+            End Sub)
     End Sub
 
     <Theory>
     <MemberData(NameOf(Models))>
     Public Sub CommandSetEndsWithPopupMessage(ByVal serialNo As String, ByVal fsVariant As String)
-        Using splicer As New TypedSplicer(serialNo), peer As New ActionPeer()
-            Dim frm As frmMainteApp = startForm(splicer, fsVariant, peer)
-            Try
+        inSession(serialNo, fsVariant,
+            Sub(frm, peer)
                 Dim shown As List(Of String) = answerMessageBoxes()
                 Assert.True(poll(frm, peer, "@FUSION_SPLICE"))
 
@@ -230,35 +222,27 @@ Public Class RemoteSupportTests
                 Assert.Contains("ClientInfoMessage", peer.actions())
                 Dim popup As String = peer.bodies("ClientInfoPopupMessage").Single()
                 Assert.Contains("dB", popup)
-            Finally
-                closeAll(frm)
-            End Try
-        End Using
+            End Sub)
     End Sub
 
     <Theory>
     <MemberData(NameOf(Models))>
     Public Sub LuminanceJobRegistersItsData(ByVal serialNo As String, ByVal fsVariant As String)
-        Using splicer As New TypedSplicer(serialNo), peer As New ActionPeer()
-            Dim frm As frmMainteApp = startForm(splicer, fsVariant, peer)
-            Try
+        inSession(serialNo, fsVariant,
+            Sub(frm, peer)
                 Assert.True(poll(frm, peer, "LMM180,MM09105240"))
 
                 Dim lines As String() = peer.bodies("LuminanceDataRegist").Single().Split(ChrW(10))
                 Assert.Contains("LUMINANCE_DATA", lines(0))
                 Assert.Equal("0", lines(1))
-            Finally
-                closeAll(frm)
-            End Try
-        End Using
+            End Sub)
     End Sub
 
     <Theory>
     <MemberData(NameOf(Models))>
     Public Sub EndFromTheServerClosesTheSession(ByVal serialNo As String, ByVal fsVariant As String)
-        Using splicer As New TypedSplicer(serialNo), peer As New ActionPeer()
-            Dim frm As frmMainteApp = startForm(splicer, fsVariant, peer)
-            Try
+        inSession(serialNo, fsVariant,
+            Sub(frm, peer)
                 peer.answer("GetRemoteControlStatus", "<rcstatus>0</rcstatus><startinterval>10000</startinterval>" & Intervals)
                 peer.answer("RemoteControl", "<remotecontrolres>1</remotecontrolres>" & Intervals, "<remotecontrolres>2</remotecontrolres>" & Intervals)
                 Dim shown As List(Of String) = answerMessageBoxes()
@@ -267,51 +251,43 @@ Public Class RemoteSupportTests
                 Assert.Contains(texts.GetString("REMOTE_MSG_INFO_TERMINATED"), String.Join(vbLf, shown))
                 Assert.Equal(texts.GetString("REMOTE_MSG_INFO_STATUS_MISMATCH"), DirectCast(GetType(uctMonitorRemote).GetProperty("lblRemoteControlStatus", Flags).GetValue(page(frm), Nothing), Label).Text)
                 Assert.Equal({"RemoteControl", "MaintenanceStatus", "GetRemoteControlStatus", "RemoteControl"}, peer.actions())
-            Finally
-                closeAll(frm)
-            End Try
-        End Using
+            End Sub)
     End Sub
 
     <Theory>
     <InlineData("9", "REMOTE_MSG_ERR_REMOTE_CONTROL_MISMATCH")>
     <InlineData("1003|", "REMOTE_MSG_ERR_REMOTE_CONTROL_CONNECTION_OVER")>
     Public Sub RefusedStartShowsTheReason(ByVal reply As String, ByVal message As String)
-        Using splicer As New TypedSplicer("39X000000125"), peer As New ActionPeer()
-            Dim frm As frmMainteApp = startForm(splicer, "OTHER", peer)
-            Try
+        inSession("39X000000125", "OTHER",
+            Sub(frm, peer)
                 peer.answer("RemoteControl", If(reply.EndsWith("|"), reply, "") & "<remotecontrolres>" & reply.TrimEnd("|"c) & "</remotecontrolres>" & Intervals)
                 Dim ex = Assert.Throws(Of clsMainteAppException)(Sub() run(logic(frm), "remoteControlStart", frm))
                 Assert.Equal(texts.GetString(message), ex.Message)
-            Finally
-                closeAll(frm)
-            End Try
-        End Using
+            End Sub)
     End Sub
 
     <Fact>
     Public Sub CaptureButtonShowsTheCameraSnapshot()
-        Using splicer As New TypedSplicer("39X000000125"), peer As New ActionPeer()
-            Dim frm As frmMainteApp = startForm(splicer, "OTHER", peer)
-            Dim dShow As clsDShowLibLogic = clsDShowLibLogic.getInstance()
-            Try
-                run(logic(frm), "startCameraCapture", frm)
-                Threading.Thread.Sleep(1000)
-                run(page(frm), "btnSnap_Click", Nothing, EventArgs.Empty)
+        inSession("39X000000125", "OTHER",
+            Sub(frm, peer)
+                Dim dShow As clsDShowLibLogic = clsDShowLibLogic.getInstance()
+                Try
+                    run(logic(frm), "startCameraCapture", frm)
+                    Threading.Thread.Sleep(1000)
+                    run(page(frm), "btnSnap_Click", Nothing, EventArgs.Empty)
 
-                Using snap As frmCameraSnap = Application.OpenForms.OfType(Of frmCameraSnap).Single()
-                    Dim image = DirectCast(DirectCast(GetType(frmCameraSnap).GetProperty("pbxSnap", Flags).GetValue(snap, Nothing), PictureBox).Image, Bitmap)
-                    ' The stand-in camera's frame: colour bars, white then yellow first, over a dark band.
-                    Assert.Equal(Color.White.ToArgb(), image.GetPixel(0, 0).ToArgb())
-                    Assert.Equal(Color.FromArgb(255, 255, 0).ToArgb(), image.GetPixel(image.Width * 3 \ 16, 0).ToArgb())
-                    Assert.Equal(Color.FromArgb(40, 40, 40).ToArgb(), image.GetPixel(0, image.Height - 1).ToArgb())
-                End Using
-            Finally
-                dShow.stopCapture(frm)
-                dShow.removeVideoRendererOwner(DirectCast(GetType(uctMonitorRemote).GetProperty("pnlSplicerCapture", Flags).GetValue(page(frm), Nothing), Control))
-                closeAll(frm)
-            End Try
-        End Using
+                    Using snap As frmCameraSnap = Application.OpenForms.OfType(Of frmCameraSnap).Single()
+                        Dim image = DirectCast(DirectCast(GetType(frmCameraSnap).GetProperty("pbxSnap", Flags).GetValue(snap, Nothing), PictureBox).Image, Bitmap)
+                        ' The stand-in camera's frame: colour bars, white then yellow first, over a dark band.
+                        Assert.Equal(Color.White.ToArgb(), image.GetPixel(0, 0).ToArgb())
+                        Assert.Equal(Color.FromArgb(255, 255, 0).ToArgb(), image.GetPixel(image.Width * 3 \ 16, 0).ToArgb())
+                        Assert.Equal(Color.FromArgb(40, 40, 40).ToArgb(), image.GetPixel(0, image.Height - 1).ToArgb())
+                    End Using
+                Finally
+                    dShow.stopCapture(frm)
+                    dShow.removeVideoRendererOwner(DirectCast(GetType(uctMonitorRemote).GetProperty("pnlSplicerCapture", Flags).GetValue(page(frm), Nothing), Control))
+                End Try
+            End Sub)
     End Sub
 
 End Class

@@ -636,7 +636,7 @@ namespace DShowLib
                     DSStructure.PIN_INFO PinInf;
                     PinInf = new DSStructure.PIN_INFO();
                     // QueryPinInfo adds a reference to the owning filter; the finally block
-                    // releases it.
+                    // releases it unless it is kept as mFlt.
                     CapPin.QueryPinInfo(PinInf);
                     CapFlt = PinInf.Filter;
 
@@ -675,10 +675,9 @@ namespace DShowLib
                 }
                 finally
                 {
-                    if (CapFlt != null)
+                    if (CapFlt != null && !ReferenceEquals(CapFlt, mFlt))
                     {
-                        // CapFlt has already been stored by CreateGraph as mFlt, so this releases
-                        // the reference mFlt points to.
+                        // Released only when CreateGraph did not keep CapFlt as mFlt.
                         Marshal.ReleaseComObject(CapFlt);
                     }
                 }

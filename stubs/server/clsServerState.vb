@@ -1,5 +1,5 @@
 ' Part of the stand-in for the maintenance center server: the settings it answers from
-' (server.conf plus --set overrideLines), the serial numbers it knows (serials.txt), the version rules
+' (server.conf plus the --set overrides), the serial numbers it knows (serials.txt), the version rules
 ' and the packages it builds at start and serves under BASE_URI & "download/".
 Imports System.IO
 Imports System.IO.Compression
@@ -21,7 +21,7 @@ Public Class clsServerState
         reload()
     End Sub
 
-    ''' <summary>Reads server.conf, the overrideLines and serials.txt again.</summary>
+    ''' <summary>Reads server.conf, the --set overrides and serials.txt again.</summary>
     Public Sub reload()
         Dim v As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
         For Each line As String In File.ReadAllLines(configPath).Concat(overrideLines)

@@ -7,7 +7,7 @@
 ' status post is kept as one file in DATA/posts/.
 ' Options: --port N (8080) --config FILE (server.conf) --serials FILE (serials.txt)
 ' --packages DIR (packages) --data DIR (data) --operator FILE (DATA/operator.txt)
-' --clock-offset SECONDS (0) --set KEY=VALUE (repeatable: overrideLines a line of the config).
+' --clock-offset SECONDS (0) --set KEY=VALUE (repeatable: overrides a line of the config).
 Imports System.IO
 Imports System.Net
 Imports System.Text

@@ -78,23 +78,21 @@ Public Class SplicerSettingsTests
         For Each name As String In {"dgvSpliceProgram", "dgvHeaterProgram", "dgvOperationSettings", "dgvFunction"}
             page.GetType().GetProperty(name, Flags).SetValue(page, New DataGridView With {.AllowUserToAddRows = False}, Nothing)
         Next
-        If True Then
-            Dim path As String = IO.Path.Combine(AppContext.BaseDirectory, "data", "SpliceProgramPlus_Z2C.csv")
-            page.GetType().GetMethod("dispSpliceProgramCsv", Flags).Invoke(page, {path})
+        Dim path As String = IO.Path.Combine(AppContext.BaseDirectory, "data", "SpliceProgramPlus_Z2C.csv")
+        page.GetType().GetMethod("dispSpliceProgramCsv", Flags).Invoke(page, {path})
 
-            Dim splice As DataGridView = DirectCast(Member(page, "dgvSpliceProgram"), DataGridView)
-            Dim heater As DataGridView = DirectCast(Member(page, "dgvHeaterProgram"), DataGridView)
-            Dim func As DataGridView = DirectCast(Member(page, "dgvFunction"), DataGridView)
-            ' Stored program numbers are shown one higher; the minimum and maximum stay.
-            Assert.Equal({"Program Number", "", "0", "300", "1", "151"}, splice.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value)).ToArray())
-            Assert.Equal("1.55um", splice(5, 1).Value)
-            ' A Celsius unit shows the heater temperatures (sent in Fahrenheit) in Celsius.
-            Assert.Equal({"Degree C", "100", "250", "200"}, heater.Rows(1).Cells.Cast(Of DataGridViewCell).Skip(1).Select(Function(c) CStr(c.Value)).ToArray())
-            ' Sound OFF hides the sound rows; nothing after the security line is read.
-            Assert.Equal(4, func.Rows.Count)
-            Assert.False(func.Rows(2).Visible)
-            Assert.True(func.Rows(1).Visible)
-        End If
+        Dim splice As DataGridView = DirectCast(Member(page, "dgvSpliceProgram"), DataGridView)
+        Dim heater As DataGridView = DirectCast(Member(page, "dgvHeaterProgram"), DataGridView)
+        Dim func As DataGridView = DirectCast(Member(page, "dgvFunction"), DataGridView)
+        ' Stored program numbers are shown one higher; the minimum and maximum stay.
+        Assert.Equal({"Program Number", "", "0", "300", "1", "151"}, splice.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value)).ToArray())
+        Assert.Equal("1.55um", splice(5, 1).Value)
+        ' A Celsius unit shows the heater temperatures (sent in Fahrenheit) in Celsius.
+        Assert.Equal({"Degree C", "100", "250", "200"}, heater.Rows(1).Cells.Cast(Of DataGridViewCell).Skip(1).Select(Function(c) CStr(c.Value)).ToArray())
+        ' Sound OFF hides the sound rows; nothing after the security line is read.
+        Assert.Equal(4, func.Rows.Count)
+        Assert.False(func.Rows(2).Visible)
+        Assert.True(func.Rows(1).Visible)
     End Sub
 
 End Class

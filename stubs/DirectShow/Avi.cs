@@ -16,7 +16,7 @@ namespace DSInterface
         private BinaryWriter mOut;
         private VideoFormat mFormat;
         private readonly List<long> mIndex = new List<long>();
-        private long mRiffSize, mTotalFrames, mLength, mMoviSize, mMovi;
+        private long mRiffSizePos, mTotalFramesPos, mLengthPos, mMoviSizePos, mMovi;
 
         public AviDest()
         {
@@ -76,7 +76,7 @@ namespace DSInterface
             mOut = new BinaryWriter(new FileStream(Writer.FileName, FileMode.Create, FileAccess.Write));
             int Usec = (int)(VideoFormat.FrameTime / 10);
 
-            mRiffSize = List("RIFF", "AVI ");
+            mRiffSizePos = List("RIFF", "AVI ");
             long Hdrl = List("LIST", "hdrl");
             Chunk("avih");
             mOut.Write(56);
@@ -84,7 +84,7 @@ namespace DSInterface
             mOut.Write(mFormat.ImageSize * 15);
             mOut.Write(0);
             mOut.Write(0x10); // AVIF_HASINDEX
-            mTotalFrames = mOut.BaseStream.Position;
+            mTotalFramesPos = mOut.BaseStream.Position;
             mOut.Write(0);
             mOut.Write(0);
             mOut.Write(1);
@@ -102,7 +102,7 @@ namespace DSInterface
             mOut.Write(Usec);
             mOut.Write(1000000);
             mOut.Write(0);
-            mLength = mOut.BaseStream.Position;
+            mLengthPos = mOut.BaseStream.Position;
             mOut.Write(0);
             mOut.Write(mFormat.ImageSize);
             mOut.Write(-1);
@@ -123,8 +123,8 @@ namespace DSInterface
             mOut.Write(new byte[16]);
             EndList(Strl);
             EndList(Hdrl);
-            mMoviSize = List("LIST", "movi");
-            mMovi = mMoviSize + 4;
+            mMoviSizePos = List("LIST", "movi");
+            mMovi = mMoviSizePos + 4;
         }
 
         private void Complete()
@@ -133,7 +133,7 @@ namespace DSInterface
             {
                 return;
             }
-            EndList(mMoviSize);
+            EndList(mMoviSizePos);
             Chunk("idx1");
             mOut.Write(mIndex.Count * 16);
             foreach (long Offset in mIndex)
@@ -143,10 +143,10 @@ namespace DSInterface
                 mOut.Write((int)Offset);
                 mOut.Write(mFormat.ImageSize);
             }
-            EndList(mRiffSize);
-            mOut.Seek((int)mTotalFrames, SeekOrigin.Begin);
+            EndList(mRiffSizePos);
+            mOut.Seek((int)mTotalFramesPos, SeekOrigin.Begin);
             mOut.Write(mIndex.Count);
-            mOut.Seek((int)mLength, SeekOrigin.Begin);
+            mOut.Seek((int)mLengthPos, SeekOrigin.Begin);
             mOut.Write(mIndex.Count);
             mOut.Close();
             mOut = null;

@@ -20,7 +20,7 @@ Public Class RemoteSupportTests
     Private Class TypedSplicer
         Inherits SplicerOnPty
         Public Sub New(ByVal serialNo As String)
-            MyBase.New(serialNo, "remote_")
+            MyBase.New(serialNo, folderPrefix:="remote_")
         End Sub
     End Class
 

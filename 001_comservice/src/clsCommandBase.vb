@@ -108,7 +108,7 @@ Public MustInherit Class clsCommandBase
             ' the error result.
             retModel = New clsCmdResInfo
             retModel.errMsg = ex.Message
-            retModel.result = 3
+            retModel.result = clsComServiceReturnCode.RETURN_IO_ERROR
 
         Catch ex As TimeoutException
 
@@ -119,7 +119,7 @@ Public MustInherit Class clsCommandBase
                             "[FsType]" & modUtil.initFusionSplicerType)
             retModel = New clsCmdResInfo
             retModel.errMsg = ex.Message
-            retModel.result = 7
+            retModel.result = clsComServiceReturnCode.RETURN_TIMEOUT_ERROR
 
         Catch ex As Exception
             modUtil.pbLogWriter.writeInfomation(ex.Message & " > RETURN_SYSTEM_ERROR " & _
@@ -129,7 +129,7 @@ Public MustInherit Class clsCommandBase
                             "[FsType]" & modUtil.initFusionSplicerType)
             retModel = New clsCmdResInfo
             retModel.errMsg = ex.Message
-            retModel.result = 9
+            retModel.result = clsComServiceReturnCode.RETURN_SYSTEM_ERROR
 
         Finally
             disconnect()
@@ -182,11 +182,11 @@ Public MustInherit Class clsCommandBase
                 result = True
             ElseIf byteData(0) = busy(0) AndAlso byteData(1) = busy(1) Then
                 retModel = New clsCmdResInfo
-                retModel.result = 2
+                retModel.result = clsComServiceReturnCode.RETURN_BUSY_ERROR
                 retModel.errMsg = "BUSY"
             ElseIf byteData(0) = cmdError(0) AndAlso byteData(1) = cmdError(1) Then
                 retModel = New clsCmdResInfo
-                retModel.result = 8
+                retModel.result = clsComServiceReturnCode.RETURN_COMMAND_ERROR
                 retModel.errMsg = "COMMAND ERROR"
             Else
                 Throw New ApplicationException("OK response error => " & System.Text.Encoding.GetEncoding("shift-jis").GetString(byteData))

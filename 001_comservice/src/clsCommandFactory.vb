@@ -163,7 +163,7 @@ Public Class clsCommandFactory
 
         Public Overrides Function execute() As clsCmdResInfo
             Dim model As New clsCmdResInfo
-            model.result = 0
+            model.result = clsComServiceReturnCode.RETURN_OK
             Return model
         End Function
 

@@ -78,7 +78,7 @@ Public Class clsCommandReceive
             Throw New ApplicationException("Check sum error.")
         End If
 
-        retModel.result = 0
+        retModel.result = clsComServiceReturnCode.RETURN_OK
         Return retModel
 
     End Function
@@ -112,9 +112,9 @@ Public Class clsCommandReceive
         byteStr = System.Text.Encoding.GetEncoding("shift-jis").GetString(bytearray)
 
         If byteStr.StartsWith("FT01E01") Then
-            result = 1
+            result = clsComServiceReturnCode.RETURN_FILE_NOTHING_ERROR
         ElseIf byteStr.StartsWith("COMMAND ERROR") Then
-            result = 8
+            result = clsComServiceReturnCode.RETURN_COMMAND_ERROR
         End If
 
         Return result

@@ -77,7 +77,7 @@ Public Class clsCommandReceive_s4ct72c
             Throw New ApplicationException("Check sum error.")
         End If
 
-        retModel.result = 0
+        retModel.result = clsComServiceReturnCode.RETURN_OK
         Return retModel
 
     End Function
@@ -106,11 +106,11 @@ Public Class clsCommandReceive_s4ct72c
         byteStr = System.Text.Encoding.GetEncoding("shift-jis").GetString(bytearray)
 
         If byteStr.StartsWith("FT01E01") Then
-            result = 1
+            result = clsComServiceReturnCode.RETURN_FILE_NOTHING_ERROR
         ElseIf byteStr.StartsWith("COMMAND ERROR") Then
-            result = 8
+            result = clsComServiceReturnCode.RETURN_COMMAND_ERROR
         ElseIf byteStr.StartsWith("FT11E") AndAlso byteStr.Substring(0, 7) <> "FT11E00" Then
-            result = 1
+            result = clsComServiceReturnCode.RETURN_FILE_NOTHING_ERROR
         End If
 
         Return result

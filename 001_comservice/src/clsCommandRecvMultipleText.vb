@@ -33,7 +33,7 @@ Public Class clsCommandRecvMultipleText
 
         retModel.resData = resData
         retModel.resText = resText
-        retModel.result = 0
+        retModel.result = clsComServiceReturnCode.RETURN_OK
 
         Return retModel
 

@@ -27,7 +27,7 @@ Public Class clsCommandRecvMultipleTextAll
 
         retModel.resData = resData
         retModel.resText = resText
-        retModel.result = 0
+        retModel.result = clsComServiceReturnCode.RETURN_OK
 
         Return retModel
 

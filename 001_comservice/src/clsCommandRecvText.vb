@@ -16,7 +16,7 @@ Public Class clsCommandRecvText
 
         retModel.resData = byteData
         retModel.resText = resText
-        retModel.result = 0
+        retModel.result = clsComServiceReturnCode.RETURN_OK
 
         ' For MM54 the reply announces a following file. Its total size is handed to the
         ' connection and the received count is reset. A reply without the size pattern still

@@ -934,7 +934,7 @@ Public Class clsComFusionSplicer
                     counter += 1
                     ' The counter starts at 0, so the exception is rethrown on the fourth
                     ' consecutive failure.
-                    If counter > 3 Then
+                    If counter > SERIAL_OPEN_RETRY_COUNT Then
                         doDebugMsgHandlerCallBack("シリアルポートエラー：" + CStr(counter) + "回目なので、throwします。")
                         Throw
                     End If
@@ -967,7 +967,7 @@ Public Class clsComFusionSplicer
                     ' closing is swallowed.
                     sp.Close()
                     '完了前に終了してしまう問題が発生したため
-                    System.Threading.Thread.Sleep(100)
+                    System.Threading.Thread.Sleep(SERIAL_CLOSE_SLEEP_TIME)
                 End If
             Catch ex As Exception
                 '例外はそのまま握りつぶす
@@ -1087,7 +1087,7 @@ Public Class clsComFusionSplicer
                         ' Five partial reads end the receive. Example with 508 bytes: four reads
                         ' of 120 leave 28, so the fifth read must return all 28 or an exception is
                         ' thrown.
-                        If retry >= 5 Then
+                        If retry >= RECV_RETRY_COUNT Then
                             Throw New ApplicationException("recv error : retry => " + CStr(retry))
                         End If
                         Continue While
@@ -1239,7 +1239,7 @@ Public Class clsComFusionSplicer
             ' Full hex dumps cover blocks counted 0 to 5, and also the default -1. Blocks 6 to 10
             ' get a one-line summary, and later blocks are not logged, which keeps long transfers
             ' short in the log.
-            If comCount <= 5 Then
+            If comCount <= OUTPUT_DUMP_LOG_COUNT Then
                 Dim data(length - 1) As Byte
                 Array.Copy(byteData, data, length)
                 dumpString = Me.createDumpHeader(isSend, length) & Me.createDumpData(byteData, length)

@@ -33,8 +33,8 @@ Public Class clsCommandReceive
         ' Error replies come back as result 1 or 8 instead of being thrown, and the trailer is not
         ' read.
         If errorFlag <> 0 Then
-            Dim secondMessageStr As String = System.Text.Encoding.GetEncoding("shift-jis").GetString(firstMessage)
-            retModel.resText = "Result error. => " & secondMessageStr
+            Dim firstMessageStr As String = System.Text.Encoding.GetEncoding("shift-jis").GetString(firstMessage)
+            retModel.resText = "Result error. => " & firstMessageStr
             retModel.result = errorFlag
             Return retModel
         End If
@@ -52,17 +52,17 @@ Public Class clsCommandReceive
         retModel.resFileName = cmd.cmdFileName
 
         secondMessage = comFs.syncRecv(isLittleEndian)
-        Dim secondMessageStr1 As String = System.Text.Encoding.GetEncoding("shift-jis").GetString(secondMessage)
+        Dim secondMessageStr As String = System.Text.Encoding.GetEncoding("shift-jis").GetString(secondMessage)
 
-        retModel.resText = secondMessageStr1
+        retModel.resText = secondMessageStr
 
-        If Not secondMessageStr1.StartsWith(cmd.cmdEndCond) Then
-            Throw New ApplicationException("Result error => " & secondMessageStr1)
+        If Not secondMessageStr.StartsWith(cmd.cmdEndCond) Then
+            Throw New ApplicationException("Result error => " & secondMessageStr)
         End If
 
-        matcher = System.Text.RegularExpressions.Regex.Matches(secondMessageStr1, cmd.cmdOkCond)
+        matcher = System.Text.RegularExpressions.Regex.Matches(secondMessageStr, cmd.cmdOkCond)
         If matcher.Count <= 0 Then
-            Throw New ApplicationException("Result error => " & secondMessageStr1)
+            Throw New ApplicationException("Result error => " & secondMessageStr)
         End If
 
         ' The "00" prefix lets an empty size group parse as 0. Example: trailer "FT01E000001F4A7"

@@ -52,17 +52,17 @@ Public Class clsCommandReceive_s4ct72c
         retModel.resFileName = cmd.cmdFileName
 
         secondMessage = comFs.syncRecv_s4ct72c(isLittleEndian)
-        Dim secondMessageStr1 As String = System.Text.Encoding.GetEncoding("shift-jis").GetString(secondMessage)
+        Dim secondMessageStr As String = System.Text.Encoding.GetEncoding("shift-jis").GetString(secondMessage)
 
-        retModel.resText = secondMessageStr1
+        retModel.resText = secondMessageStr
 
-        If Not secondMessageStr1.StartsWith(cmd.cmdEndCond) Then
-            Throw New ApplicationException("Result error => " & secondMessageStr1)
+        If Not secondMessageStr.StartsWith(cmd.cmdEndCond) Then
+            Throw New ApplicationException("Result error => " & secondMessageStr)
         End If
 
-        matcher = System.Text.RegularExpressions.Regex.Matches(secondMessageStr1, cmd.cmdOkCond)
+        matcher = System.Text.RegularExpressions.Regex.Matches(secondMessageStr, cmd.cmdOkCond)
         If matcher.Count <= 0 Then
-            Throw New ApplicationException("Result error => " & secondMessageStr1)
+            Throw New ApplicationException("Result error => " & secondMessageStr)
         End If
 
         ' Example: trailer "FT11E00000002003C" gives size &H200 = 512 and checksum &H3C. The data

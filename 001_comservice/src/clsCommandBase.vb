@@ -170,7 +170,7 @@ Public MustInherit Class clsCommandBase
     Protected Function checkOkResponse(ByVal byteData As Byte(), ByRef retModel As clsCmdResInfo) As Boolean
         Dim result As Boolean = False
 
-        Dim fs As Byte() = System.Text.Encoding.GetEncoding("shift-jis").GetBytes("OK")
+        Dim ok As Byte() = System.Text.Encoding.GetEncoding("shift-jis").GetBytes("OK")
         Dim busy As Byte() = System.Text.Encoding.GetEncoding("shift-jis").GetBytes("BUSY")
         Dim cmdError As Byte() = System.Text.Encoding.GetEncoding("shift-jis").GetBytes("COMMAND ERROR")
 
@@ -178,7 +178,7 @@ Public MustInherit Class clsCommandBase
         If byteData.Length < 2 Then
             Throw New ApplicationException("OK response length error =>" & byteData.Length.ToString())
         Else
-            If byteData(0) = fs(0) AndAlso byteData(1) = fs(1) Then
+            If byteData(0) = ok(0) AndAlso byteData(1) = ok(1) Then
                 result = True
             ElseIf byteData(0) = busy(0) AndAlso byteData(1) = busy(1) Then
                 retModel = New clsCmdResInfo

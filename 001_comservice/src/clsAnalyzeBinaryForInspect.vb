@@ -13,7 +13,7 @@ Public Class clsAnalyzeBinaryForInspect
         Dim bData3 As Byte() = New Byte(2) {}
         Dim bData5 As Byte() = New Byte(4) {}
         Dim bData9 As Byte() = New Byte(8) {}
-        Dim hData8 As New clsInspectionDataInfo()
+        Dim inspectionDataInfo As New clsInspectionDataInfo()
         Dim indexVersionString As String = ""
         ' Fields are read strictly by position, each read advancing index by the field's width.
         ' Reordering, adding or resizing any read shifts every later field.
@@ -80,7 +80,7 @@ Public Class clsAnalyzeBinaryForInspect
         index += 2
         index += 2
 
-        hData8.x = idleData
+        inspectionDataInfo.x = idleData
 
         ' The second block has the same 64-byte layout as the first and starts at offset 64. Any
         ' change to one block's layout must be mirrored in the other.
@@ -138,7 +138,7 @@ Public Class clsAnalyzeBinaryForInspect
         index += 2
         index += 2
 
-        hData8.y = electrodeStartData
+        inspectionDataInfo.y = electrodeStartData
 
         ' The time stamp starts at offset 128 and is six 2-byte fields, 12 bytes in all. The
         ' values are stored as read, with no range check, so an impossible date passes through
@@ -157,22 +157,22 @@ Public Class clsAnalyzeBinaryForInspect
         longTimeData.second = modBinaryUtil.getShortFromBytes(binaryData, index, isLittleEndian)
         index += 2
 
-        hData8.longTime = longTimeData
+        inspectionDataInfo.longTime = longTimeData
 
         ' These seven scalar fields occupy offsets 140 through 153.
-        hData8.temp = modBinaryUtil.getShortFromBytes(binaryData, index, isLittleEndian)
+        inspectionDataInfo.temp = modBinaryUtil.getShortFromBytes(binaryData, index, isLittleEndian)
         index += 2
-        hData8.press = modBinaryUtil.getShortFromBytes(binaryData, index, isLittleEndian)
+        inspectionDataInfo.press = modBinaryUtil.getShortFromBytes(binaryData, index, isLittleEndian)
         index += 2
-        hData8.arcPower = modBinaryUtil.getShortFromBytes(binaryData, index, isLittleEndian)
+        inspectionDataInfo.arcPower = modBinaryUtil.getShortFromBytes(binaryData, index, isLittleEndian)
         index += 2
-        hData8.meltLeft = modBinaryUtil.getShortFromBytes(binaryData, index, isLittleEndian)
+        inspectionDataInfo.meltLeft = modBinaryUtil.getShortFromBytes(binaryData, index, isLittleEndian)
         index += 2
-        hData8.meltRight = modBinaryUtil.getShortFromBytes(binaryData, index, isLittleEndian)
+        inspectionDataInfo.meltRight = modBinaryUtil.getShortFromBytes(binaryData, index, isLittleEndian)
         index += 2
-        hData8.leftFibinsPos = modBinaryUtil.getShortFromBytes(binaryData, index, isLittleEndian)
+        inspectionDataInfo.leftFibinsPos = modBinaryUtil.getShortFromBytes(binaryData, index, isLittleEndian)
         index += 2
-        hData8.rightFibinsPos = modBinaryUtil.getShortFromBytes(binaryData, index, isLittleEndian)
+        inspectionDataInfo.rightFibinsPos = modBinaryUtil.getShortFromBytes(binaryData, index, isLittleEndian)
         index += 2
 
         Dim mtData As New clsAnalyzeBinaryForInspect.mdtData()
@@ -207,9 +207,9 @@ Public Class clsAnalyzeBinaryForInspect
                     mtData.mdtData5 = mtDataMotor
             End Select
         Next
-        hData8.motorData = mtData
+        inspectionDataInfo.motorData = mtData
 
-        Return hData8
+        Return inspectionDataInfo
 
     End Function
     ''' <summary>

@@ -155,7 +155,7 @@ Public Class clsComServiceLogWriter
         Dim filename As String = st.GetFrame(2).GetFileName()
         Dim lineno As Integer = st.GetFrame(2).GetFileLineNumber()
         ' The result has the form "[file:Class.Method:Ln42]".
-        Dim result As String = String.Format("[{0}:{1}.{2}:Ln{3}]", filename, className, methodName, CStr(lineno))
+        Dim result As String = String.Format("[{0}:{1}.{2}:Ln{3}]", filename, className, methodName, lineno)
         Return result
 
     End Function

@@ -205,7 +205,7 @@ Public MustInherit Class clsCommandBase
 
 
         For i As Integer = 0 To byteData.Length - 1
-            checkSumCode = CByte(checkSumCode Xor byteData(i))
+            checkSumCode = checkSumCode Xor byteData(i)
         Next
 
         Return checkSumCode

@@ -540,12 +540,12 @@ Public Module modUtil
                                 VersionDec = CInt(Version.ToString())
 
                                 ' Fusion Splicer Driver Setup 1.0.2 が 16842752
-                                If VersionDec >= CInt(16842752) Then
+                                If VersionDec >= 16842752 Then
                                     ret = 2
                                 End If
                             End If
                         End If
-                        pbLogWriter.writeDebug("ChkDriverSetupedFromReg() keyName:" & subKeyName & " displayName:" & DisplayName & " ver:" & VersionDec & "<>" & CInt(16842752))
+                        pbLogWriter.writeDebug("ChkDriverSetupedFromReg() keyName:" & subKeyName & " displayName:" & DisplayName & " ver:" & VersionDec & "<>" & 16842752)
                         Exit For
                     End If
                 End If

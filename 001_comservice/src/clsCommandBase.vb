@@ -50,8 +50,6 @@ Public MustInherit Class clsCommandBase
 
     Private Sub connect()
 
-        Dim setting As New clsComFusionSplicer.structSerialPortSettings
-        setting = serialPortSetting
         ' Taken once here so every send and receive in this exchange uses the same byte order.
         isLittleEndian = serialPortSetting.isLittleEndian
 
@@ -68,7 +66,7 @@ Public MustInherit Class clsCommandBase
         If comDumpHandler IsNot Nothing Then
             comFs.setComDumpHandlerCallBack(comDumpHandler)
         End If
-        comFs.open(setting)
+        comFs.open(serialPortSetting)
 
     End Sub
 

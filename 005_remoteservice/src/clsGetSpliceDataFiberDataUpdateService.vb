@@ -86,7 +86,7 @@ Public Class clsGetSpliceDataFiberDataUpdateService
     Private Function getReqXml(ByVal model As clsGetSpliceDataFiberDataUpdateModel) As String
 
         Dim xd As New System.Xml.XmlDocument
-        Dim splicedataElement As System.Xml.XmlElement
+        Dim fiberdataversionElement As System.Xml.XmlElement
         Dim reqData As String
 
         ' 共通リクエストXML作成
@@ -97,8 +97,8 @@ Public Class clsGetSpliceDataFiberDataUpdateService
         root.AppendChild(splicedataversionElement)
 
         ' ファイバデータバージョン
-        splicedataElement = createXmlElement(xd, "fiberdataversion", model.fiberdataCurrentVersion)
-        root.AppendChild(splicedataElement)
+        fiberdataversionElement = createXmlElement(xd, "fiberdataversion", model.fiberdataCurrentVersion)
+        root.AppendChild(fiberdataversionElement)
 
         reqData = xd.InnerXml
 

@@ -79,13 +79,13 @@ Public MustInherit Class clsAbstractBaseService
         typeEle = createXmlElement(doc, "type", model.fusionSplicerType)
         reqEle.AppendChild(typeEle)
 
-        Dim ver1Ele As XmlElement
-        ver1Ele = createXmlElement(doc, "firmwareversion", model.nowFirmwareVersion)
-        reqEle.AppendChild(ver1Ele)
+        Dim firmwareVersionEle As XmlElement
+        firmwareVersionEle = createXmlElement(doc, "firmwareversion", model.nowFirmwareVersion)
+        reqEle.AppendChild(firmwareVersionEle)
 
-        Dim verEle As XmlElement
-        verEle = createXmlElement(doc, "mainteaplversion", model.nowMainteAppVersion)
-        reqEle.AppendChild(verEle)
+        Dim mainteAppVersionEle As XmlElement
+        mainteAppVersionEle = createXmlElement(doc, "mainteaplversion", model.nowMainteAppVersion)
+        reqEle.AppendChild(mainteAppVersionEle)
 
         Return reqEle
     End Function

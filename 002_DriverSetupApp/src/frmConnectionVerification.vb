@@ -340,7 +340,7 @@ Public Class frmConnectionVerification
 
                 Finally
                     If hardwareInfo IsNot Nothing Then
-                        DirectCast(hardwareInfo, IDisposable).Dispose()
+                        hardwareInfo.Dispose()
                     End If
                 End Try
 

@@ -37,10 +37,9 @@ Module modBillion
                 Dim dirPath As String = Application.StartupPath
 
                 ' Change the starting path.
-                Dim MyPath As String = dirPath
                 ' Makes the relative paths .\SubstrateApp.exe and DriverSetup\ resolve against the
                 ' exe folder however the app is started.
-                Directory.SetCurrentDirectory(MyPath)
+                Directory.SetCurrentDirectory(dirPath)
 
                 ' Must come before loadIniFile, which picks the settings folder from appMode.
                 If File.Exists(".\SubstrateApp.exe") Then

@@ -759,7 +759,7 @@ Partial Public Class clsCommandSet
                 Exit Do
             End If
 
-            If sw.ElapsedMilliseconds > 5000 Then
+            If sw.ElapsedMilliseconds > WAITING_FILE_CHECK_MAX Then
                 Exit Do
             End If
 

@@ -499,15 +499,15 @@ Partial Public Class clsCommandSet
         ' Codes 7 and 8 show the error text carried in the reply; 1, 2 and 3 map to fixed resource
         ' messages, and any other code to the generic serial message, giving for example
         ' "ERROR.(2:...)".
-        If resultInfo.result = 2 Then
+        If resultInfo.result = clsComServiceReturnCode.RETURN_BUSY_ERROR Then
             resMsg = "ERROR.(" & resultInfo.result.ToString & ":" & My.Resources.COMMON_MSG_ERR_FUSION_SPLICER_STATUS_BUSY & ")" & vbNewLine
-        ElseIf resultInfo.result = 3 Then
+        ElseIf resultInfo.result = clsComServiceReturnCode.RETURN_IO_ERROR Then
             resMsg = "ERROR.(" & resultInfo.result.ToString & ":" & My.Resources.REMOTE_MSG_ERR_COMMANDSET_USB_CONNECTION & ")" & vbNewLine
-        ElseIf resultInfo.result = 1 Then
+        ElseIf resultInfo.result = clsComServiceReturnCode.RETURN_FILE_NOTHING_ERROR Then
             resMsg = "ERROR.(" & resultInfo.result.ToString & ":" & My.Resources.COMMON_MSG_ERR_SERIAL_COM_FILE_NOT_FOUND & ")" & vbNewLine
-        ElseIf resultInfo.result = 7 Then
+        ElseIf resultInfo.result = clsComServiceReturnCode.RETURN_TIMEOUT_ERROR Then
             resMsg = "ERROR.(" & resultInfo.result.ToString & ":" & resultInfo.errMsg & ")" & vbNewLine
-        ElseIf resultInfo.result = 8 Then
+        ElseIf resultInfo.result = clsComServiceReturnCode.RETURN_COMMAND_ERROR Then
             resMsg = "ERROR.(" & resultInfo.result.ToString & ":" & resultInfo.errMsg & ")" & vbNewLine
         Else
             resMsg = "ERROR.(" & resultInfo.result.ToString & ":" & My.Resources.COMMON_MSG_ERR_SERIAL_COM & ")" & vbNewLine

@@ -369,17 +369,17 @@ Partial Public Class clsCommonLogic
 
         ' Zero is the only success code. Codes 1, 2, 3 and 7 get their own messages, and any other
         ' nonzero value gets the generic serial error.
-        If result.result = 0 Then
+        If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
             Return
         End If
 
-        If result.result = 2 Then
+        If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.FUSION_SPLICER_STATUS_BUSY Then
             Throw New clsMainteAppException(My.Resources.COMMON_MSG_ERR_FUSION_SPLICER_STATUS_BUSY)
-        ElseIf result.result = 3 Then
+        ElseIf result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.SERIAL_COM_IO_ERROR Then
             Throw New clsMainteAppException(My.Resources.COMMON_MSG_ERR_SERIAL_COM_IO_ERROR)
-        ElseIf result.result = 7 Then
+        ElseIf result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.SERIAL_COM_TIMEOUT Then
             Throw New clsMainteAppException(My.Resources.COMMON_MSG_ERR_SERIAL_COM_TIMEOUT)
-        ElseIf result.result = 1 Then
+        ElseIf result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.COM_FILE_NOT_FOUND Then
             Throw New clsMainteAppException(My.Resources.COMMON_MSG_ERR_SERIAL_COM_FILE_NOT_FOUND)
         Else
             Throw New clsMainteAppException(My.Resources.COMMON_MSG_ERR_SERIAL_COM)

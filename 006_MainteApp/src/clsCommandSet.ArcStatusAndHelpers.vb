@@ -296,9 +296,6 @@ Partial Public Class clsCommandSet
     ''' --------------------------------------------------------------------------------
     Private Function getBrightnessResultString(ByVal resultCommand As String, ByVal headerString As String) As String
 
-        '戻り値
-        Dim retStr As String
-
         '各レンズの値を取り出す
         Dim brightnessResult As String = resultCommand.Replace("MM70E00", "")
         ' At least nine comma-separated "name=value" fields are expected. Fewer fields, a field
@@ -397,9 +394,7 @@ Partial Public Class clsCommandSet
         '最大、最小追加
         resultString = resultString & "Max - Min: " & maxValue.ToString & " - " & minValue.ToString & " = " & (maxValue - minValue).ToString & vbCrLf & vbCrLf
 
-        retStr = resultString
-
-        Return retStr
+        Return resultString
 
     End Function
 

@@ -538,7 +538,6 @@ Partial Public Class clsCommandSet
     ''' そのハンドリングを当関数に追加する。
     ''' </remarks>
     Private Sub stopRecProcess(ByVal frm As frmMainteApp, ByVal isRecording As Boolean)
-        Dim completeMessage As String = ""
         ' Stopping happens only while recording, and it always uploads, so a stopped recording is
         ' never discarded here.
         If isRecording Then
@@ -588,7 +587,6 @@ Partial Public Class clsCommandSet
     ''' <remarks></remarks>
     Private Sub stopRec(ByVal frm As frmMainteApp, Optional ByVal uploadFlg As Boolean = True, Optional ByVal completeMessage As String = "")
         Dim tmp As String = ""
-        Dim message As String = ""
 
         Try
             ' 録画停止イベントの設定

@@ -215,17 +215,17 @@ Partial Class uctBase
             sCmdId = sCommand.Substring(0, 4)
         End If
 
-        Dim snederRes As String = retModel.resText
+        Dim resText As String = retModel.resText
         ' Cr, LFを削除
-        snederRes = snederRes.Replace(vbCr, "").Replace(vbLf, "")
+        resText = resText.Replace(vbCr, "").Replace(vbLf, "")
 
         ' Success means that, after removing every CR and LF, the reply starts with the ID
         ' followed by "E0:". For example, a command "SP1…" must be answered with "SP1E0:…". Any
         ' other reply is logged with the command and raised as an error.
-        If snederRes.StartsWith(sCmdId + "E0:") Then
+        If resText.StartsWith(sCmdId + "E0:") Then
             ' 正常の場合何もしない
         Else
-            pbLogWriter.writeDebug("checkCommandResult() COMMAND[" + sCommand + "] RESULT[" + snederRes + "]")
+            pbLogWriter.writeDebug("checkCommandResult() COMMAND[" + sCommand + "] RESULT[" + resText + "]")
             Throw New clsMainteAppException(My.Resources.SPLICERSETTINGS_MSG_ERR_SETTINGS)
         End If
     End Sub

@@ -22,7 +22,7 @@ Partial Public Class clsCommandSet
 		Dim msg As String = ""
 		Dim sendMsg As String = ""
 
-		Dim resolutionResHex As String
+		Dim resolutionText As String
 		Dim resolution As Double
 
 		Dim zlResolution As String
@@ -106,8 +106,8 @@ Partial Public Class clsCommandSet
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
 			If (cmdResInfo.result = 0) Then
 				If (msg.StartsWith("MC01E0")) Then
-					resolutionResHex = cmdResInfo.resText.Replace("MC01E0:0101=", "")
-					resolution = System.Convert.ToDouble(resolutionResHex)
+					resolutionText = cmdResInfo.resText.Replace("MC01E0:0101=", "")
+					resolution = System.Convert.ToDouble(resolutionText)
 					' The reading is divided by 1000 to give um/pulse. For example,
 					' "MC01E0:0101=1250" becomes "ZL : 1.25 [um/pulse]". ToString uses the current
 					' culture, so the decimal separator can differ.
@@ -135,8 +135,8 @@ Partial Public Class clsCommandSet
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
 			If (cmdResInfo.result = 0) Then
 				If (msg.StartsWith("MC01E0")) Then
-					resolutionResHex = cmdResInfo.resText.Replace("MC01E0:0201=", "")
-					resolution = System.Convert.ToDouble(resolutionResHex)
+					resolutionText = cmdResInfo.resText.Replace("MC01E0:0201=", "")
+					resolution = System.Convert.ToDouble(resolutionText)
 					zrResolution = "ZR : " & (resolution / 1000).ToString & " [um/pulse]"
 					sendMsg = "OK. " & ControlChars.NewLine & zrResolution & ControlChars.NewLine
 					sendMessage(frm, sendMsg)
@@ -165,8 +165,8 @@ Partial Public Class clsCommandSet
 				msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
 				If (cmdResInfo.result = 0) Then
 					If (msg.StartsWith("MC01E0")) Then
-						resolutionResHex = cmdResInfo.resText.Replace("MC01E0:0301=", "")
-						resolution = System.Convert.ToDouble(resolutionResHex)
+						resolutionText = cmdResInfo.resText.Replace("MC01E0:0301=", "")
+						resolution = System.Convert.ToDouble(resolutionText)
 						vyResolution = "VY : " & (resolution / 1000).ToString & " [um/pulse]"
 						sendMsg = "OK. " & ControlChars.NewLine & vyResolution & ControlChars.NewLine
 						sendMessage(frm, sendMsg)
@@ -190,8 +190,8 @@ Partial Public Class clsCommandSet
 				msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
 				If (cmdResInfo.result = 0) Then
 					If (msg.StartsWith("MC01E0")) Then
-						resolutionResHex = cmdResInfo.resText.Replace("MC01E0:0401=", "")
-						resolution = System.Convert.ToDouble(resolutionResHex)
+						resolutionText = cmdResInfo.resText.Replace("MC01E0:0401=", "")
+						resolution = System.Convert.ToDouble(resolutionText)
 						vxResolution = "VX : " & (resolution / 1000).ToString & " [um/pulse]"
 						sendMsg = "OK. " & ControlChars.NewLine & vxResolution & ControlChars.NewLine
 						sendMessage(frm, sendMsg)
@@ -221,8 +221,8 @@ Partial Public Class clsCommandSet
 					msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
 					If (cmdResInfo.result = 0) Then
 						If (msg.StartsWith("MC01E0")) Then
-							resolutionResHex = cmdResInfo.resText.Replace("MC01E0:0501=", "")
-							resolution = System.Convert.ToDouble(resolutionResHex)
+							resolutionText = cmdResInfo.resText.Replace("MC01E0:0501=", "")
+							resolution = System.Convert.ToDouble(resolutionText)
 							msyResolution = "MSY : " & (resolution / 1000).ToString & " [um/pulse]"
 							sendMsg = "OK. " & ControlChars.NewLine & msyResolution & ControlChars.NewLine
 							sendMessage(frm, sendMsg)
@@ -246,8 +246,8 @@ Partial Public Class clsCommandSet
 					msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
 					If (cmdResInfo.result = 0) Then
 						If (msg.StartsWith("MC01E0")) Then
-							resolutionResHex = cmdResInfo.resText.Replace("MC01E0:0601=", "")
-							resolution = System.Convert.ToDouble(resolutionResHex)
+							resolutionText = cmdResInfo.resText.Replace("MC01E0:0601=", "")
+							resolution = System.Convert.ToDouble(resolutionText)
 							msxResolution = "MSX : " & (resolution / 1000).ToString & " [um/pulse]"
 							sendMsg = "OK. " & ControlChars.NewLine & msxResolution & ControlChars.NewLine
 							sendMessage(frm, sendMsg)
@@ -305,7 +305,7 @@ Partial Public Class clsCommandSet
 
 		Dim sp0SettingType As String = ""
 
-		Dim resolutionResHex As String
+		Dim resolutionText As String
 		Dim resolution As Double
 
 		Dim zlResolution As String
@@ -422,8 +422,8 @@ Partial Public Class clsCommandSet
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
 			If (cmdResInfo.result = 0) Then
 				If (msg.StartsWith("MC01E0")) Then
-					resolutionResHex = cmdResInfo.resText.Replace("MC01E0:0101=", "")
-					resolution = System.Convert.ToDouble(resolutionResHex)
+					resolutionText = cmdResInfo.resText.Replace("MC01E0:0101=", "")
+					resolution = System.Convert.ToDouble(resolutionText)
 					zlResolution = "ZL : " & (resolution / 1000).ToString & " [um/pulse]"
 					sendMsg = "OK. " & ControlChars.NewLine & zlResolution & ControlChars.NewLine
 					sendMessage(frm, sendMsg)
@@ -448,8 +448,8 @@ Partial Public Class clsCommandSet
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
 			If (cmdResInfo.result = 0) Then
 				If (msg.StartsWith("MC01E0")) Then
-					resolutionResHex = cmdResInfo.resText.Replace("MC01E0:0201=", "")
-					resolution = System.Convert.ToDouble(resolutionResHex)
+					resolutionText = cmdResInfo.resText.Replace("MC01E0:0201=", "")
+					resolution = System.Convert.ToDouble(resolutionText)
 					zrResolution = "ZR : " & (resolution / 1000).ToString & " [um/pulse]"
 					sendMsg = "OK. " & ControlChars.NewLine & zrResolution & ControlChars.NewLine
 					sendMessage(frm, sendMsg)
@@ -473,8 +473,8 @@ Partial Public Class clsCommandSet
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
 			If (cmdResInfo.result = 0) Then
 				If (msg.StartsWith("MC01E0")) Then
-					resolutionResHex = cmdResInfo.resText.Replace("MC01E0:0301=", "")
-					resolution = System.Convert.ToDouble(resolutionResHex)
+					resolutionText = cmdResInfo.resText.Replace("MC01E0:0301=", "")
+					resolution = System.Convert.ToDouble(resolutionText)
 					vyResolution = "VY : " & (resolution / 1000).ToString & " [um/pulse]"
 					sendMsg = "OK. " & ControlChars.NewLine & vyResolution & ControlChars.NewLine
 					sendMessage(frm, sendMsg)
@@ -498,8 +498,8 @@ Partial Public Class clsCommandSet
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
 			If (cmdResInfo.result = 0) Then
 				If (msg.StartsWith("MC01E0")) Then
-					resolutionResHex = cmdResInfo.resText.Replace("MC01E0:0401=", "")
-					resolution = System.Convert.ToDouble(resolutionResHex)
+					resolutionText = cmdResInfo.resText.Replace("MC01E0:0401=", "")
+					resolution = System.Convert.ToDouble(resolutionText)
 					vxResolution = "VX : " & (resolution / 1000).ToString & " [um/pulse]"
 					sendMsg = "OK. " & ControlChars.NewLine & vxResolution & ControlChars.NewLine
 					sendMessage(frm, sendMsg)
@@ -523,8 +523,8 @@ Partial Public Class clsCommandSet
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
 			If (cmdResInfo.result = 0) Then
 				If (msg.StartsWith("MC01E0")) Then
-					resolutionResHex = cmdResInfo.resText.Replace("MC01E0:0501=", "")
-					resolution = System.Convert.ToDouble(resolutionResHex)
+					resolutionText = cmdResInfo.resText.Replace("MC01E0:0501=", "")
+					resolution = System.Convert.ToDouble(resolutionText)
 					msyResolution = "MSY : " & (resolution / 1000).ToString & " [um/pulse]"
 					sendMsg = "OK. " & ControlChars.NewLine & msyResolution & ControlChars.NewLine
 					sendMessage(frm, sendMsg)
@@ -552,8 +552,8 @@ Partial Public Class clsCommandSet
 				msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
 				If (cmdResInfo.result = 0) Then
 					If (msg.StartsWith("MC01E0")) Then
-						resolutionResHex = cmdResInfo.resText.Replace("MC01E0:0601=", "")
-						resolution = System.Convert.ToDouble(resolutionResHex)
+						resolutionText = cmdResInfo.resText.Replace("MC01E0:0601=", "")
+						resolution = System.Convert.ToDouble(resolutionText)
 						msxResolution = "MSX : " & (resolution / 1000).ToString & " [um/pulse]"
 						sendMsg = "OK. " & ControlChars.NewLine & msxResolution & ControlChars.NewLine
 						sendMessage(frm, sendMsg)

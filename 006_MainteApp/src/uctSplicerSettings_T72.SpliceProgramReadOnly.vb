@@ -66,7 +66,7 @@ Partial Public Class uctSplicerSettings_T72
         '具体的な個別の制項目の編集可否
 
         Dim ret As Integer
-        Dim col_index As Integer
+        Dim sp_number As Integer
 
         For Each col As DataGridViewColumn In dgv.Columns
 
@@ -84,18 +84,18 @@ Partial Public Class uctSplicerSettings_T72
             End If
             ' Row 0 holds the splice condition number and row 3 holds the condition name. Both
             ' choose which mask rules apply.
-            col_index = CInt(dgv(col.Index, 0).Value.ToString)                      'X type
-            Dim stype As SP_COND_TYPE = getSpCondType(col_index)
+            sp_number = CInt(dgv(col.Index, 0).Value.ToString)                      'X type
+            Dim stype As SP_COND_TYPE = getSpCondType(sp_number)
             Dim sp_name As String = dgv.Item(col.Index, 3).Value.ToString
             ' These switch values are read once, before the row loop. If a switch row is itself
             ' masked to NOT_USE_STR during this pass, the rows that depend on it are still judged
             ' by the value it had at the start.
-            Dim nixon_sw As String = dgv.Item(col.Index, 41).Value.ToString         'OFFが許可しないセル
+            Dim second_arc_sw As String = dgv.Item(col.Index, 41).Value.ToString         'OFFが許可しないセル
             Dim pullf_sw As String = dgv.Item(col.Index, 17).Value.ToString         'OFFが許可しないセル
-            Dim nanotune As String = dgv.Item(col.Index, 25).Value.ToString         'Quickが許可しないセル
-            ' The sleeve constant is used here as a row index, row 23, and its value decides
-            ' whether row 24 is marked not used.
-            Dim sleeveName As String = dgv.Item(col.Index, SLEEVE_ID_NAME_MAX).Value.ToString
+            Dim splice_method As String = dgv.Item(col.Index, 25).Value.ToString         'Quickが許可しないセル
+            ' Row 23 is the NanoTune switch; its value decides whether row 24, the NanoTune
+            ' threshold, is marked not used.
+            Dim nanotune_sw As String = dgv.Item(col.Index, SP_ROW.ROW_NUM_NANO_TUNE).Value.ToString
 
 
             For Each dr As DataGridViewRow In dgv.Rows 'マスク処理
@@ -128,7 +128,7 @@ Partial Public Class uctSplicerSettings_T72
                         Case 42, 43, 44, 45, 46
 
                             '2段熱収縮関連が 2ND ARCがOFFのときは対象外
-                            If nixon_sw = "OFF" Then
+                            If second_arc_sw = "OFF" Then
                                 ret = 1
                             End If
 
@@ -149,7 +149,7 @@ Partial Public Class uctSplicerSettings_T72
                             ' firmware, 1, 6 and 13 are locked, 11 and 12 can be edited by a
                             ' manager, and every other condition is marked not used.
                             If d >= VER_T72C_SETTING_OK Then
-                                If col_index = 1 OrElse col_index = 13 OrElse (col_index >= 147 And col_index <= 150) Then
+                                If sp_number = 1 OrElse sp_number = 13 OrElse (sp_number >= 147 And sp_number <= 150) Then
                                     ret = 0
                                 Else
                                     If isMgrLogin Then
@@ -158,9 +158,9 @@ Partial Public Class uctSplicerSettings_T72
                                         ret = 0
                                     End If
                                 End If
-                            ElseIf col_index = 1 Or col_index = 6 Or col_index = 13 Then
+                            ElseIf sp_number = 1 Or sp_number = 6 Or sp_number = 13 Then
                                 ret = 0
-                            ElseIf col_index = 11 Or col_index = 12 Then
+                            ElseIf sp_number = 11 Or sp_number = 12 Then
                                 If isMgrLogin Then
                                     ret = 2
                                 Else
@@ -171,9 +171,9 @@ Partial Public Class uctSplicerSettings_T72
                             End If
 
                         Case 25
-                            ' Row 25 is the nano tune switch itself. It is not editable when it
+                            ' Row 25 is the splice method itself. It is not editable when it
                             ' reads Quick or has already been masked.
-                            If (nanotune = "Quick") OrElse (nanotune = NOT_USE_STR) Then
+                            If (splice_method = "Quick") OrElse (splice_method = NOT_USE_STR) Then
                                 ret = 1
                             End If
 
@@ -186,8 +186,8 @@ Partial Public Class uctSplicerSettings_T72
                             ' such column.
                             If (isMgrLogin) Then
                                 'Machine Managerのみ値変更
-                                If (col_index <> 150) Then
-                                    If col_index = 1 OrElse (col_index >= 147 And col_index <= 149) Then
+                                If (sp_number <> 150) Then
+                                    If sp_number = 1 OrElse (sp_number >= 147 And sp_number <= 149) Then
                                         If getNanoTuneSwEditable(dgv, col.Index) Then                                           'ナノチューンSWの値により編集可否を設定します
                                             ret = 2
                                         End If
@@ -198,7 +198,7 @@ Partial Public Class uctSplicerSettings_T72
                             End If
 
                         Case 24
-                            If sleeveName = "OFF" Then
+                            If nanotune_sw = "OFF" Then
                                 ret = 1
                             End If
 

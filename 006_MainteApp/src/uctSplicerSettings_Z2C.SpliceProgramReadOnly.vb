@@ -12,8 +12,8 @@ Partial Public Class uctSplicerSettings_Z2C
 
         Dim splice_number As Integer
 
-        Dim fiberpulling As String
-        Dim arc_time As String
+        Dim second_arc_sw As String
+        Dim sp_name As String
 
         For Each col As DataGridViewColumn In dgv.Columns
             ' Columns 0-3 hold the row label and limits (column 2 is min, column 3 is max).
@@ -27,9 +27,9 @@ Partial Public Class uctSplicerSettings_Z2C
 
             ' Row 0 holds the program number. CInt throws if it is not numeric.
             splice_number = CInt(dgv.Item(col.Index, 0).Value.ToString)
-            arc_time = dgv.Item(col.Index, 3).Value.ToString
-            fiberpulling = dgv.Item(col.Index, 39).Value.ToString
-            Dim splice_mode As String = dgv.Item(col.Index, 17).Value.ToString
+            sp_name = dgv.Item(col.Index, 3).Value.ToString
+            second_arc_sw = dgv.Item(col.Index, 39).Value.ToString
+            Dim fiber_pulling_sw As String = dgv.Item(col.Index, 17).Value.ToString
 
             Dim spSpliceMethod As String = dgv.Item(col.Index, 23).Value.ToString
 
@@ -41,17 +41,17 @@ Partial Public Class uctSplicerSettings_Z2C
 
                 Select Case dgvR.Index
                     Case 40, 41, 42, 43, 44
-                        If fiberpulling = "OFF" Then
+                        If second_arc_sw = "OFF" Then
                             option_flg = 1
                         End If
                     Case 18, 19, 20
-                        If splice_number > 10 AndAlso splice_mode = "OFF" Then
+                        If splice_number > 10 AndAlso fiber_pulling_sw = "OFF" Then
                             option_flg = 1
                         End If
 
                     ' Row 22 always gets 0 or 1 here, so the tables never decide it.
                     Case 22
-                        If arc_time = splcie_name_AIAS Then
+                        If sp_name = splcie_name_AIAS Then
                             option_flg = 0
                         Else
                             option_flg = 1
@@ -75,7 +75,7 @@ Partial Public Class uctSplicerSettings_Z2C
                                     option_flg = TBL_SP_TYPE(mR, 1)
                                 ElseIf splice_number <= 10 Then
                                     option_flg = TBL_SP_TYPE(mR, 2)
-                                ElseIf arc_time <> splcie_name_ATTN Then
+                                ElseIf sp_name <> splcie_name_ATTN Then
                                     option_flg = TBL_SP_TYPE(mR, 3)
                                 Else
                                     option_flg = TBL_SP_TYPE(mR, 4)
@@ -85,7 +85,7 @@ Partial Public Class uctSplicerSettings_Z2C
                                     option_flg = TBL_SP_TYPE(mR, 5)
                                 ElseIf splice_number <= 10 Then
                                     option_flg = TBL_SP_TYPE(mR, 6)
-                                ElseIf arc_time <> splcie_name_ATTN Then
+                                ElseIf sp_name <> splcie_name_ATTN Then
                                     option_flg = TBL_SP_TYPE(mR, 7)
                                 Else
                                     option_flg = TBL_SP_TYPE(mR, 8)
@@ -105,7 +105,7 @@ Partial Public Class uctSplicerSettings_Z2C
                                         option_flg = TBL_SP_TYPE_AFT_VER2_50(mR, 1)
                                     ElseIf splice_number <= 10 Then
                                         option_flg = TBL_SP_TYPE_AFT_VER2_50(mR, 2)
-                                    ElseIf arc_time <> splcie_name_ATTN Then
+                                    ElseIf sp_name <> splcie_name_ATTN Then
                                         option_flg = TBL_SP_TYPE_AFT_VER2_50(mR, 3)
                                     Else
                                         option_flg = TBL_SP_TYPE_AFT_VER2_50(mR, 4)
@@ -115,7 +115,7 @@ Partial Public Class uctSplicerSettings_Z2C
                                         option_flg = TBL_SP_TYPE_AFT_VER2_50(mR, 5)
                                     ElseIf splice_number <= 10 Then
                                         option_flg = TBL_SP_TYPE_AFT_VER2_50(mR, 6)
-                                    ElseIf arc_time <> splcie_name_ATTN Then
+                                    ElseIf sp_name <> splcie_name_ATTN Then
                                         option_flg = TBL_SP_TYPE_AFT_VER2_50(mR, 7)
                                     Else
                                         option_flg = TBL_SP_TYPE_AFT_VER2_50(mR, 8)

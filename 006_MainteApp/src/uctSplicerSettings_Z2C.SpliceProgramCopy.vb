@@ -13,7 +13,7 @@ Partial Public Class uctSplicerSettings_Z2C
         Dim dlgCopySpliceProgram As frmAddSpliceProgramZ2C
         Dim copyFromProgramNumber As String = ""
         Dim copyToColumnName As String = ""
-        Dim numColumn As Integer
+        Dim programNumberMin As Integer
         Dim cmbProgramNumberListInfo As Dictionary(Of String, Integer) = New Dictionary(Of String, Integer)
 
         '-----------------------------------------------------------------------
@@ -23,7 +23,7 @@ Partial Public Class uctSplicerSettings_Z2C
         ' and its row does not.
         copyFromColumn = dgv.SelectedCells(0).ColumnIndex
         ' User programs start at 151, and this is the lowest number a copy may receive.
-        numColumn = SPLICE_USER_PGNUM
+        programNumberMin = SPLICE_USER_PGNUM
         ' Read-only columns cannot be copied. Skipping them leaves copyFromProgramNumber empty, so
         ' the method returns below.
         If dgv.Columns(copyFromColumn).ReadOnly = False Then
@@ -63,7 +63,7 @@ Partial Public Class uctSplicerSettings_Z2C
                             ' its minimum. For the program number, the minimum is instead fixed at
                             ' the first user program number.
                             .nProgramNumberMax = Convert.ToInt32(dgv.Item(3, i).Value)
-                            .nProgramNumberMin = numColumn
+                            .nProgramNumberMin = programNumberMin
                             ' Only row 0 sets the source program number. The device reads for rows
                             ' 18 to 20 and 40 to 43 need it, so row 0 must be handled before them,
                             ' which the ascending loop ensures.
@@ -73,8 +73,8 @@ Partial Public Class uctSplicerSettings_Z2C
                             ' last column of 155 gives 156, while a last column of 100 is raised
                             ' to 150 and gives 151.
                             intSwork = Convert.ToInt32(dgv.Item(dgv.Columns.Count - 1, i).Value)
-                            If intSwork < numColumn Then
-                                intSwork = numColumn - 1
+                            If intSwork < programNumberMin Then
+                                intSwork = programNumberMin - 1
                             End If
                             .sProgramNumberVal = (intSwork + 1).ToString
                             ' The title reads as the copy text, then " Program Number:", then the

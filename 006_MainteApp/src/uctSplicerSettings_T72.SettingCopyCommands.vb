@@ -165,11 +165,10 @@ Partial Public Class uctSplicerSettings_T72
                 ' Register 50
                 convBuff = String.Format("{0:D4}", Convert.ToInt32(Convert.ToDouble(formattedValue) * 100))
                 ret = SPLICE_CMD_SET & splicecnt & FMT2(50) & convBuff
-            ' The register number comes from HEATER_USER_PGNUM rather than a literal like the
-            ' other rows.
             Case 36
+                ' Register 51
                 convBuff = String.Format("{0:D4}", Convert.ToInt32(Convert.ToDouble(formattedValue) * 100))
-                ret = SPLICE_CMD_SET & splicecnt & FMT2(HEATER_USER_PGNUM) & convBuff
+                ret = SPLICE_CMD_SET & splicecnt & FMT2(51) & convBuff
             Case 37
                 ' Register 56
                 convBuff = SplicePlogramPlus_StrToCode(formattedValue)

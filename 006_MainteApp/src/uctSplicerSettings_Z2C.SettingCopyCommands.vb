@@ -136,7 +136,7 @@ Partial Public Class uctSplicerSettings_Z2C
                 ret = SPLICE_CMD_SET & index & FMT2(50) & v
             Case 34
                 v = String.Format("{0:D4}", Convert.ToInt32(Convert.ToDouble(formattedValue) * 100))
-                ret = SPLICE_CMD_SET & index & FMT2(HEATER_USER_PGNUM) & v
+                ret = SPLICE_CMD_SET & index & FMT2(51) & v
             Case 35
                 v = SplicePlogramPlus_StrToCode(formattedValue)
                 ret = SPLICE_CMD_SET & index & FMT2(56) & v

@@ -140,8 +140,7 @@ Partial Public Class uctSplicerSettings_Z2C
                 sendStr = SPLICE_CMD_SET & nodeStr & FMT2(&H32) & sendValue
             Case 34
                 sendValue = String.Format("{0:D4}", Convert.ToInt32(Convert.ToDouble(e.FormattedValue) * 100))
-                ' This parameter code comes from HEATER_USER_PGNUM rather than a literal.
-                sendStr = SPLICE_CMD_SET & nodeStr & FMT2(HEATER_USER_PGNUM) & sendValue
+                sendStr = SPLICE_CMD_SET & nodeStr & FMT2(&H33) & sendValue
             Case 35
                 sendValue = SplicePlogramPlus_StrToCode(e.FormattedValue.ToString)
                 sendStr = SPLICE_CMD_SET & nodeStr & FMT2(&H38) & sendValue

@@ -112,7 +112,7 @@ Partial Public Class uctSplicerSettings_T72
 
             '入力チェック結果判定
             If bufOk = False Then
-                pbLogWriter.writeWarning("ERR=" & CStr(12) _
+                pbLogWriter.writeWarning("ERR=" & 12 _
                     & "," & diff.row_idx & "," & diff.clm_idx & "," & diff.aft_val)
                 Throw New clsMainteAppException(CStr(12))
             End If
@@ -158,7 +158,7 @@ Partial Public Class uctSplicerSettings_T72
 
             '実行文作成結果判定
             If bufCmd = "" Then
-                pbLogWriter.writeWarning("ERR=" & CStr(13) _
+                pbLogWriter.writeWarning("ERR=" & 13 _
                     & "," & diff.row_idx & "," & diff.clm_idx & "," & diff.aft_val)
                 Throw New clsMainteAppException(CStr(13))
             End If

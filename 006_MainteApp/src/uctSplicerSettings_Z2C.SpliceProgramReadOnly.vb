@@ -254,7 +254,7 @@ Partial Public Class uctSplicerSettings_Z2C
                                 retVal = Format(CInt(retVal), "#0")
                         End Select
 
-                        dgv.Item(addCol, dgvR.Index).Value = CStr(retVal)
+                        dgv.Item(addCol, dgvR.Index).Value = retVal
 
                         ' If the row has no range, the tooltip is left as it was.
                         If dgvR.Cells(2).Value.ToString <> "---" Or dgvR.Cells(3).Value.ToString <> "---" Then
@@ -328,7 +328,7 @@ Partial Public Class uctSplicerSettings_Z2C
                         End Select
 
 
-                        dgv.Item(addCol, dgvR.Index).Value = CStr(retVal)
+                        dgv.Item(addCol, dgvR.Index).Value = retVal
 
                         If dgvR.Cells(2).Value.ToString <> "---" Or dgvR.Cells(3).Value.ToString <> "---" Then
                             dgv.Item(addCol, dgvR.Index).ToolTipText =

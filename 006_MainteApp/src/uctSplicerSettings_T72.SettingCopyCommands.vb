@@ -444,7 +444,7 @@ Partial Public Class uctSplicerSettings_T72
                 ' All six sound rows share the OP_BUZZER register. Editing any one of them
                 ' rebuilds the whole bitmask from every sound row and sends one command. Example:
                 ' touch on, error ONOFF_ON2 and startup on give 1 + 4 + 64 = 69 before FMT4.
-                Dim i, j As Integer
+                Dim i As Integer
                 Dim bit As Integer = 0
                 Dim wName As String
                 Dim wVal As String
@@ -497,7 +497,6 @@ Partial Public Class uctSplicerSettings_T72
                         Case Else
                             wBit = 0
                     End Select
-                    j = 0
                     Select Case wName
                         Case TOUCH_SOUND
                             bit = bit + (wBit)

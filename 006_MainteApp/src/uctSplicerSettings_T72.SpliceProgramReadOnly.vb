@@ -452,7 +452,6 @@ Partial Public Class uctSplicerSettings_T72
 
         For Each dr As DataGridViewRow In dgv.Rows
 
-            Dim ret As Integer = -1          '-1なら処理を継続
             'ファイバーパルシングセット
 
             Select Case dr.Index
@@ -518,7 +517,6 @@ Partial Public Class uctSplicerSettings_T72
 
         For Each dr As DataGridViewRow In dgv.Rows
 
-            Dim ret As Integer = -1          '-1なら処理を継続
             '2nd Arcセット
 
             Select Case dr.Index
@@ -596,7 +594,6 @@ Partial Public Class uctSplicerSettings_T72
 
         For Each dr As DataGridViewRow In dgv.Rows
 
-            Dim ret As Integer = -1          '-1なら処理を継続
             'ナノチューンセット
 
 

@@ -268,7 +268,6 @@ Partial Public Class uctSplicerSettings_Z2C
                     Else
                         iTmpItemBit = 0
                     End If
-                    Dim iBitCount As Integer = 0
                     Select Case sTmpRowVal
                         Case TOUCH_SOUND
                             iBuzzerSoundVal += iTmpItemBit

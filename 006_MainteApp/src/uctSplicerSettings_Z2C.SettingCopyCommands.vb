@@ -362,7 +362,7 @@ Partial Public Class uctSplicerSettings_Z2C
                 ret = FUNCTION_CMD_SET & FMT4(modConstants_Z2C.Z2C_OP_PARAM.OP_AUDIO_VOLUME) & v
             ' All sound rows share one device parameter, so editing any one of them rebuilds the
             ' whole bit set from every sound row.
-            Case TOUCH_SOUND, ERROR_SOUND, SPLICE_SOUND, HEATER_SOUND, SHUTTER_SOUND, STARTUP_SOUND : Dim i = 0 : Dim onoff = 0
+            Case TOUCH_SOUND, ERROR_SOUND, SPLICE_SOUND, HEATER_SOUND, SHUTTER_SOUND, STARTUP_SOUND : Dim i = 0
                 Dim bit As Integer = 0
                 ' Bits: touch 0, error 1 or 2, splice 3, heater 4, shutter 5, startup 6. Touch on,
                 ' error ONOFF_ON2 and splice on give 1 + 4 + 8 = 13.
@@ -407,7 +407,6 @@ Partial Public Class uctSplicerSettings_Z2C
                     Else
                         aVal = 0
                     End If
-                    onoff = 0
                     Select Case sCmp
                         Case TOUCH_SOUND : bit += aVal
                         Case ERROR_SOUND

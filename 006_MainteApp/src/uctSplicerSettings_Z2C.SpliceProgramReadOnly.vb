@@ -221,7 +221,6 @@ Partial Public Class uctSplicerSettings_Z2C
         Dim splicenumber As Integer = CInt(dgv.Item(addCol, 0).Value.ToString)
 
         For Each dgvR As DataGridViewRow In dgv.Rows
-            Dim option_flg As Integer = -1
 
             Select Case dgvR.Index
                 Case 18, 19, 20
@@ -277,7 +276,6 @@ Partial Public Class uctSplicerSettings_Z2C
         Dim splicenumber As Integer = CInt(dgv.Item(addCol, 0).Value.ToString)
 
         For Each dgvR As DataGridViewRow In dgv.Rows
-            Dim option_flg As Integer = -1
 
             Select Case dgvR.Index
                 Case 40, 41, 42, 43, 44

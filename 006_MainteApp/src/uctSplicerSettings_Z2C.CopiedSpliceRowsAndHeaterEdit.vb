@@ -61,9 +61,9 @@ Partial Public Class uctSplicerSettings_Z2C
 
         sCopiedCol = "col" & nCopiedCol.ToString()
 
-        '  [Bug #42316]スプライス編集時にコピーを行った場合の移行時表示更新
+        '  スプライス編集時にコピーを行った場合の移行時表示更新
         '    CopyDataInfoクラスのローカル変数名称が示す内容に合わせカスタム項目名を定義
-        '  [Feature #43728]：Z2/FSM-40S+対応
+        '  Z2/FSM-40S+対応
         With copyDataInfo
             ' Grid rows are matched to copyDataInfo fields by position, so the row order of the
             ' grid must follow this list. Rows after 44 are left unchanged.
@@ -235,7 +235,7 @@ Partial Public Class uctSplicerSettings_Z2C
         Dim chkKind As CHK = CHK.NONE
         Dim maxLen As Integer = 0
 
-        '  [Bug #42316]スプライス編集時にコピーを行った場合の移行時表示更新
+        '  スプライス編集時にコピーを行った場合の移行時表示更新
         '    Validating時チェック要項のカスタム項目名を追加
         Select Case rowItemName
             Case HEAT_ID_NAME
@@ -396,7 +396,7 @@ Partial Public Class uctSplicerSettings_Z2C
                                 If (noArr < HEATER_USER_PGNUM) Then : noArr = (HEATER_USER_PGNUM - 1) : End If
                                 .sProgramNumberVal = (noArr + 1).ToString
 
-                                '  [Bug #42316]スプライス編集時にコピーを行った場合の移行時表示更新
+                                '  スプライス編集時にコピーを行った場合の移行時表示更新
                                 '    列挙にオリジナルのものを新たに定義(ヒータープログラム No.xx)。
                                 .sFormTxt = My.Resources.SPLICERSETTINGS_CMS_COPY & COPY_FORM_TITLE & dgv.Item(cell.ColumnIndex, 0).Value.ToString
                             Case HEAT_ID_NAME
@@ -468,7 +468,7 @@ Partial Public Class uctSplicerSettings_Z2C
                     ' カーソルを矢印付き砂時計にする
                     frm.changeCursor(Cursors.WaitCursor)
 
-                    '  [Bug #42316]スプライス編集時にコピーを行った場合の移行時表示更新
+                    '  スプライス編集時にコピーを行った場合の移行時表示更新
                     '    メソッドのシグネチャ変更
                     Dim commandList As IList = Me.getCommandValueList(frmAddHeaterProgramZ2C1.copyDataInfo, c, isTemp)
                     ' All commands are sent before the grid changes. If a send throws, the grid is

@@ -131,16 +131,16 @@ Partial Module modConstants_Z2C
     ''' length, speed) and 2nd. Arc (time, time ON/OFF, power, waiting time).
     ''' </summary>
     Public Enum tmplateList
-        BitRate = SP_INFO_PROPERTY.FIBER_PULLING
-        Bitrate2ndStartStg
-        Bitrate2ndArcStg
-        Bitrate2ndHeatStg
-        C_Mode = SP_INFO_PROPERTY.SECOND_ARC_SW
-        C_StartStg
-        C_ArcStg
-        C_HeatStg
-        C_FloorStg
-        C_EstimateStg
+        FiberPulling = SP_INFO_PROPERTY.FIBER_PULLING
+        FiberPullingStart
+        FiberPullingLength
+        FiberPullingSpeed
+        SecondArc = SP_INFO_PROPERTY.SECOND_ARC_SW
+        SecondArcTime
+        SecondArcTimeOn
+        SecondArcTimeOff
+        SecondArcPower
+        SecondArcWaitingTime
     End Enum
 
 End Module

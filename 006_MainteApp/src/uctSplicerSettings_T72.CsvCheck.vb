@@ -441,19 +441,19 @@ Partial Public Class uctSplicerSettings_T72
                     ' Unlocking only affects rows the loop has not reached yet, and the ReadOnly
                     ' change stays on the grid after the search.
                     Select Case dgv_row
-                        Case tmplateList.BitRate
+                        Case tmplateList.FiberPulling
                             If csv_val = ONOFF_ON Then
-                                dgv(dgv_column, tmplateList.Bitrate2ndStartStg).ReadOnly = False
-                                dgv(dgv_column, tmplateList.Bitrate2ndArcStg).ReadOnly = False
-                                dgv(dgv_column, tmplateList.Bitrate2ndHeatStg).ReadOnly = False
+                                dgv(dgv_column, tmplateList.FiberPullingStart).ReadOnly = False
+                                dgv(dgv_column, tmplateList.FiberPullingLength).ReadOnly = False
+                                dgv(dgv_column, tmplateList.FiberPullingSpeed).ReadOnly = False
                             End If
-                        Case tmplateList.C_Mode
+                        Case tmplateList.SecondArc
                             If csv_val = ONOFF_ON Then
-                                dgv(dgv_column, tmplateList.C_StartStg).ReadOnly = False
-                                dgv(dgv_column, tmplateList.C_ArcStg).ReadOnly = False
-                                dgv(dgv_column, tmplateList.C_HeatStg).ReadOnly = False
-                                dgv(dgv_column, tmplateList.C_FloorStg).ReadOnly = False
-                                dgv(dgv_column, tmplateList.C_EstimateStg).ReadOnly = False
+                                dgv(dgv_column, tmplateList.SecondArcTime).ReadOnly = False
+                                dgv(dgv_column, tmplateList.SecondArcTimeOn).ReadOnly = False
+                                dgv(dgv_column, tmplateList.SecondArcTimeOff).ReadOnly = False
+                                dgv(dgv_column, tmplateList.SecondArcPower).ReadOnly = False
+                                dgv(dgv_column, tmplateList.SecondArcWaitingTime).ReadOnly = False
                             End If
                     End Select
                 End If

@@ -47,7 +47,7 @@ Partial Public Class clsCommandSet
     ''' </summary>
     ''' <remarks></remarks>
     ''' <hitsory>
-    ''' 2014/03/31 Redmine:3559
+    ''' 2014/03/31
     ''' </hitsory>
     ''' --------------------------------------------------------------------------------
     Private Function sendAT3CommandLoop_t72c(ByVal frm As frmMainteApp, ByVal stopStatusBeforeArcing As Boolean) As Boolean
@@ -132,7 +132,7 @@ Partial Public Class clsCommandSet
                 Exit Do
             End If
 
-            'Redmine:3559 コマンド応答待ちなのはビジーの場合のみに
+            'コマンド応答待ちなのはビジーの場合のみに
             'ビジーですすむ
         Loop While busyFlg
 
@@ -151,7 +151,7 @@ Partial Public Class clsCommandSet
     ''' </summary>
     ''' <remarks></remarks>
     ''' <hitsory>
-    ''' 2014/03/31 Redmine:3559
+    ''' 2014/03/31
     ''' </hitsory>
     ''' --------------------------------------------------------------------------------
     Private Function sendAT3CommandLoop_t72m(ByVal frm As frmMainteApp, ByVal stopStatusBeforeArcing As Boolean) As Boolean
@@ -231,7 +231,7 @@ Partial Public Class clsCommandSet
                 Exit Do
             End If
 
-            'Redmine:3559 コマンド応答待ちなのはビジーの場合のみに
+            'コマンド応答待ちなのはビジーの場合のみに
             'ビジーですすむ
         Loop While busyFlg
 

@@ -384,7 +384,7 @@ Partial Public Class clsRemoteControlLogic_T72
     ''' <remarks></remarks>
     Private Function remoteCotrolMain(ByVal frm As frmMainteApp) As Boolean
         Const resNormal As String = "0"
-        Const resNewCommand As String = "2"
+        Const resEnd As String = "2"
         Const resServerMismatch As String = "9"
         Dim retUnexpected As Boolean = False
         Dim response As New remote_service.clsRemoteControlModel
@@ -407,7 +407,7 @@ Partial Public Class clsRemoteControlLogic_T72
         ' session. The command and server message above have already been handled by then, even
         ' when the code is a mismatch or invalid.
         If (response.remoteControlRes.Equals(resNormal)) Then
-        ElseIf (response.remoteControlRes.Equals(resNewCommand)) Then
+        ElseIf (response.remoteControlRes.Equals(resEnd)) Then
             Return res
         ElseIf (response.remoteControlRes.Equals(resServerMismatch)) Then
             pbLogWriter.writeWarning("遠隔操作通知応答：サーバ/クライアント間状態不整合(T72C)")

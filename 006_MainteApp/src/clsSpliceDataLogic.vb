@@ -724,10 +724,10 @@ Public Class clsSpliceDataLogic
     '-------------------------------------------------------------------------------
     Private Function getFiberLossList(dFromFibLoss As clsAnalyzeBinaryForSplicedataBinMass.D_FROM_FIB_LOSS()) As fiberLoss()
 
-        ' fiberNum here holds fusionSplicerType. It is read from the settings helper on every
-        ' call, which means once per record converted.
-        Dim fiberNum = settingInfoAccessHelper.getConnectedFusionSplicerInfo().fusionSplicerType
-        Dim isSmallFusuinSplicer = fusionSplicerTypeLogic.isSmallFusionSplicer(fiberNum)
+        ' The type is read from the settings helper on every call, which means once per record
+        ' converted.
+        Dim fusionSplicerType = settingInfoAccessHelper.getConnectedFusionSplicerInfo().fusionSplicerType
+        Dim isSmallFusuinSplicer = fusionSplicerTypeLogic.isSmallFusionSplicer(fusionSplicerType)
 
         ' An empty fib_loss gives an empty array, because the upper bound is -1.
         Dim fiberlist(dFromFibLoss.Length - 1) As fiberLoss

@@ -340,7 +340,7 @@ Public Class clsStartupAuthLogic
     Dim testTypeList() As String = {"42", "14", "73", "49", "A0"}
     Dim testLangList() As String = {"en", "ja", "zh"}
 
-    Dim dummy_sn As String = settingInfoAccessHelper.getConnectedFusionSplicerInfo.fusionSplicerType
+    Dim savedFusionSplicerType As String = settingInfoAccessHelper.getConnectedFusionSplicerInfo.fusionSplicerType
     Dim fusionSplicerInfo As clsSettingInfo.clsConnectedFusionSplicerInfo = settingInfoAccessHelper.getConnectedFusionSplicerInfo
 
     ' UT試験用のitemlistテーブル生成
@@ -408,7 +408,7 @@ Public Class clsStartupAuthLogic
     Next
 
     ' 戻し
-    fusionSplicerInfo.fusionSplicerType = dummy_sn
+    fusionSplicerInfo.fusionSplicerType = savedFusionSplicerType
     settingInfoAccessHelper.setIdentificationData(fusionSplicerInfo.fusionSplicerType, fusionSplicerInfo.serialNo, fusionSplicerInfo.bid, fusionSplicerInfo.designTableNumber)
     commonLogic.setCurrentCulture(settingInfoAccessHelper.getFixedMainteAppInfo.language)
 

@@ -386,9 +386,7 @@ Partial Public Class clsRemoteControlLogic_T72
         Const resNormal As String = "0"
         Const resEnd As String = "2"
         Const resServerMismatch As String = "9"
-        Dim retUnexpected As Boolean = False
         Dim response As New remote_service.clsRemoteControlModel
-        Dim res As Boolean = retUnexpected
 
         '遠隔操作状態取得
         getRemoteControlStatus(frm)
@@ -408,7 +406,7 @@ Partial Public Class clsRemoteControlLogic_T72
         ' when the code is a mismatch or invalid.
         If (response.remoteControlRes.Equals(resNormal)) Then
         ElseIf (response.remoteControlRes.Equals(resEnd)) Then
-            Return res
+            Return False
         ElseIf (response.remoteControlRes.Equals(resServerMismatch)) Then
             pbLogWriter.writeWarning("遠隔操作通知応答：サーバ/クライアント間状態不整合(T72C)")
 
@@ -421,7 +419,7 @@ Partial Public Class clsRemoteControlLogic_T72
             Dim errMsg As String = My.Resources.REMOTE_MSG_ERR_REMOTE_CONTROL_MISMATCH
             modUtil.showErrMsgbox(frm, errMsg, My.Resources.COMMON_MSG_ERR_CAPTION, New clsMainteAppException(errMsg), "clsRemoteControlLogic_T72_2")
 
-            Return res
+            Return False
         Else
             pbLogWriter.writeWarning("遠隔操作通知応答：不正な応答(T72C)")
 
@@ -434,7 +432,7 @@ Partial Public Class clsRemoteControlLogic_T72
             Dim errMsg As String = My.Resources.REMOTE_MSG_ERR_REMOTE_CONTROL_INVALID_RESPONSE
             modUtil.showErrMsgbox(frm, errMsg, My.Resources.COMMON_MSG_ERR_CAPTION, New clsMainteAppException(errMsg), "clsRemoteControlLogic_T72_3")
 
-            Return res
+            Return False
         End If
 
         Return True
@@ -705,17 +703,8 @@ Partial Public Class clsRemoteControlLogic_T72
             Dim _msg As String = cmdRes.resText.Replace(vbCr, "").Replace(vbLf, "")
             If (cmdRes.result <> 0) Then
                 'コマンドエラー
-                Dim message As String = ""
-                ' Element 0 is always empty. The message is the error text, the result code, a
-                ' space and the error message.
-                Dim messageArray(4) As String
-                'コマンドエラー
-                messageArray(0) = message
-                messageArray(1) = My.Resources.REMOTE_MSG_INFO_CLIENT_MESSAGE_INFO_COMMAND_ERROR
-                messageArray(2) = cmdRes.result.ToString
-                messageArray(3) = " "
-                messageArray(4) = cmdRes.errMsg
-                message = String.Join("", messageArray)
+                ' The message is the error text, the result code, a space and the error message.
+                Dim message As String = My.Resources.REMOTE_MSG_INFO_CLIENT_MESSAGE_INFO_COMMAND_ERROR & cmdRes.result.ToString & " " & cmdRes.errMsg
                 ' Result format is "BRIGHTNESS_CHECK", then "0" for success or "1" for error, then
                 ' the message, separated by line feeds.
                 resString = "BRIGHTNESS_CHECK" & vbLf & "1" & vbLf & message

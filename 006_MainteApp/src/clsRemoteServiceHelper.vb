@@ -726,14 +726,14 @@ Public Class clsRemoteServiceHelper
 
     Public Function checkRemoteServiceComplate(ByVal model As clsBaseModel) As Boolean
 
-        Dim result As Integer
+        Dim result As Boolean
         If Not model.resStatus = "0000" Then
-            result = 0
+            result = False
         Else
-            result = 1
+            result = True
         End If
 
-        Return CType(result, Boolean)
+        Return result
     End Function
 
     ''' <summary>

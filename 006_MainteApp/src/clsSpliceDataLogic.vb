@@ -254,7 +254,6 @@ Public Class clsSpliceDataLogic
         ' The False argument replaces any existing file rather than appending. The UTF-8 encoding
         ' obtained here writes a byte order mark at the start.
         Dim enc As Encoding = Encoding.GetEncoding("UTF-8")
-        Dim logic As New clsSpliceDataLogic
         Dim commonLogic As New clsCommonLogic
 
         Using writer As New StreamWriter(filePath, False, enc)
@@ -322,7 +321,6 @@ Public Class clsSpliceDataLogic
     Public Sub outputCsvFileForZ1CPlus(filePath As String, displayInfo As List(Of spliceDataDisplayInfoForPlus))
 
         Dim enc As Encoding = Encoding.GetEncoding("UTF-8")
-        Dim logic As New clsSpliceDataLogic
         Dim commonLogic As New clsCommonLogic
 
         Using writer As New StreamWriter(filePath, False, enc)
@@ -367,7 +365,6 @@ Public Class clsSpliceDataLogic
 
         Dim enc As Encoding = Encoding.GetEncoding("UTF-8")
         Dim header As String
-        Dim logic As New clsSpliceDataLogic
         Dim commonLogic As New clsCommonLogic
         Dim fiber_num As Integer = 0
         'v3.820.5107 Offset1からOffset8対応
@@ -477,7 +474,6 @@ Public Class clsSpliceDataLogic
     Public Sub outputCsvFileForPlus(filePath As String, displayInfo As List(Of spliceDataDisplayInfoForPlus), Optional isSn As Boolean = False)
 
         Dim enc As Encoding = Encoding.GetEncoding("UTF-8")
-        Dim logic As New clsSpliceDataLogic
         Dim commonLogic As New clsCommonLogic
 
         Using writer As New StreamWriter(filePath, False, enc)
@@ -795,7 +791,7 @@ Public Class clsSpliceDataLogic
     ''' converts to 0. Each call is a device round trip.
     ''' </summary>
     Private Function getTemperatureUnit() As Integer
-        getTemperatureUnit = False
+        getTemperatureUnit = 0
         'コマンド実行
         Dim comLogic As New clsComServiceHelper
         Dim cmd = "SP00009"

@@ -151,7 +151,7 @@ Public Class clsConnectionHistoryLogic
         Dim imgDateYMD As String = imgDateYMDHMS.Substring(0, 4) + "/" + imgDateYMDHMS.Substring(4, 2) + "/" + imgDateYMDHMS.Substring(6, 2) + "/"
 
         ' Any value other than 0 takes the SD card branch here.
-        If csvSaveNandOrSD = 0 Then
+        If csvSaveNandOrSD = SAVE_CSV_NAND Then
 
             cmdXY = "FL000splice_cap/yyyyMMddHHmmss*.jpg".Replace("yyyyMMddHHmmss", imgDateYMDHMS)
             ' On internal memory, both the splice_cap root and three folder levels below it are
@@ -297,11 +297,11 @@ Public Class clsConnectionHistoryLogic
 
             cmd = String.Empty
 
-            If csvSaveNandOrSD = 0 Then
+            If csvSaveNandOrSD = SAVE_CSV_NAND Then
                 ' The whole "yyyyMMddHHmmss*.jpg" pattern is replaced by the relative path from
                 ' getImageFileList, which is appended after "splice_cap/".
                 cmd = "FT110splice_cap/yyyyMMddHHmmss*.jpg".Replace("yyyyMMddHHmmss*.jpg", imageList(i))
-            ElseIf csvSaveNandOrSD = 1 Then
+            ElseIf csvSaveNandOrSD = SAVE_CSV_SD Then
                 cmd = "FT111SPLICE_APP/xxxx/splice_cap/yyyyMMddHHmmss*.jpg".Replace("xxxx", settingInfoAccessHelper.getConnectedFusionSplicerInfo().serialNo).Replace("yyyyMMddHHmmss*.jpg", imageList(i))
             End If
 

@@ -188,7 +188,7 @@ Public Class clsLuminanceDataLogic
             ' A central difference clamped to ±128, only for indexes 8 to 489; the rest stay 0.
             ' This runs outside the inner Try, so input shorter than 491 entries goes to the outer
             ' catch.
-            For lp = 0 To 751
+            For lp = 0 To LUMINANCE_DATA_MAX - 1
                 If lp >= 8 And lp <= 489 Then
                     diff = luminanceData(lp + 1) - luminanceData(lp - 1)
                     If diff > 128 Then diff = 128

@@ -307,7 +307,7 @@ Public Class clsSpliceProgramPlusInfo
         Dim lst As List(Of clsItem) = selectItemList(tp)
         For Each itm As clsItem In lst
             If rowText = itm.name Then
-                If tp = 1 Then ' splice programの場合
+                If tp = P_TAB.SP Then ' splice programの場合
                     Dim min As Integer = -1
                     Dim max As Integer = -1
                     ' The row shows when either value is other than -1, so "0,-1" shows and
@@ -340,7 +340,7 @@ Public Class clsSpliceProgramPlusInfo
         Dim lst As List(Of clsItem) = selectItemList(tp)
         For Each itm As clsItem In lst
             If rowText = itm.name Then
-                If tp = 1 Then ' splice programの場合
+                If tp = P_TAB.SP Then ' splice programの場合
                     Dim min As Integer = -1
                     Dim max As Integer = -1
                     Dim yosetsu As Integer = -1 '溶断設定
@@ -378,7 +378,7 @@ Public Class clsSpliceProgramPlusInfo
         Dim lst As List(Of clsItem) = selectItemList(tp)
         For Each itm As clsItem In lst
             If rowText = itm.name Then
-                If tp = 1 Then 'Splice Program
+                If tp = P_TAB.SP Then 'Splice Program
                     Dim num As Integer = -1
                     ' Without isAuto the second data value decides, and with isAuto the first. A
                     ' value of -1 or 0 locks the row. A missing or non-integer value leaves the
@@ -414,7 +414,7 @@ Public Class clsSpliceProgramPlusInfo
         Dim lst As List(Of clsItem) = selectItemList(tp)
         For Each itm As clsItem In lst
             If rowText = itm.name Then
-                If tp = 1 Then 'Splice Program
+                If tp = P_TAB.SP Then 'Splice Program
                     Dim num As Integer = -1
                     ' condType 0 and 1 pick the first and second data value. Any other number,
                     ' including the default 2, picks the third.
@@ -841,7 +841,7 @@ Public Class clsSpliceProgramPlusInfo
     ''' <remarks></remarks>
     Public Function getSoundCommandString(ByVal rowText As String, ByVal sData As String) As String
         '選択された項目名からコマンドを取得してyyyyを置換しデータをPad0付きで追加する
-        Dim lst As List(Of clsItem) = selectItemList(4)
+        Dim lst As List(Of clsItem) = selectItemList(P_TAB.FS)
         '④ コマンド取得
         Dim command As String = ""
 

@@ -74,7 +74,7 @@ Public Class clsRemoteServiceHelper
         If (isSuccess = False) Then
             pbLogWriter.writeWarning("シリアルログイン認証エラー")
             If model.resStatus = "0451" Then
-                Throw New clsMainteAppException(COMMON_MSG_ERR_SERIAL_LOGIN_PERMIT_IPADDRESS) '#25 --> #33 の変更
+                Throw New clsMainteAppException(COMMON_MSG_ERR_SERIAL_LOGIN_PERMIT_IPADDRESS)
             End If
 
             Throw New clsMainteAppException(COMMON_MSG_ERR_SERIAL_LOGIN)
@@ -719,7 +719,7 @@ Public Class clsRemoteServiceHelper
                 settingInfoAccessHelper.getMainteAppStatusInfo()
             frm.setSoftwareVersion(connectedFusionSplicer.firmwareVersion _
                                  , mainteAppStatus.latestFirmwareVersion _
-                                 , isLatest) '#25 850312 #1 同期処理考慮
+                                 , isLatest) '同期処理考慮
 
         End If
     End Sub

@@ -63,8 +63,8 @@ Module modMainteAppConstants
     ''' Splice error log file name
     Public Const FILE_NAME_ERROR_LOG_CSV As String = "spliceerrlog.csv"
     ''' SpliceDataPlus file name 
-    Public Const FILE_NAME_SPLICE_DATA_PLUS_CSV As String = "splicedataPlus.csv" '  SDP-DEV52-3-007
-    ''' Spice_ProgramPlus file name.csv ' SDP-DEV52-3-001 
+    Public Const FILE_NAME_SPLICE_DATA_PLUS_CSV As String = "splicedataPlus.csv"
+    ''' Spice_ProgramPlus file name.csv
     Public Const FILE_NAME_SPLICE_PRG_PLUS_CSV As String = "SpliceProgramPlus.csv"
     ''' Software Update Backup Folder Name
     Public Const SOFTUPDATE_BACKUP_FOLDER As String = "update"
@@ -160,9 +160,9 @@ Module modMainteAppConstants
     Public Const REMOTE_MESSAGE_COMMAND_HEADER As String = ">"
     ''' FILE_CHECK_DIR
     Public Const FILE_CHECK_DIR As String = "d"
-    ''' Image file path SDhs3-013
+    ''' Image file path
     Public Const IMAGE_FILE_PASS As String = "/opt/data/splice_cap/"
-    ''' CSV file header serial number SDhs3-011
+    ''' CSV file header serial number
     Public Const CSV_HEADER_SN As String = "S/N"
 
 
@@ -328,13 +328,13 @@ Module modMainteAppConstants
         Public Const Z1C As String = "24"
         ''' Fusion Splicer Type information 82C Plus  25
         Public Const TYPE_82C_PLUS As String = "25"
-        ''' Fusion Splicer Type information 71C-01 SDs-026
+        ''' Fusion Splicer Type information 71C-01
         Public Const TYPE_71C_01 As String = "26"
-        ''' Fusion Splicer Type information 71C-BT SDs-026
+        ''' Fusion Splicer Type information 71C-BT
         Public Const TYPE_71C_BT As String = "27"
-        ''' Fusion Splicer Type information 71C-01DTAG SDs-026
+        ''' Fusion Splicer Type information 71C-01DTAG
         Public Const TYPE_71C_01DTAG As String = "28"
-        ''' Fusion Splicer Type information 71-VSD SDs-026
+        ''' Fusion Splicer Type information 71-VSD
         Public Const TYPE_71VSD As String = "29"
         ''' Fusion Splicer Type information 71-M4D
         Public Const TYPE_71M4D As String = "30"
@@ -342,7 +342,7 @@ Module modMainteAppConstants
         Public Const TYPE_71M8D As String = "31"
         ''' Fusion Splicer Type information 71C-NTTREC
         Public Const TYPE_71C_NTTREC As String = "32"
-        ''' Fusion Splicer Type information 201 Plus-VS-2 SDs-045
+        ''' Fusion Splicer Type information 201 Plus-VS-2
         Public Const TYPE_201_PLUS_VS_2 As String = "33"
         ''' Fusion Splicer Type information 201-M4D
         Public Const TYPE_201M4D As String = "34"
@@ -374,9 +374,9 @@ Module modMainteAppConstants
         Public Const TYPE_201_PLUS_VSD As String = "52"
         ''' Fusion Splicer Type information 81C_Plus
         Public Const TYPE_81C_PLUS As String = "55"
-        ''' Fusion Splicer Type information 81C_Plus_FA SDs-085
+        ''' Fusion Splicer Type information 81C_Plus_FA
         Public Const TYPE_81C_PLUS_FA As String = "56"
-        ''' Fusion Splicer Type information Z1C_Plus Sds-107
+        ''' Fusion Splicer Type information Z1C_Plus
         Public Const Z1C_PLUS As String = "58"
         ''' Fusion Splicer Type information 201e-VS
         Public Const TYPE_201e_VS As String = "59"
@@ -394,7 +394,7 @@ Module modMainteAppConstants
         Public Const Z1C_Z1C_PLUS As String = "65"
         ''' Fusion Splicer Type information 201e-VS_NTTREC
         Public Const TYPE_201e_VS_NTTREC As String = "66"
-        ''' Fusion Splicer Type information Q101-VS_Plus_Z1C_Plus ' SDs-108
+        ''' Fusion Splicer Type information Q101-VS_Plus_Z1C_Plus
         Public Const TYPE_Q101_VS_PLUS_Z1C_PLUS As String = "67"
         ''' Fusion Splicer Type information T55_Z1C_Plus
         Public Const T55_Z1C_PLUS As String = "68"
@@ -455,19 +455,15 @@ Module modMainteAppConstants
         Public Const TYPE_72M8D As String = "54"
         ''' Fusion Splicer Type information 82M12
         Public Const TYPE_82M12 As String = "57"
-        'Mod Start SDhs3-010 200MM
         ''' Fusion Splicer Type information 72M12-200
         Public Const T_72M12_200 As String = "93"
         ''' Fusion Splicer Type information Q102M12-200
         Public Const T_Q102_M12_200 As String = "94"
-        'Add Start SDs-124
         ''' Fusion Splicer Type information 72M16-200
         Public Const T_72M16_200 As String = "95"
         ''' Fusion Splicer Type information Q102M16-200
         Public Const T_Q102_M16_200 As String = "96"
-        'Add End SDs-124
 
-        'Mod End SDhs3-010
         ''' Fusion Splicer Type information T-81SE
         Public Const T_81SE As String = "98"
         ''' Fusion Splicer Type information T_601CST
@@ -496,39 +492,37 @@ Module modMainteAppConstants
         Public Const T_601CS_PLUS As String = "A9"
         ''' Fusion Splicer Type information T-81SE_Plus
         Public Const T_81SE_PLUS As String = "AA"
-        '   T-402S = 0xAC; Sds-147
+        '   T-402S = 0xAC
         Public Const T_402S As String = "AC"
         ''' Fusion Splicer Type information T_57C-02_Plus
         Public Const T_57C_02_PLUS As String = "AD"
         ''' Fusion Splicer Type information T-601CST_Plus
         Public Const T_601CST_PLUS As String = "AE"
-        ''' Fusion Splicer Type information T-701CST Plus '' Project.Sds-169
+        ''' Fusion Splicer Type information T-701CST Plus
         Public Const T_701CST_PLUS As String = "AF"
-        ''' Fusion Splicer Type information CA6_PLUS  ''Project.Sds-168
+        ''' Fusion Splicer Type information CA6_PLUS
         Public Const CA6_PLUS As String = "AL"
-        ''' Fusion Splicer Type information S1V  ''Project.Q117
+        ''' Fusion Splicer Type information S1V
         Public Const S1V As String = "AM"
-        ''' Fusion Splicer Type information S1V_Ultra  ''Project.Q117
+        ''' Fusion Splicer Type information S1V_Ultra
         Public Const S1V_Ultra As String = "AN"
-        '   SDhs5-152 start
         ''' Fusion Splicer Type information 72C-01 Plus MJ301
         Public Const TYPE_72C_01_PLUS_MJ301 As String = "AP"
-        '   SDhs5-152 end
         '66.0 ADD START
         ''' Fusion Splicer Type information Q102-M Plus '66.0 ADD
         Public Const TYPE_Q102_M_PLUS As String = "AH"
-        ''' Fusion Splicer Type information 72M Plus '' Project.Sds-253 66.0 ADD
+        ''' Fusion Splicer Type information 72M Plus '' 66.0 ADD
         Public Const TYPE_72M_PLUS As String = "AJ"
-        ''' Fusion Splicer Type information 82M Plus ''Project.Sds-207 66.0 ADD
+        ''' Fusion Splicer Type information 82M Plus ''66.0 ADD
         Public Const TYPE_82M_PLUS As String = "AK"
         '66.0 ADD End
-        ''' Fusion Splicer Type information T-601-CSM Plus ''Project.SDHS5-58 SDhs5-156 66.1 ADD
+        ''' Fusion Splicer Type information T-601-CSM Plus ''66.1 ADD
         Public Const T_601_CSM_PLUS As String = "AR"
-        ''' Fusion Splicer Type information T-801-CSM Plus 66.1 add 2023/4/12 SDS6-41
+        ''' Fusion Splicer Type information T-801-CSM Plus 66.1 add 2023/4/12
         Public Const T_801_CSM_PLUS As String = "AT"
-        ''' Fusion Splicer Type information 82M12_T   '' Project.Sds-130 SDHS5-173 
+        ''' Fusion Splicer Type information 82M12_T
         Public Const TYPE_82M12_T As String = "AW"
-        '''SDS6-54 Splicer Type Information 
+        ''' Splicer Type Information
         Public Const QWIK_FUSE_INSTALLER_2 As String = "AX"
 
     End Class

@@ -10,10 +10,8 @@ Module modSplicerSettingsConstants
     '''<summary>result string of splicer</summary>
     Public Const RESULT_OK As String = "E0:"
 
-    '<01/19/24>Mod start SDHS5-28_1
     '''<summary>message of Running Results Query</summary>
     Public Const FUNCTION_CMD As String = "SP"
-    '<01/19/24>Mod end SDHS5-28_1
     ''' <summary>
     ''' This CMD is Splicer => PC 
     ''' PC is OP Mode and Acknoledgement data is exchange with the Splicer
@@ -60,13 +58,12 @@ Module modSplicerSettingsConstants
     ''' Header labels are compared as written. SPST_CSV_HD_SN is the same "S/N" as CSV_HEADER_SN,
     ''' and SPST_INFO_ON/OFF are the text "1" and "0", not numbers.
     ''' </summary>
-    Public Const SPST_CSV_HD_FORMAT As String = "Format" '<04/18/25>Add SDS6-101
-    Public Const SPST_CSV_HD_SN As String = "S/N" '<05/16/25>Add SDS6-138
-    Public Const SPST_CSV_HD_VER As String = "Ver" '<05/16/25>Add SDS6-138
+    Public Const SPST_CSV_HD_FORMAT As String = "Format"
+    Public Const SPST_CSV_HD_SN As String = "S/N"
+    Public Const SPST_CSV_HD_VER As String = "Ver"
     Public Const SPST_CSV_HD_INFO As String = "Info"
-    Public Const SPST_INFO_ON As String = "1" '<05/16/25>Add SDS6-138
-    Public Const SPST_INFO_OFF As String = "0" '<05/16/25>Add SDS6-145
-    '<04/18/25>Mod SDS6-101
+    Public Const SPST_INFO_ON As String = "1"
+    Public Const SPST_INFO_OFF As String = "0"
     Public Const SPST_CSV_DETAIL_START_IDX As Integer = (SPST_CSV_HD_COUNT + 1)
     ''' <summary>
     ''' With SPST_CSV_HD_COUNT = 4, detail starts at index 5 and the program number is at 6. Both
@@ -101,8 +98,8 @@ Module modSplicerSettingsConstants
     ''' IS2NDARCDISP. Adding an enum member needs the matching count raised.
     ''' </summary>
     Public Const SPST_CSV_HD_INFO_COUNT_T72C As Integer = 2
-    Public Const SPST_CSV_HD_INFO_COUNT_T72C_NEW As Integer = 4  '<10/24/24>2MUP_T72CNew_1-005
-    Public Const SPST_CSV_HD_INFO_COUNT_Z2C As Integer = 4 'SDHS5-110 Z2C Add fields
+    Public Const SPST_CSV_HD_INFO_COUNT_T72C_NEW As Integer = 4
+    Public Const SPST_CSV_HD_INFO_COUNT_Z2C As Integer = 4
     Public Const SPST_CSV_HD_INFO_COUNT_T72M As Integer = 1
     Public Const SPST_CSV_HD_INFO_COUNT_Z2CPlus As Integer = 1
 
@@ -111,12 +108,10 @@ Module modSplicerSettingsConstants
     ''' <summary> Error Item string is different < prog num </summary>
     Public Const SPST_CSV_ERR_2 As Integer = 2
 
-    '<12/03/24>2MUP_T72CNew_2-004 start
     ''' <summary> Error Item string is different < <program name>> 02_Z2C</summary>
     Public Const SPST_CSV_ERR_3 As Integer = 3
-    ''' <summary>'Error Item string is different < <program name>> 03_Z2C   SDhs5-1011</summary>
+    ''' <summary>'Error Item string is different < <program name>> 03_Z2C</summary>
     Public Const SPST_CSV_ERR_4 As Integer = 4
-    '<12/03/24>2MUP_T72CNew_2-004 end
 
     ''' <summary>Error Item string is different < 05 > </summary>
     Public Const SPST_CSV_ERR_5 As Integer = 5
@@ -152,9 +147,6 @@ Module modSplicerSettingsConstants
     ''' moves every later row, and these values must follow.
     ''' </summary>
     Public Const ROW_SOUND As Integer = 9
-    '<06/15/2023>Solve problem 4 2MUP_SP_0-012
-    '<12/03/24>Mod start 2MUP_T72CNew_2-004
-    ' Mod start SDS5-157 Z2C 『Heater Prog』 display new
     Public Const SPST_SOUND_ROW_COUNT As Integer = 7
     Public Const ROW_PASS_FAIL_FUNCTION As Integer = 14
     Public Const SPLICE_PROGRAM As String = "Splice Program"
@@ -210,7 +202,6 @@ Module modSplicerSettingsConstants
     Public Const TEMP_UNIT_C As String = "Centigrade"
     Public Const TEMP_UNIT_F As String = "Fahrenheit"
 
-    '<07/17/2023>Mod start SDhs5-142
     ''' <summary>name column number of common row of program list</summary>
     Public Const NAME_COL_NUM As Integer = 0
     ''' <summary>unit column number of common row of program list</summary>
@@ -221,7 +212,6 @@ Module modSplicerSettingsConstants
     Public Const MAX_VALUE_COL_NUM As Integer = 3
     ''' <summary>row number of Program Number of program list</summary>
     Public Const PROGRAM_NUMBER_ROW_NUM As Integer = 0
-    '<07/17/2023>Mod end SDhs5-142
 
 
     Public Const CSV_SP_NAME As String = "SplicePrograms" & "_"
@@ -235,33 +225,27 @@ Module modSplicerSettingsConstants
     Public Const CSV_FN_NAME As String = "FunctionSettings" & "_"
     Public Const CSV_MT_NAME As String = "Maintenance" & "_"
     Public Const CSV_DATE_FMT As String = "yyyyMMddHHmmss"
-    Public Const CSV_EN_DATE_FMT As String = "ddMMyyyyHHmmss" '<06/20/2023>Project.SDhs5-018/007
+    Public Const CSV_EN_DATE_FMT As String = "ddMMyyyyHHmmss"
 
-    Public Const PRE_HEATING_QUICK As String = "Quick" '<10/12/24>2MUP_T72CNew_1-009
-    '<01/10/2024>add Nano_Project.SDHS5-161
+    Public Const PRE_HEATING_QUICK As String = "Quick"
     Public Const CLEAVE_ANGLE_LIMIT_MIN_NANOTUNE As String = "3.50"
-    '<01/29/2024>Add Nanotune 2MUP_Nano_1-016
     Public Const CLEAVE_ANGLE_LIMIT_NAME As String = "Cleave Angle Limit"
 
-    '<05/17/2024>milkyway_SDhs5-143
     ''' <summary>item name of heat ID</summary>
     Public Const HEAT_ID_NAME As String = "Heat ID Name"
-    Public Const ABBREVIATED_NAME As String = "Abbreviated name" 'SDhs3-000_3MUP_SP
-    Public Const PREHEATING_TEMPERATURE As String = "Preheating Temperature" '<08/17/2024>3MUP_HT-006
+    Public Const ABBREVIATED_NAME As String = "Abbreviated name"
+    Public Const PREHEATING_TEMPERATURE As String = "Preheating Temperature"
 
     ''' <summary>
     ''' These bounds are text. Compared as strings, "9" sorts after "10", and parsing with a culture
     ''' whose decimal separator is a comma does not yield 0.01 and 99.99.
     ''' </summary>
-    Public Const ESTIMATED_LOSS_LIMIT_MIN As String = "0.01" '<08/22/2024>3MUP_SP-018
-    Public Const ESTIMATED_LOSS_LIMIT_MAX As String = "99.99" '<08/22/2024>3MUP_SP-018
+    Public Const ESTIMATED_LOSS_LIMIT_MIN As String = "0.01"
+    Public Const ESTIMATED_LOSS_LIMIT_MAX As String = "99.99"
 
-    Public Const FIBER_CORE_OFFSET_FOR_ATTN_NAME As String = "Fiber Core Offset for ATTN" '<09/29/2024>3MUP_T72CNew_1-007
+    Public Const FIBER_CORE_OFFSET_FOR_ATTN_NAME As String = "Fiber Core Offset for ATTN"
 
-    'SDhs3-003
-    Public Const ALIGN_METHOD_NAME As String = "Align Method" '<10/23/2024>3MUP_Z2C-001
-    '<10/23/2024>3MUP_Z2C-001
-    '<01/07/25>Update SDS5-182
+    Public Const ALIGN_METHOD_NAME As String = "Align Method"
     Public Const ALIGN_METHOD_VAL_ATTN As String = "ATTN"
     ''' <summary>
     ''' "Adaptive Core" contains "Core", so a Contains or EndsWith test for ALIGN_METHOD_VAL_CORE
@@ -269,8 +253,6 @@ Module modSplicerSettingsConstants
     ''' </summary>
     Public Const ALIGN_METHOD_VAL_CORE As String = "Core"
     Public Const ALIGN_METHOD_VAL_ADAPTIVE_CORE As String = "Adaptive Core"
-    ' Mod end SDS5-157
-    '<12/25/25> Add Dev Sds6-144
     Public Enum TYPE_INFO
 
         ''' <summary>
@@ -393,52 +375,46 @@ Module modSplicerSettingsConstants
         FORMAT
 
         ''' <summary>Splicer Type Information such as Q102-vss</summary>
-        SN '<05/16/25>Add SDS6-138>
+        SN
 
-        '<05/16/25>Add Start SDS6-138
         ''' <summary>Version Information Such as 01.00.000</summary>
         VER
-        '<05/16/25>Add End SDS6-138>
         ''' <summary>Splicer Information such as Login Case</summary>
         INFO
 
         BLANK
 
     End Enum
-    '>SDS6-101
 
     ''' <summary>Splicer Information such as Login Case</summary>
     Public Enum SPST_CSV_HD_INFO_IDX_T72C
         ''' <summary>Login Enable/Disable</summary>
-        LOGIN '<05/16/25>Add SDS6-138
+        LOGIN
         ''' <summary>2nd Arc Disp.</summary>
-        IS2NDARCDISP '<05/16/25>Add SDS6-138
+        IS2NDARCDISP
 
-        '<06/06/25> Add Start SDS6-122
         ''' <summary>Arc Test Dialog Setting</summary>
-        ARCTESTDIALOGSETTING '<08/26/25>Add SDS6-230
+        ARCTESTDIALOGSETTING
         ''' <summary>Pass/Fail Disp.</summary>
         PASSFAILDISPSW
-        '<06/06/25> Add End SDS6-122
 
     End Enum
 
     ''' <summary>Splicer Information such as Login Case</summary>
     Public Enum SPST_CSV_HD_INFO_IDX_Z2C
         ''' <summary>Login Enable/Disable</summary>
-        LOGIN '<05/16/25>Add SDS6-138
+        LOGIN
         ''' <summary>2nd Arc Disp.</summary>
-        IS2NDARCDISP '<05/16/25>Add SDS6-138
+        IS2NDARCDISP
 
-        '(old means align method not display) SDS5-157 'SDhs3-003
-        ''' <summary>Align Method Disp. SDS5-157</summary>
+        '(old means align method not display)
+        ''' <summary>Align Method Disp.</summary>
         ISALIGNMETHODISP
-        '(old means Core not display) SDS5-157 'SDhs3-003
+        '(old means Core not display)
 
         ''' <summary>Core Disp.</summary>
         ISCOREDISP
     End Enum
 
-    'SDS6-101<
 
 End Module

@@ -120,8 +120,8 @@ Imports common.modUtil
         End With
         ' Waiting keeps the two registrations and the codec setup running one after another;
         ' the exit code is not read, so a failed registration does not stop the install.
-        Using psemulateSqr = Process.Start(psiSQ)
-            psemulateSqr.WaitForExit()
+        Using psRegSqr = Process.Start(psiSQ)
+            psRegSqr.WaitForExit()
         End Using
 
         '??RotationFilter.dll
@@ -139,8 +139,8 @@ Imports common.modUtil
             End If
         End With
 
-        Using psemulateRotation = Process.Start(psiRotation)
-            psemulateRotation.WaitForExit()
+        Using psRegRotation = Process.Start(psiRotation)
+            psRegRotation.WaitForExit()
         End Using
 
         '?????????Windows Media Video 9??
@@ -187,7 +187,7 @@ Imports common.modUtil
         End With
 
         '??regsvr32? SquareFilter.dll????
-        Dim psemulateSqrUnInstall As Process = System.Diagnostics.Process.Start(psiSQFree)
+        Dim psUnregSqr As Process = System.Diagnostics.Process.Start(psiSQFree)
 
         '??RotationFilter.dll
         Dim psiFreeRotation = New ProcessStartInfo
@@ -206,7 +206,7 @@ Imports common.modUtil
         End With
 
         '??regsvr32? RotationFilter.dll????
-        Dim psemulateRotationUnInstall As Process = System.Diagnostics.Process.Start(psiFreeRotation)
+        Dim psUnregRotation As Process = System.Diagnostics.Process.Start(psiFreeRotation)
 
         '????? wmv9VCMsetup.exe ?????
 

@@ -117,13 +117,12 @@ Partial Public Class clsCommandSet
     ''' </summary>
     Sub execCommandSet(frm As frmMainteApp, command As String, Optional sendClientMessageFlag As Boolean = False)
         '■実行したコマンドから、録画をするか判定する
-        Dim commands As String = command
 
         ' The first token selects the command set, and the second may be "/R" to record. Further
         ' tokens are ignored. Because the split is on single spaces, "X  /R" yields an empty
         ' second token and does not record. An empty command gives one empty token and reaches
         ' Case Else.
-        Dim tmpCmds As String() = commands.Split(" ")
+        Dim tmpCmds As String() = command.Split(" ")
 
         Dim recFlg As Boolean = False
         Dim closeFormFlg As Boolean = False
@@ -219,11 +218,10 @@ Partial Public Class clsCommandSet
     ''' </summary>
     Sub execCommandSet_t72c(frm As frmMainteApp, command As String, Optional sendClientMessageFlag As Boolean = False)
         '■実行したコマンドから、録画をするか判定する
-        Dim commands As String = command
 
         ' recFlg is never set in this method, so a trailing "/R" is ignored and no T72C command
         ' set records. Only tmpCmds(0) is read.
-        Dim tmpCmds As String() = commands.Split(" ")
+        Dim tmpCmds As String() = command.Split(" ")
 
         Dim recFlg As Boolean = False
         Dim closeFormFlg As Boolean = False
@@ -300,10 +298,9 @@ Partial Public Class clsCommandSet
     ''' </summary>
     Sub execCommandSet_t72m(frm As frmMainteApp, command As String, Optional sendClientMessageFlag As Boolean = False)
         '■実行したコマンドから、録画をするか判定する
-        Dim commands As String = command
 
         ' As in the T72C dispatcher, recFlg stays False, so "/R" never starts recording on T72M.
-        Dim tmpCmds As String() = commands.Split(" ")
+        Dim tmpCmds As String() = command.Split(" ")
 
         Dim recFlg As Boolean = False
         Dim closeFormFlg As Boolean = False

@@ -148,9 +148,9 @@ Partial Public Class uctSplicerSettings
 
         '21.3D放電時間
         strParam = "20"
-        ' There is no new conversion here. The code computed from the cleaning arc time in step 19
-        ' decides this parameter too, so steps 19 and 20 must stay next to each other and in this
-        ' order.
+        ' There is no new conversion here. The code computed from the cleaning arc time for
+        ' parameter 19 decides this parameter too, so parameters 19 and 20 must stay next to each
+        ' other and in this order.
         If copySPPCommand <> "" Then
             lstCommand.Add(SPLICE_CMD_SET & strNewCode & strParam & copySPPCommand)
         Else

@@ -20,7 +20,6 @@ Partial Public Class uctSplicerSettings
         ' code, then the value.
         Dim _sProgramNumberVal As String = copyDataInfo.sProgramNumberVal.PadLeft(3, "0"c)
         Dim _sCopyProgramNumber As String = sCopyProgramNumber.PadLeft(3, "0"c)
-        Dim value As String = ""
         'No2
         sendCmdDic.Add(HEATER_CMD_SET & _sProgramNumberVal & "040" & getCommandValue(HEATER_CMD_GET & _sCopyProgramNumber & "040"))
         'No3

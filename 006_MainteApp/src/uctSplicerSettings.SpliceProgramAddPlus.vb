@@ -17,7 +17,6 @@ Partial Public Class uctSplicerSettings
 
         Dim sProgramNumber As String
         Dim sCopyNumber As String
-        Dim sCommand As String
         Dim sSetProgramNumber As String
         Dim sSetValue As String
 
@@ -25,7 +24,6 @@ Partial Public Class uctSplicerSettings
         ' are already longer are left as they are and make the command longer.
         sProgramNumber = copyDataInfo.sProgramNumberVal.PadLeft(3, "0")
         sCopyNumber = sCopyProgramNumber.PadLeft(3, "0")
-        sCommand = ""
         sSetValue = ""
         sSetProgramNumber = "00"
 

@@ -22,7 +22,6 @@ Partial Public Class uctSplicerSettings
         Dim strNewCode As String
         Dim strOldCode As String
 
-        Dim strCommand As String
         Dim strParam As String
 
         Dim copySPPCommand As String
@@ -34,7 +33,6 @@ Partial Public Class uctSplicerSettings
         ' the writes, for example SC01 + "012" + "09".
         strOldCode = sCopyProgramNumber.PadLeft(3, "0"c)                'コピー元
 
-        strCommand = ""
         copySPPCommand = ""
 
         strParam = "00"

@@ -18,14 +18,12 @@ Partial Public Class uctSplicerSettings
         Dim copyCode As String
         Dim nowCode As String
         Dim pictureType As String
-        Dim alignType As String
 
         '番号を補完
         iadsIDNo = copyDataInfo.sProgramNumberVal.PadLeft(3, "0")
         copyCode = sCopyProgramNumber.PadLeft(3, "0")
 
         nowCode = ""
-        alignType = ""
 
         pictureType = "00"
 

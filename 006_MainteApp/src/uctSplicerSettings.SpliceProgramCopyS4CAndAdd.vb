@@ -200,7 +200,6 @@ Partial Public Class uctSplicerSettings
 
         'DefaultのValueを取得するコマンドを送信
         'confirm the value
-        Dim val As String = ""
 
         ' PROGRAM TYPE (SC) 設定取得
         If isMultiCore Then

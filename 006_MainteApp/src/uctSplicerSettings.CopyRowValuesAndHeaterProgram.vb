@@ -24,9 +24,9 @@ Partial Public Class uctSplicerSettings
         ' Otherwise a new column is appended. The stored value plus one gives the "colN" suffix of
         ' that column.
         If programNumberList.ContainsKey(copyDataInfo.sProgramNumberVal) Then
-            curColNum = CInt(programNumberList(copyDataInfo.sProgramNumberVal) + 1)
+            curColNum = programNumberList(copyDataInfo.sProgramNumberVal) + 1
         Else
-            curColNum = CInt(Me.dgvSpliceProgram.Columns.Count + 1)
+            curColNum = Me.dgvSpliceProgram.Columns.Count + 1
             ' The new header continues the last column's numbering: "Data 7" gives "Data 8". A
             ' header that is not "Data" plus a number is reused unchanged.
             sHeaderName = Me.dgvSpliceProgram.Columns(Me.dgvSpliceProgram.Columns.Count - 1).HeaderText

@@ -414,13 +414,13 @@ Partial Public Class uctSplicerSettings
                                         rowIndex = 9
 
                                     Case PRE_FUSION_SCREEN
-                                        rowIndex = HEATER_ID_NAME_MAX
+                                        rowIndex = 10
 
                                     Case ARC_SCREEN
                                         rowIndex = 11
 
                                     Case POST_FUSION_SCREEN
-                                        rowIndex = HEATER_ID_NAME_MAX_MULTI
+                                        rowIndex = 12
 
                                     Case EST_LOSS_SCREEN
                                         rowIndex = 13

@@ -132,7 +132,7 @@ Partial Public Class uctSplicerSettings
         ElseIf name = SLEEVE_ID_NAME Then
             ' Up to 9 characters are accepted, the same limit the copy dialog receives. An empty
             ' name passes.
-            If 9 < e.FormattedValue.ToString.Length Then
+            If SLEEVE_ID_NAME_MAX < e.FormattedValue.ToString.Length Then
                 e.Cancel = True
             End If
         ElseIf name = HEATER_ID_NAME Then
@@ -269,7 +269,7 @@ Partial Public Class uctSplicerSettings
                             copyDialog.copyDataInfo.nFinishTempMin = Convert.ToDecimal(dgv.Item(2, Row.Index).Value)
                             copyDialog.copyDataInfo.sFinishTempVal = dgv(Cell.ColumnIndex, Row.Index).Value.ToString()
                         Case SLEEVE_ID_NAME
-                            copyDialog.copyDataInfo.nSleeveIDNameMax = 9
+                            copyDialog.copyDataInfo.nSleeveIDNameMax = SLEEVE_ID_NAME_MAX
                             copyDialog.copyDataInfo.sSleeveIDNameVal = dgv(Cell.ColumnIndex, Row.Index).Value.ToString()
                         Case HEATER_ID_NAME
                             copyDialog.copyDataInfo.nHeaterIDNameMax = HEATER_ID_NAME_MAX

@@ -101,7 +101,7 @@ Partial Public Class uctSplicerSettings
                                     ' <MAX>:13<MAX_LENGTH>".
                                     Case NAME_NAME
                                         'ツールチップ
-                                        dgv(x.Index, xbase.Index).ToolTipText = " " & My.Resources.SPLICERSETTINGS_DGV_MAX & ":" & 13.ToString() & My.Resources.SPLICERSETTINGS_DGV_MAX_LENGTH
+                                        dgv(x.Index, xbase.Index).ToolTipText = " " & My.Resources.SPLICERSETTINGS_DGV_MAX & ":" & SPLICE_ID_NAME_MAX.ToString() & My.Resources.SPLICERSETTINGS_DGV_MAX_LENGTH
                                     ' The tooltip is built from the row's own min and max cells.
                                     ' With column 2 = "0" and column 3 = "100", it reads "<MIN>:0
                                     ' <MAX>:100".
@@ -145,7 +145,7 @@ Partial Public Class uctSplicerSettings
                                 Select Case dgv.Item(0, xbase.Index).Value.ToString()
                                     Case NAME_NAME
                                         'ツールチップ
-                                        dgv(x.Index, xbase.Index).ToolTipText = " " & My.Resources.SPLICERSETTINGS_DGV_MAX & ":" & 13.ToString() & My.Resources.SPLICERSETTINGS_DGV_MAX_LENGTH
+                                        dgv(x.Index, xbase.Index).ToolTipText = " " & My.Resources.SPLICERSETTINGS_DGV_MAX & ":" & SPLICE_ID_NAME_MAX.ToString() & My.Resources.SPLICERSETTINGS_DGV_MAX_LENGTH
                                     Case AUTO_POWER, ARC_POWER, GAPSET_POSITION, CLEANING_ARC_TIME, REARC_TIME,
                                          FIBER_DETECTION,
                                          CLEAVE_ANGLE_LIMIT, FIBER_PULLING, FIBER_PULLING_START, FIBER_PULLING_LENGTH, LOSS_ESTIMATION_MODE, MFD_L, MFD_R,

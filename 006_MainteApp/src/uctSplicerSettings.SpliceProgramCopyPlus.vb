@@ -59,7 +59,7 @@ Partial Public Class uctSplicerSettings
                     copyDataInfo.copyDataInfo.nProgramNumberMax = CInt(dgv(3, row.Index).Value)
                     ' The lower bound is fixed at 151 rather than read from column 2, so copies
                     ' can only take numbers from 151 up.
-                    copyDataInfo.copyDataInfo.nProgramNumberMin = 151
+                    copyDataInfo.copyDataInfo.nProgramNumberMin = SPLICE_USER_PGNUM_PLUS
                     ' This string also acts as the signal that a copy is possible. It stays ""
                     ' when the column is read-only or has no Program Number row.
                     sProgramNumberStr = dgv(nColumn, row.Index).Value.ToString
@@ -67,8 +67,8 @@ Partial Public Class uctSplicerSettings
                     ' program takes that number plus one, but never less than 151. Example: last
                     ' column 157 suggests 158, and last column 12 suggests 151.
                     Dim num As Integer = dgv(dgv.Columns.Count - 1, row.Index).Value
-                    If num < 151 Then
-                        num = 150
+                    If num < SPLICE_USER_PGNUM_PLUS Then
+                        num = SPLICE_USER_PGNUM_PLUS - 1
                     End If
                     copyDataInfo.copyDataInfo.sProgramNumberVal = (num + 1).ToString()
                     ' The title uses row 0 of the source column, not the current row.
@@ -78,7 +78,7 @@ Partial Public Class uctSplicerSettings
                     copyDataInfo.copyDataInfo.sNameNameVal = dgv(nColumn, row.Index).Value.ToString
                     ' The name length limit is fixed here, not taken from the grid's range
                     ' columns.
-                    copyDataInfo.copyDataInfo.nNameNameMax = 13
+                    copyDataInfo.copyDataInfo.nNameNameMax = SPLICE_ID_NAME_MAX
                 ElseIf sKeyStr = TEMPLATE Then
                     'template
                     copyDataInfo.copyDataInfo.sTemplateVal = dgv(nColumn, row.Index).Value.ToString

@@ -74,7 +74,7 @@ Partial Public Class uctSplicerSettings
                 ElseIf val = NAME_NAME Then
                     frmAddSpliceProgramS4C.copyDataInfo.sNameNameVal = dgv.Item(cell, row.Index).Value.ToString
                     ' The dialog caps the name at 13 characters.
-                    frmAddSpliceProgramS4C.copyDataInfo.nNameNameMax = 13
+                    frmAddSpliceProgramS4C.copyDataInfo.nNameNameMax = SPLICE_ID_NAME_MAX
                 ElseIf val = TEMPLATE Then
                     frmAddSpliceProgramS4C.copyDataInfo.sTemplateVal = dgv.Item(cell, row.Index).Value.ToString
                 ElseIf val = ARC_TIME Then

@@ -181,7 +181,7 @@ Partial Public Class uctSplicerSettings
         ' align-method list is used. Otherwise the lowest is SPLICE_USER_PGNUM.
         If frm.isZ1CPlus = True Then
             frmSpliceProgram.copyDataInfo.comboBoxAlignMethod = Me.comboBoxAlignMethodZ1CPlus
-            minimumValue = 151
+            minimumValue = Me.SPLICE_USER_PGNUM_Z1CPLUS
         Else
             minimumValue = Me.SPLICE_USER_PGNUM
             frmSpliceProgram.copyDataInfo.comboBoxAlignMethod = Me.comboBoxAlignMethod
@@ -251,7 +251,7 @@ Partial Public Class uctSplicerSettings
                         frmSpliceProgram.copyDataInfo.sAlignMethodVal = dgv.Item(iRowIndex, row.Index).Value.ToString
                     Case SPLICE_ID_NAME
                         ' The splice ID name is capped at 13 characters whatever the grid holds.
-                        frmSpliceProgram.copyDataInfo.nSpliceIDNameMax = 13
+                        frmSpliceProgram.copyDataInfo.nSpliceIDNameMax = SPLICE_ID_NAME_MAX
                         frmSpliceProgram.copyDataInfo.sSpliceIDNameVal = dgv.Item(iRowIndex, row.Index).Value.ToString
                 End Select
             Next

@@ -85,7 +85,7 @@ Partial Public Class uctSplicerSettings
                 End If
             Case NAME_NAME
                 ' Names up to 13 characters are accepted; 14 or more are rejected.
-                If (e.FormattedValue.ToString.Length() > 13) Then
+                If (e.FormattedValue.ToString.Length() > SPLICE_ID_NAME_MAX) Then
                     e.Cancel = True
                 End If
             Case Else

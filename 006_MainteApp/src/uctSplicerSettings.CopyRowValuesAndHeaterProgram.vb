@@ -125,8 +125,8 @@ Partial Public Class uctSplicerSettings
             ' mode.
             If Not IsNumeric(e.FormattedValue.ToString) Then
                 e.Cancel = True
-            ElseIf Convert.ToDouble(e.FormattedValue) < Convert.ToDouble(dgv.Item(2, e.RowIndex).Value) OrElse _
-                Convert.ToDouble(dgv.Item(3, e.RowIndex).Value) < Convert.ToDouble(e.FormattedValue) Then
+            ElseIf Convert.ToDouble(e.FormattedValue) < Convert.ToDouble(dgv.Item(HP_MIN_VALUE_COL_NUM, e.RowIndex).Value) OrElse _
+                Convert.ToDouble(dgv.Item(HP_MAX_VALUE_COL_NUM, e.RowIndex).Value) < Convert.ToDouble(e.FormattedValue) Then
                 e.Cancel = True
             End If
         ElseIf name = SLEEVE_ID_NAME Then
@@ -223,7 +223,7 @@ Partial Public Class uctSplicerSettings
                             '登録済みのプログラム番号をリストとして取得
                             programNumberList = getProgramNumberList(Row)
                             copyDialog.copyDataInfo.programNumberList = programNumberList
-                            copyDialog.copyDataInfo.nProgramNumberMax = Convert.ToDecimal(dgv.Item(3, Row.Index).Value)
+                            copyDialog.copyDataInfo.nProgramNumberMax = Convert.ToDecimal(dgv.Item(HP_MAX_VALUE_COL_NUM, Row.Index).Value)
                             sTargetHeaderName = dgv(Cell.ColumnIndex, Row.Index).Value.ToString()
                             '最終列のプログラム番号を取得
                             nTargetProgramNumber = Convert.ToInt32(dgv(dgv.Columns.Count - 1, Row.Index).Value)
@@ -249,24 +249,24 @@ Partial Public Class uctSplicerSettings
                                 isDegreeC = False
                             End If
 
-                            copyDialog.copyDataInfo.nHeatUpTempAMax = Convert.ToDecimal(dgv.Item(3, Row.Index).Value)
-                            copyDialog.copyDataInfo.nHeatUpTempAMin = Convert.ToDecimal(dgv.Item(2, Row.Index).Value)
+                            copyDialog.copyDataInfo.nHeatUpTempAMax = Convert.ToDecimal(dgv.Item(HP_MAX_VALUE_COL_NUM, Row.Index).Value)
+                            copyDialog.copyDataInfo.nHeatUpTempAMin = Convert.ToDecimal(dgv.Item(HP_MIN_VALUE_COL_NUM, Row.Index).Value)
                             copyDialog.copyDataInfo.sHeatUpTempAVal = dgv(Cell.ColumnIndex, Row.Index).Value.ToString()
                         Case HEATING_DURATION_A
-                            copyDialog.copyDataInfo.nHeatingDurationAMax = Convert.ToDecimal(dgv.Item(3, Row.Index).Value)
-                            copyDialog.copyDataInfo.nHeatingDurationAMin = Convert.ToDecimal(dgv.Item(2, Row.Index).Value)
+                            copyDialog.copyDataInfo.nHeatingDurationAMax = Convert.ToDecimal(dgv.Item(HP_MAX_VALUE_COL_NUM, Row.Index).Value)
+                            copyDialog.copyDataInfo.nHeatingDurationAMin = Convert.ToDecimal(dgv.Item(HP_MIN_VALUE_COL_NUM, Row.Index).Value)
                             copyDialog.copyDataInfo.sHeatingDurationAVal = dgv(Cell.ColumnIndex, Row.Index).Value.ToString()
                         Case HEAT_UP_TEMP_B
-                            copyDialog.copyDataInfo.nHeatUpTempBMax = Convert.ToDecimal(dgv.Item(3, Row.Index).Value)
-                            copyDialog.copyDataInfo.nHeatUpTempBMin = Convert.ToDecimal(dgv.Item(2, Row.Index).Value)
+                            copyDialog.copyDataInfo.nHeatUpTempBMax = Convert.ToDecimal(dgv.Item(HP_MAX_VALUE_COL_NUM, Row.Index).Value)
+                            copyDialog.copyDataInfo.nHeatUpTempBMin = Convert.ToDecimal(dgv.Item(HP_MIN_VALUE_COL_NUM, Row.Index).Value)
                             copyDialog.copyDataInfo.sHeatUpTempBVal = dgv(Cell.ColumnIndex, Row.Index).Value.ToString()
                         Case HEATING_DURATION_B
-                            copyDialog.copyDataInfo.nHeatingDurationBMax = Convert.ToDecimal(dgv.Item(3, Row.Index).Value)
-                            copyDialog.copyDataInfo.nHeatingDurationBMin = Convert.ToDecimal(dgv.Item(2, Row.Index).Value)
+                            copyDialog.copyDataInfo.nHeatingDurationBMax = Convert.ToDecimal(dgv.Item(HP_MAX_VALUE_COL_NUM, Row.Index).Value)
+                            copyDialog.copyDataInfo.nHeatingDurationBMin = Convert.ToDecimal(dgv.Item(HP_MIN_VALUE_COL_NUM, Row.Index).Value)
                             copyDialog.copyDataInfo.sHeatingDurationBVal = dgv(Cell.ColumnIndex, Row.Index).Value.ToString()
                         Case FINISH_TEMP
-                            copyDialog.copyDataInfo.nFinishTempMax = Convert.ToDecimal(dgv.Item(3, Row.Index).Value)
-                            copyDialog.copyDataInfo.nFinishTempMin = Convert.ToDecimal(dgv.Item(2, Row.Index).Value)
+                            copyDialog.copyDataInfo.nFinishTempMax = Convert.ToDecimal(dgv.Item(HP_MAX_VALUE_COL_NUM, Row.Index).Value)
+                            copyDialog.copyDataInfo.nFinishTempMin = Convert.ToDecimal(dgv.Item(HP_MIN_VALUE_COL_NUM, Row.Index).Value)
                             copyDialog.copyDataInfo.sFinishTempVal = dgv(Cell.ColumnIndex, Row.Index).Value.ToString()
                         Case SLEEVE_ID_NAME
                             copyDialog.copyDataInfo.nSleeveIDNameMax = SLEEVE_ID_NAME_MAX

@@ -47,8 +47,8 @@ Partial Public Class uctSplicerSettings
                                      CLEAVE_ANGLE_LIMIT,
                                      EST_LOSS_LIMIT
                                     'ツールチップ
-                                    dgv(x.Index, xbase.Index).ToolTipText = My.Resources.SPLICERSETTINGS_DGV_MIN & ":" & xbase.Cells(2).Value.ToString() & " " &
-                                                                            My.Resources.SPLICERSETTINGS_DGV_MAX & ":" & xbase.Cells(3).Value.ToString()
+                                    dgv(x.Index, xbase.Index).ToolTipText = My.Resources.SPLICERSETTINGS_DGV_MIN & ":" & xbase.Cells(SP_MIN_VALUE_COL_NUM).Value.ToString() & " " &
+                                                                            My.Resources.SPLICERSETTINGS_DGV_MAX & ":" & xbase.Cells(SP_MAX_VALUE_COL_NUM).Value.ToString()
                                 ' For heater columns, FIBER_DETECTION is left as it is: still
                                 ' editable and with no tooltip.
                                 Case FIBER_DETECTION
@@ -112,7 +112,7 @@ Partial Public Class uctSplicerSettings
                                          FIBER_PULLING, FIBER_PULLING_START, FIBER_PULLING_LENGTH, LOSS_ESTIMATION_MODE, MFD_L, MFD_R,
                                          WAVELENGTH, MINIMUM_LOSS, EST_LOSS_COEF, MFD_MISMATCH_COEF
                                         'ツールチップ
-                                        dgv(x.Index, xbase.Index).ToolTipText = My.Resources.SPLICERSETTINGS_DGV_MIN & ":" & xbase.Cells(2).Value.ToString() & " " & My.Resources.SPLICERSETTINGS_DGV_MAX & ":" & xbase.Cells(3).Value.ToString()
+                                        dgv(x.Index, xbase.Index).ToolTipText = My.Resources.SPLICERSETTINGS_DGV_MIN & ":" & xbase.Cells(SP_MIN_VALUE_COL_NUM).Value.ToString() & " " & My.Resources.SPLICERSETTINGS_DGV_MAX & ":" & xbase.Cells(SP_MAX_VALUE_COL_NUM).Value.ToString()
                                     Case PROGRAM_NUMBER, TEMPLATE,
                                      CORE_ANGLE_LIMIT
                                         'ツールチップ
@@ -151,7 +151,7 @@ Partial Public Class uctSplicerSettings
                                          CLEAVE_ANGLE_LIMIT, FIBER_PULLING, FIBER_PULLING_START, FIBER_PULLING_LENGTH, LOSS_ESTIMATION_MODE, MFD_L, MFD_R,
                                          TARGET_LOSS, ATTN_COEF
                                         'ツールチップ
-                                        dgv(x.Index, xbase.Index).ToolTipText = My.Resources.SPLICERSETTINGS_DGV_MIN & ":" & xbase.Cells(2).Value.ToString() & " " & My.Resources.SPLICERSETTINGS_DGV_MAX & ":" & xbase.Cells(3).Value.ToString()
+                                        dgv(x.Index, xbase.Index).ToolTipText = My.Resources.SPLICERSETTINGS_DGV_MIN & ":" & xbase.Cells(SP_MIN_VALUE_COL_NUM).Value.ToString() & " " & My.Resources.SPLICERSETTINGS_DGV_MAX & ":" & xbase.Cells(SP_MAX_VALUE_COL_NUM).Value.ToString()
                                     Case PROGRAM_NUMBER, TEMPLATE,
                                          ALIGN_METHOD
                                         'ツールチップ
@@ -241,7 +241,7 @@ Partial Public Class uctSplicerSettings
                                     Case ARC_TIME, PREFUSION_TIME, GAP, OVERLAP,
                                          ARC_POWER, GAPSET_POSITION
                                         'ツールチップ
-                                        dgv(x.Index, xbase.Index).ToolTipText = My.Resources.SPLICERSETTINGS_DGV_MIN & ":" & xbase.Cells(2).Value.ToString() & " " & My.Resources.SPLICERSETTINGS_DGV_MAX & ":" & xbase.Cells(3).Value.ToString()
+                                        dgv(x.Index, xbase.Index).ToolTipText = My.Resources.SPLICERSETTINGS_DGV_MIN & ":" & xbase.Cells(SP_MIN_VALUE_COL_NUM).Value.ToString() & " " & My.Resources.SPLICERSETTINGS_DGV_MAX & ":" & xbase.Cells(SP_MAX_VALUE_COL_NUM).Value.ToString()
                                     Case PROGRAM_NUMBER, NAME_NAME,
                                          ALIGN_METHOD,
                                          AUTO_POWER, TEMPLATE,
@@ -275,7 +275,7 @@ Partial Public Class uctSplicerSettings
                                     Case ARC_POWER, GAPSET_POSITION,
                                          TARGET_LOSS, ATTN_COEF
                                         'ツールチップ
-                                        dgv(x.Index, xbase.Index).ToolTipText = My.Resources.SPLICERSETTINGS_DGV_MIN & ":" & xbase.Cells(2).Value.ToString() & " " & My.Resources.SPLICERSETTINGS_DGV_MAX & ":" & xbase.Cells(3).Value.ToString()
+                                        dgv(x.Index, xbase.Index).ToolTipText = My.Resources.SPLICERSETTINGS_DGV_MIN & ":" & xbase.Cells(SP_MIN_VALUE_COL_NUM).Value.ToString() & " " & My.Resources.SPLICERSETTINGS_DGV_MAX & ":" & xbase.Cells(SP_MAX_VALUE_COL_NUM).Value.ToString()
                                     Case PROGRAM_NUMBER, NAME_NAME,
                                          AUTO_POWER, TEMPLATE,
                                          ALIGN_METHOD,

@@ -56,7 +56,7 @@ Partial Public Class uctSplicerSettings
                     rowProgramNumberList = getProgramNumberList(row)
                     copyDataInfo.copyDataInfo.programNumberList = rowProgramNumberList
                     ' CInt fails if the maximum cell in column 3 is not numeric.
-                    copyDataInfo.copyDataInfo.nProgramNumberMax = CInt(dgv(3, row.Index).Value)
+                    copyDataInfo.copyDataInfo.nProgramNumberMax = CInt(dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                     ' The lower bound is fixed at 151 rather than read from column 2, so copies
                     ' can only take numbers from 151 up.
                     copyDataInfo.copyDataInfo.nProgramNumberMin = SPLICE_USER_PGNUM_PLUS
@@ -90,46 +90,46 @@ Partial Public Class uctSplicerSettings
                     copyDataInfo.copyDataInfo.sAutoPowerVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = ARC_TIME Then
                     'arc time
-                    copyDataInfo.copyDataInfo.nArcTimeMax = dgv(3, row.Index).Value
+                    copyDataInfo.copyDataInfo.nArcTimeMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
                     ' Min and max are assigned from the cell objects by implicit conversion. The
                     ' types of the dialog's fields decide how these values are converted.
-                    copyDataInfo.copyDataInfo.nArcTimeMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nArcTimeMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sArcTimeVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = PREFUSION_TIME Then
                     'Prefusion Time
-                    copyDataInfo.copyDataInfo.nPrefuseTimeMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.nPrefuseTimeMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nPrefuseTimeMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.nPrefuseTimeMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sPrefuseTimeVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = GAP Then
                     'Gap
-                    copyDataInfo.copyDataInfo.nGapMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.nGapMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nGapMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.nGapMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sGapVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = OVERLAP Then
                     'overlap
-                    copyDataInfo.copyDataInfo.nOverlapMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.nOverlapMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nOverlapMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.nOverlapMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sOverlapVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = ARC_POWER Then
                     'arc_power
-                    copyDataInfo.copyDataInfo.nArcPowerMax = CDec(dgv(3, row.Index).Value.ToString.Replace("Standard", ""))
-                    copyDataInfo.copyDataInfo.nArcPowerMin = CDec(dgv(2, row.Index).Value.ToString.Replace("Standard", ""))
+                    copyDataInfo.copyDataInfo.nArcPowerMax = CDec(dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value.ToString.Replace("Standard", ""))
+                    copyDataInfo.copyDataInfo.nArcPowerMin = CDec(dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value.ToString.Replace("Standard", ""))
                     ' The value shown in the dialog is also stored without "Standard".
                     copyDataInfo.copyDataInfo.sArcPowerVal = dgv(nColumn, row.Index).Value.ToString.Replace("Standard", "")
                 ElseIf sKeyStr = GAPSET_POSITION Then
                     'Gapset Position
-                    copyDataInfo.copyDataInfo.nGapsetPositionMax = CDec(dgv(3, row.Index).Value.ToString.Replace("Standard", ""))
-                    copyDataInfo.copyDataInfo.nGapsetPositionMin = CDec(dgv(2, row.Index).Value.ToString.Replace("Standard", ""))
+                    copyDataInfo.copyDataInfo.nGapsetPositionMax = CDec(dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value.ToString.Replace("Standard", ""))
+                    copyDataInfo.copyDataInfo.nGapsetPositionMin = CDec(dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value.ToString.Replace("Standard", ""))
                     copyDataInfo.copyDataInfo.sGapsetPositionVal = dgv(nColumn, row.Index).Value.ToString.Replace("Standard", "")
                 ElseIf sKeyStr = CLEANING_ARC_TIME Then
                     'Cleaning Arc Time
-                    copyDataInfo.copyDataInfo.nCleaningArcTimeMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.nCleaningArcTimeMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nCleaningArcTimeMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.nCleaningArcTimeMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sCleaningArcTimeVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = REARC_TIME Then
                     'Rearc Time
-                    copyDataInfo.copyDataInfo.nRearcTimeMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.nRearcTimeMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nRearcTimeMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.nRearcTimeMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sRearcTimeVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = SPLICE_METHOD Then
                     'Splice Method
@@ -139,125 +139,125 @@ Partial Public Class uctSplicerSettings
                     copyDataInfo.copyDataInfo.sFiberDetectionVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = CLEAVE_ANGLE_LIMIT Then
                     'Cleave Angle Limit
-                    copyDataInfo.copyDataInfo.nCleaveAngleLimitMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.nCleaveAngleLimitMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nCleaveAngleLimitMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.nCleaveAngleLimitMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sCleaveAngleLimitVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = CORE_ANGLE_LIMIT Then
                     'Core Angle Limit
-                    copyDataInfo.copyDataInfo.nCoreAngleLimitMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.nCoreAngleLimitMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nCoreAngleLimitMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.nCoreAngleLimitMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sCoreAngleLimitVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = EST_LOSS_LIMIT Then
                     'Est. Loss Limit
-                    copyDataInfo.copyDataInfo.nEstLossLimitMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.nEstLossLimitMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nEstLossLimitMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.nEstLossLimitMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sEstLossLimitVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = FIBER_PULLING Then
                     'Fiber Pulling
                     copyDataInfo.copyDataInfo.sFiberPullingVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = FIBER_PULLING_START Then
                     'Fiber Pulling Start
-                    copyDataInfo.copyDataInfo.nFiberPullingStartMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.nFiberPullingStartMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nFiberPullingStartMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.nFiberPullingStartMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sFiberPullingStartVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = FIBER_PULLING_LENGTH Then
                     'Fiber Pulling Length
-                    copyDataInfo.copyDataInfo.nFiberPullingLengthMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.nFiberPullingLengthMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nFiberPullingLengthMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.nFiberPullingLengthMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sFiberPullingLengthVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = LOSS_ESTIMATION_MODE Then
                     'Loss Estimation Mode
                     copyDataInfo.copyDataInfo.sLossEstimationModeVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = MFD_L Then
                     'MFD-L
-                    copyDataInfo.copyDataInfo.nMFDLMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.nMFDLMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nMFDLMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.nMFDLMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sMFDLVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = MFD_R Then
                     'MFD-R
-                    copyDataInfo.copyDataInfo.nMFDRMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.nMFDRMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nMFDRMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.nMFDRMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sMFDRVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = WAVELENGTH Then
                     'Wavelength
                     copyDataInfo.copyDataInfo.sWavelengthVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = MINIMUM_LOSS Then
                     'Minimum Loss
-                    copyDataInfo.copyDataInfo.nMinimumLossMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.nMinimumLossMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nMinimumLossMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.nMinimumLossMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sMinimumLossVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = EST_LOSS_COEF Then
                     'Est. Loss Coef.
-                    copyDataInfo.copyDataInfo.nEstLossCoefMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.nEstLossCoefMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nEstLossCoefMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.nEstLossCoefMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sEstLossCoefVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = MFD_MISMATCH_COEF Then
                     'MFD Mismatch Coef.
-                    copyDataInfo.copyDataInfo.nMFDMismatchCoefMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.nMFDMismatchCoefMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nMFDMismatchCoefMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.nMFDMismatchCoefMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sMFDMismatchCoefVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = TARGET_LOSS Then
                     'Target Loss
-                    copyDataInfo.copyDataInfo.nTargetLossMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.nTargetLossMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nTargetLossMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.nTargetLossMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sTargetLossVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = ATTN_COEF Then
                     'Attn Coef.
-                    copyDataInfo.copyDataInfo.nAttnCoefMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.nAttnCoefMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nAttnCoefMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.nAttnCoefMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sAttnCoefVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = SECOND_ARC Then
                     'Second Arc
                     copyDataInfo.copyDataInfo.s2ndArcVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = SECOND_ARC_TIME Then
                     'Second Arc Time
-                    copyDataInfo.copyDataInfo.n2ndArcTimeMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.n2ndArcTimeMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.n2ndArcTimeMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.n2ndArcTimeMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.s2ndArcTimeVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = SECOND_ARC_TIME_ON Then
                     'Second Arc Time(ON)
-                    copyDataInfo.copyDataInfo.n2ndArcTimeOnMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.n2ndArcTimeOnMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.n2ndArcTimeOnMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.n2ndArcTimeOnMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.s2ndArcTimeOnVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = SECOND_ARC_TIME_OFF Then
                     'Second Arc Time(OFF)
-                    copyDataInfo.copyDataInfo.n2ndArcTimeOffMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.n2ndArcTimeOffMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.n2ndArcTimeOffMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.n2ndArcTimeOffMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.s2ndArcTimeOffVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = SECOND_ARC_POWER Then
                     'Second Arc Power
-                    copyDataInfo.copyDataInfo.n2ndArcPowerMax = CDec(dgv(3, row.Index).Value.ToString.Replace("Standard", ""))
-                    copyDataInfo.copyDataInfo.n2ndArcPowerMin = CDec(dgv(2, row.Index).Value.ToString.Replace("Standard", ""))
+                    copyDataInfo.copyDataInfo.n2ndArcPowerMax = CDec(dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value.ToString.Replace("Standard", ""))
+                    copyDataInfo.copyDataInfo.n2ndArcPowerMin = CDec(dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value.ToString.Replace("Standard", ""))
                     copyDataInfo.copyDataInfo.s2ndArcPowerVal = dgv(nColumn, row.Index).Value.ToString.Replace("Standard", "")
                 ElseIf sKeyStr = SECOND_ARC_WAITING_TIME Then
                     'Second Arc Waiting Time
-                    copyDataInfo.copyDataInfo.n2ndArcWaitingTimeMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.n2ndArcWaitingTimeMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.n2ndArcWaitingTimeMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.n2ndArcWaitingTimeMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.s2ndArcWaitingTimeVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = ADD_ARC_TIME Then
                     'Add. Arc Time
-                    copyDataInfo.copyDataInfo.nAddArcTimeMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.nAddArcTimeMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nAddArcTimeMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.nAddArcTimeMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sAddArcTimeVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = ADD_ARC_TIME_ON Then
                     'Add. Arc Time(ON)
-                    copyDataInfo.copyDataInfo.nAddArcTimeOnMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.nAddArcTimeOnMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nAddArcTimeOnMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.nAddArcTimeOnMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sAddArcTimeOnVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = ADD_ARC_TIME_OFF Then
                     'Add. Arc Time(OFF)
-                    copyDataInfo.copyDataInfo.nAddArcTimeOffMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.nAddArcTimeOffMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nAddArcTimeOffMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.nAddArcTimeOffMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sAddArcTimeOffVal = dgv(nColumn, row.Index).Value.ToString
                 ElseIf sKeyStr = ADD_ARC_POWER Then
                     'Add. Arc Power
-                    copyDataInfo.copyDataInfo.nAddArcPowerMax = CDec(dgv(3, row.Index).Value.ToString.Replace("Standard", ""))
-                    copyDataInfo.copyDataInfo.nAddArcPowerMin = CDec(dgv(2, row.Index).Value.ToString.Replace("Standard", ""))
+                    copyDataInfo.copyDataInfo.nAddArcPowerMax = CDec(dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value.ToString.Replace("Standard", ""))
+                    copyDataInfo.copyDataInfo.nAddArcPowerMin = CDec(dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value.ToString.Replace("Standard", ""))
                     copyDataInfo.copyDataInfo.sAddArcPowerVal = dgv(nColumn, row.Index).Value.ToString.Replace("Standard", "")
                 ElseIf sKeyStr = ADD_ARC_WAITING_TIME Then
                     'Add. Arc Waiting Time
-                    copyDataInfo.copyDataInfo.nAddArcWaitingTimeMax = dgv(3, row.Index).Value
-                    copyDataInfo.copyDataInfo.nAddArcWaitingTimeMin = dgv(2, row.Index).Value
+                    copyDataInfo.copyDataInfo.nAddArcWaitingTimeMax = dgv(SP_MAX_VALUE_COL_NUM, row.Index).Value
+                    copyDataInfo.copyDataInfo.nAddArcWaitingTimeMin = dgv(SP_MIN_VALUE_COL_NUM, row.Index).Value
                     copyDataInfo.copyDataInfo.sAddArcWaitingTimeVal = dgv(nColumn, row.Index).Value.ToString
                 End If
             Next

@@ -54,7 +54,7 @@ Partial Public Class uctSplicerSettings
                     frmAddSpliceProgramS4C.copyDataInfo.programNumberList = programNumberList
                     ' In this grid column 2 holds each row's minimum and column 3 its maximum.
                     ' Every ranged row below reads them the same way.
-                    frmAddSpliceProgramS4C.copyDataInfo.nProgramNumberMax = Convert.ToInt32(dgv.Item(3, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nProgramNumberMax = Convert.ToInt32(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                     ' The lower bound is fixed at 151 and does not come from the grid.
                     frmAddSpliceProgramS4C.copyDataInfo.nProgramNumberMin = 151 ' +1済み
                     copyProgramNumber = dgv.Item(cell, row.Index).Value.ToString
@@ -78,76 +78,76 @@ Partial Public Class uctSplicerSettings
                 ElseIf val = TEMPLATE Then
                     frmAddSpliceProgramS4C.copyDataInfo.sTemplateVal = dgv.Item(cell, row.Index).Value.ToString
                 ElseIf val = ARC_TIME Then
-                    frmAddSpliceProgramS4C.copyDataInfo.nArcTimeMax = Convert.ToDecimal(dgv.Item(3, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.nArcTimeMin = Convert.ToDecimal(dgv.Item(2, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nArcTimeMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nArcTimeMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.sArcTimeVal = dgv.Item(cell, row.Index).Value.ToString
                 ElseIf val = PREFUSION_TIME Then
-                    frmAddSpliceProgramS4C.copyDataInfo.nPrefuseTimeMax = Convert.ToDecimal(dgv.Item(3, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.nPrefuseTimeMin = Convert.ToDecimal(dgv.Item(2, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nPrefuseTimeMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nPrefuseTimeMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.sPrefuseTimeVal = dgv.Item(cell, row.Index).Value.ToString
                 ElseIf val = GAP Then
-                    frmAddSpliceProgramS4C.copyDataInfo.nGapMax = Convert.ToDecimal(dgv.Item(3, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.nGapMin = Convert.ToDecimal(dgv.Item(2, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nGapMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nGapMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.sGapVal = dgv.Item(cell, row.Index).Value.ToString
                 ElseIf val = OVERLAP Then
-                    frmAddSpliceProgramS4C.copyDataInfo.nOverlapMax = Convert.ToDecimal(dgv.Item(3, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.nOverlapMin = Convert.ToDecimal(dgv.Item(2, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nOverlapMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nOverlapMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.sOverlapVal = dgv.Item(cell, row.Index).Value.ToString
                 ElseIf val = ARC_POWER Then
                     ' "Standard" is removed before parsing so that min, max and value can become
                     ' decimals. Any other non-numeric text left over still makes Convert.ToDecimal
                     ' throw.
-                    frmAddSpliceProgramS4C.copyDataInfo.nArcPowerMax = Convert.ToDecimal(dgv.Item(3, row.Index).Value.ToString.Replace("Standard", ""))
-                    frmAddSpliceProgramS4C.copyDataInfo.nArcPowerMin = Convert.ToDecimal(dgv.Item(2, row.Index).Value.ToString.Replace("Standard", ""))
+                    frmAddSpliceProgramS4C.copyDataInfo.nArcPowerMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value.ToString.Replace("Standard", ""))
+                    frmAddSpliceProgramS4C.copyDataInfo.nArcPowerMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value.ToString.Replace("Standard", ""))
                     frmAddSpliceProgramS4C.copyDataInfo.sArcPowerVal = dgv.Item(cell, row.Index).Value.ToString.Replace("Standard", "")
                 ElseIf val = GAPSET_POSITION Then
                     ' Stripped the same way as Arc Power so the text parses.
-                    frmAddSpliceProgramS4C.copyDataInfo.nGapsetPositionMax = Convert.ToDecimal(dgv.Item(3, row.Index).Value.ToString.Replace("Standard", ""))
-                    frmAddSpliceProgramS4C.copyDataInfo.nGapsetPositionMin = Convert.ToDecimal(dgv.Item(2, row.Index).Value.ToString.Replace("Standard", ""))
+                    frmAddSpliceProgramS4C.copyDataInfo.nGapsetPositionMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value.ToString.Replace("Standard", ""))
+                    frmAddSpliceProgramS4C.copyDataInfo.nGapsetPositionMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value.ToString.Replace("Standard", ""))
                     frmAddSpliceProgramS4C.copyDataInfo.sGapsetPositionVal = dgv.Item(cell, row.Index).Value.ToString.Replace("Standard", "")
                 ElseIf val = CLEANING_ARC_TIME Then
-                    frmAddSpliceProgramS4C.copyDataInfo.nCleaningArcTimeMax = Convert.ToDecimal(dgv.Item(3, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.nCleaningArcTimeMin = Convert.ToDecimal(dgv.Item(2, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nCleaningArcTimeMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nCleaningArcTimeMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.sCleaningArcTimeVal = dgv.Item(cell, row.Index).Value.ToString
                 ElseIf val = REARC_TIME Then
-                    frmAddSpliceProgramS4C.copyDataInfo.nRearcTimeMax = Convert.ToDecimal(dgv.Item(3, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.nRearcTimeMin = Convert.ToDecimal(dgv.Item(2, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nRearcTimeMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nRearcTimeMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.sRearcTimeVal = dgv.Item(cell, row.Index).Value.ToString
                 ElseIf val = CLEAVE_ANGLE_LIMIT Then
-                    frmAddSpliceProgramS4C.copyDataInfo.nCleaveAngleLimitMax = Convert.ToDecimal(dgv.Item(3, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.nCleaveAngleLimitMin = Convert.ToDecimal(dgv.Item(2, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nCleaveAngleLimitMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nCleaveAngleLimitMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.sCleaveAngleLimitVal = dgv.Item(cell, row.Index).Value.ToString
                 ElseIf val = EST_LOSS_LIMIT Then
-                    frmAddSpliceProgramS4C.copyDataInfo.nEstLossLimitMax = Convert.ToDecimal(dgv.Item(3, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.nEstLossLimitMin = Convert.ToDecimal(dgv.Item(2, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nEstLossLimitMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nEstLossLimitMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.sEstLossLimitVal = dgv.Item(cell, row.Index).Value.ToString
                 ElseIf val = FIBER_PULLING Then
                     frmAddSpliceProgramS4C.copyDataInfo.sFiberPullingVal = dgv.Item(cell, row.Index).Value.ToString
                 ElseIf val = FIBER_PULLING_START Then
-                    frmAddSpliceProgramS4C.copyDataInfo.nFiberPullingStartMax = Convert.ToDecimal(dgv.Item(3, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.nFiberPullingStartMin = Convert.ToDecimal(dgv.Item(2, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nFiberPullingStartMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nFiberPullingStartMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.sFiberPullingStartVal = dgv.Item(cell, row.Index).Value.ToString
                 ElseIf val = FIBER_PULLING_SPEED Then
-                    frmAddSpliceProgramS4C.copyDataInfo.nFiberPullingSpeedMax = Convert.ToDecimal(dgv.Item(3, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.nFiberPullingSpeedMin = Convert.ToDecimal(dgv.Item(2, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nFiberPullingSpeedMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nFiberPullingSpeedMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.sFiberPullingSpeedVal = dgv.Item(cell, row.Index).Value.ToString
                 ElseIf val = FIBER_PULLING_LENGTH Then
-                    frmAddSpliceProgramS4C.copyDataInfo.nFiberPullingLengthMax = Convert.ToDecimal(dgv.Item(3, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.nFiberPullingLengthMin = Convert.ToDecimal(dgv.Item(2, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nFiberPullingLengthMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nFiberPullingLengthMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.sFiberPullingLengthVal = dgv.Item(cell, row.Index).Value.ToString
                 ElseIf val = MFD_L Then
-                    frmAddSpliceProgramS4C.copyDataInfo.nMFDLMax = Convert.ToDecimal(dgv.Item(3, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.nMFDLMin = Convert.ToDecimal(dgv.Item(2, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nMFDLMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nMFDLMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.sMFDLVal = dgv.Item(cell, row.Index).Value.ToString
                 ElseIf val = MFD_R Then
-                    frmAddSpliceProgramS4C.copyDataInfo.nMFDRMax = Convert.ToDecimal(dgv.Item(3, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.nMFDRMin = Convert.ToDecimal(dgv.Item(2, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nMFDRMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nMFDRMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.sMFDRVal = dgv.Item(cell, row.Index).Value.ToString
                 ElseIf val = WAVELENGTH Then
                     frmAddSpliceProgramS4C.copyDataInfo.sWavelengthVal = dgv.Item(cell, row.Index).Value.ToString
                 ElseIf val = MINIMUM_LOSS Then
-                    frmAddSpliceProgramS4C.copyDataInfo.nMinimumLossMax = Convert.ToDecimal(dgv.Item(3, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.nMinimumLossMin = Convert.ToDecimal(dgv.Item(2, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nMinimumLossMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
+                    frmAddSpliceProgramS4C.copyDataInfo.nMinimumLossMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.sMinimumLossVal = dgv.Item(cell, row.Index).Value.ToString
 
                 End If

@@ -199,7 +199,7 @@ Partial Public Class uctSplicerSettings
                         frmSpliceProgram.copyDataInfo.programNumberList = programNumberList
                         ' For every row, column 3 holds the upper limit and column 2 the lower
                         ' limit.
-                        frmSpliceProgram.copyDataInfo.nProgramNumberMax = Convert.ToInt32(dgv.Item(3, row.Index).Value)
+                        frmSpliceProgram.copyDataInfo.nProgramNumberMax = Convert.ToInt32(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                         frmSpliceProgram.copyDataInfo.nProgramNumberMin = minimumValue
                         ' Despite its name, this holds the source column's program number text.
                         ' Later code relies on it being non-empty only when the Program Number row
@@ -216,34 +216,34 @@ Partial Public Class uctSplicerSettings
                         frmSpliceProgram.copyDataInfo.sFormTxt = My.Resources.SPLICERSETTINGS_CMS_COPY _
                                                              & Me.COPY_FORM_TITLE & dgv.Item(iRowIndex, 0).Value.ToString
                     Case FUSION_TIME
-                        frmSpliceProgram.copyDataInfo.nFusionTimeMax = Convert.ToDecimal(dgv.Item(3, row.Index).Value)
-                        frmSpliceProgram.copyDataInfo.nFusionTimeMin = Convert.ToDecimal(dgv.Item(2, row.Index).Value)
+                        frmSpliceProgram.copyDataInfo.nFusionTimeMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
+                        frmSpliceProgram.copyDataInfo.nFusionTimeMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
                         frmSpliceProgram.copyDataInfo.sFusionTimeVal = dgv.Item(iRowIndex, row.Index).Value.ToString
                     Case PREFUSION_TIME
-                        frmSpliceProgram.copyDataInfo.nPrefusionTimeMax = Convert.ToDecimal(dgv.Item(3, row.Index).Value)
-                        frmSpliceProgram.copyDataInfo.nPrefusionTimeMin = Convert.ToDecimal(dgv.Item(2, row.Index).Value)
+                        frmSpliceProgram.copyDataInfo.nPrefusionTimeMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
+                        frmSpliceProgram.copyDataInfo.nPrefusionTimeMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
                         frmSpliceProgram.copyDataInfo.sPrefusionTimeVal = dgv.Item(iRowIndex, row.Index).Value.ToString
                     Case ARC_GAP
-                        frmSpliceProgram.copyDataInfo.nArcGapMax = Convert.ToDecimal(dgv.Item(3, row.Index).Value)
-                        frmSpliceProgram.copyDataInfo.nArcGapMin = Convert.ToDecimal(dgv.Item(2, row.Index).Value)
+                        frmSpliceProgram.copyDataInfo.nArcGapMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
+                        frmSpliceProgram.copyDataInfo.nArcGapMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
                         frmSpliceProgram.copyDataInfo.sArcGapVal = dgv.Item(iRowIndex, row.Index).Value.ToString
                     Case OVER_LAP
-                        frmSpliceProgram.copyDataInfo.nOverLapMax = Convert.ToDecimal(dgv.Item(3, row.Index).Value)
-                        frmSpliceProgram.copyDataInfo.nOverLapMin = Convert.ToDecimal(dgv.Item(2, row.Index).Value)
+                        frmSpliceProgram.copyDataInfo.nOverLapMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
+                        frmSpliceProgram.copyDataInfo.nOverLapMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
                         frmSpliceProgram.copyDataInfo.sOverLapVal = dgv.Item(iRowIndex, row.Index).Value.ToString
                     Case ARC_POWER
                         ' "Standard" is removed before Convert.ToDecimal, which cannot parse that
                         ' text.
-                        frmSpliceProgram.copyDataInfo.nArcPowerMax = Convert.ToDecimal(dgv.Item(3, _
+                        frmSpliceProgram.copyDataInfo.nArcPowerMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, _
                                     row.Index).Value.ToString.Replace("Standard", ""))
-                        frmSpliceProgram.copyDataInfo.nArcPowerMin = Convert.ToDecimal(dgv.Item(2, _
+                        frmSpliceProgram.copyDataInfo.nArcPowerMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, _
                                     row.Index).Value.ToString.Replace("Standard", ""))
                         frmSpliceProgram.copyDataInfo.sArcPowerVal = dgv.Item(iRowIndex, row.Index).Value.ToString. _
                                     Replace("Standard", "")
                     Case ARC_CENTER
-                        frmSpliceProgram.copyDataInfo.nArcCenterMax = Convert.ToDecimal(dgv.Item(3, row.Index). _
+                        frmSpliceProgram.copyDataInfo.nArcCenterMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index). _
                                     Value.ToString.Replace("Standard", ""))
-                        frmSpliceProgram.copyDataInfo.nArcCenterMin = Convert.ToDecimal(dgv.Item(2, row.Index). _
+                        frmSpliceProgram.copyDataInfo.nArcCenterMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index). _
                                     Value.ToString.Replace("Standard", ""))
                         frmSpliceProgram.copyDataInfo.sArcCenterVal = dgv.Item(iRowIndex, row.Index).Value.ToString. _
                                     Replace("Standard", "")

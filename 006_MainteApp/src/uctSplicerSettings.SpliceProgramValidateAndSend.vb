@@ -42,8 +42,8 @@ Partial Public Class uctSplicerSettings
                     e.Cancel = True
                     Return
 
-                ElseIf Not (Convert.ToDouble(e.FormattedValue) >= Convert.ToDouble(dgv.Item(2, e.RowIndex).Value) AndAlso _
-                    Convert.ToDouble(dgv.Item(3, e.RowIndex).Value) >= Convert.ToDouble(e.FormattedValue)) Then
+                ElseIf Not (Convert.ToDouble(e.FormattedValue) >= Convert.ToDouble(dgv.Item(SP_MIN_VALUE_COL_NUM, e.RowIndex).Value) AndAlso _
+                    Convert.ToDouble(dgv.Item(SP_MAX_VALUE_COL_NUM, e.RowIndex).Value) >= Convert.ToDouble(e.FormattedValue)) Then
                     ' 範囲内（Min <= e.FormattedValue <= Max）  ※こちらを使用する
                     e.Cancel = True
                     ' Both bounds are inclusive, so a value equal to the minimum or the maximum
@@ -68,8 +68,8 @@ Partial Public Class uctSplicerSettings
                 ' Removing "Standard" leaves the signed offset, e.g. "Standard+10" becomes "+10",
                 ' which Val reads as 10.
                 Dim eString As String = e.FormattedValue.ToString.Replace("Standard", "")
-                Dim maxString As String = dgv.Item(3, e.RowIndex).Value.ToString.Replace("Standard", "")
-                Dim minString As String = dgv.Item(2, e.RowIndex).Value.ToString.Replace("Standard", "")
+                Dim maxString As String = dgv.Item(SP_MAX_VALUE_COL_NUM, e.RowIndex).Value.ToString.Replace("Standard", "")
+                Dim minString As String = dgv.Item(SP_MIN_VALUE_COL_NUM, e.RowIndex).Value.ToString.Replace("Standard", "")
                 If Not (IsNumeric(eString)) AndAlso IsNumeric(maxString) AndAlso IsNumeric(minString) Then
                     e.Cancel = True
                     Return

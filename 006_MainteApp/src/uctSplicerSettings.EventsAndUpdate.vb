@@ -311,13 +311,11 @@ Partial Public Class uctSplicerSettings
                     spliceProgramCommandSendProcessPlus(senderGrid, e)
 
                     '項目名を取得
-                    Dim ss As String = senderGrid.Item(0, e.RowIndex).Value.ToString
+                    Dim itemName As String = senderGrid.Item(0, e.RowIndex).Value.ToString
                     ' During validation the new text is in EditedFormattedValue, not yet in Value.
-                    ' Despite its name, rowName holds the edited value, and ss holds the item name
-                    ' from column 0.
-                    Dim rowName As String = senderGrid.Item(e.ColumnIndex, e.RowIndex).EditedFormattedValue.ToString
+                    Dim editedValue As String = senderGrid.Item(e.ColumnIndex, e.RowIndex).EditedFormattedValue.ToString
 
-                    Select Case ss
+                    Select Case itemName
                         ' These rows share one value across all programs. The edited value is
                         ' written to every column after index 3, the edited column included. Only
                         ' the edited cell goes through the send call above; the other columns are
@@ -334,30 +332,30 @@ Partial Public Class uctSplicerSettings
                             For Each column In senderGrid.Columns
                                 If column.Index > 3 Then
                                     '2ndArcWaitTime
-                                    If ss = SECOND_ARC_WAITING_TIME Then
+                                    If itemName = SECOND_ARC_WAITING_TIME Then
                                         Dim tmpInt As Integer
                                         ' Convert.ToInt32 rounds a Double to the nearest even
                                         ' integer, so 2.5 becomes 2 and 3.5 becomes 4 before the
                                         ' row format is applied.
-                                        tmpInt = Convert.ToInt32(Convert.ToDouble(rowName))
-                                        senderGrid.Item(column.Index, e.RowIndex).Value = Format(tmpInt, formatRowListSpliceProgramPlus(ss))
-                                    ElseIf ss = ADD_ARC_POWER Then
+                                        tmpInt = Convert.ToInt32(Convert.ToDouble(editedValue))
+                                        senderGrid.Item(column.Index, e.RowIndex).Value = Format(tmpInt, formatRowListSpliceProgramPlus(itemName))
+                                    ElseIf itemName = ADD_ARC_POWER Then
                                         ' Arc power is copied as the text typed, with no numeric
                                         ' conversion or format.
-                                        senderGrid.Item(column.Index, e.RowIndex).Value = rowName
+                                        senderGrid.Item(column.Index, e.RowIndex).Value = editedValue
                                     Else
                                         Dim tmpDbl As Double
                                         ' CDbl parses with the current culture, so the decimal
                                         ' separator must match that culture.
-                                        tmpDbl = CDbl(rowName)
-                                        senderGrid.Item(column.Index, e.RowIndex).Value = Format(tmpDbl, formatRowListSpliceProgramPlus(ss))
+                                        tmpDbl = CDbl(editedValue)
+                                        senderGrid.Item(column.Index, e.RowIndex).Value = Format(tmpDbl, formatRowListSpliceProgramPlus(itemName))
                                     End If
                                 End If
                             Next
 
                         Case SECOND_ARC
                             ' Changing 2nd Arc changes which rows of this column can be edited.
-                            setDataReadOnlyPlus_2ndArc_AddArc(senderGrid, e.ColumnIndex, rowName)
+                            setDataReadOnlyPlus_2ndArc_AddArc(senderGrid, e.ColumnIndex, editedValue)
                     End Select
                 Else
                     ' The Z1CPlus sends splice changes through its own process.

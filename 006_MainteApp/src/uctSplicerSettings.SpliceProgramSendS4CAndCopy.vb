@@ -159,22 +159,21 @@ Partial Public Class uctSplicerSettings
     End Sub
 
     Private Sub spliceProgramCopyProcess(ByVal dgv As DataGridView)
-        Dim iRowIndex As Integer
+        Dim sourceColumnIndex As Integer
         Dim frmSpliceProgram As frmAddSpliceProgram
         Dim itemName As String
-        Dim programNumberRowIdx As String
+        Dim sourceProgramNumber As String
         Dim programNumberList As Dictionary(Of String, Integer)
         Dim minimumValue As Integer
         Dim sCopyColumnName As String
 
-        programNumberRowIdx = ""
+        sourceProgramNumber = ""
         sCopyColumnName = ""
         programNumberList = New Dictionary(Of String, Integer)
         frmSpliceProgram = New frmAddSpliceProgram(Me)
 
-        ' This holds the column index of the first selected cell. That column is the program being
-        ' copied.
-        iRowIndex = dgv.SelectedCells(0).ColumnIndex
+        ' The column of the first selected cell is the program being copied.
+        sourceColumnIndex = dgv.SelectedCells(0).ColumnIndex
         minimumValue = -1
 
         ' When frm.isZ1CPlus is True, the lowest allowed program number is 151 and the Z1CPlus
@@ -187,10 +186,10 @@ Partial Public Class uctSplicerSettings
             frmSpliceProgram.copyDataInfo.comboBoxAlignMethod = Me.comboBoxAlignMethod
         End If
 
-        ' For a read-only column, programNumberRowIdx stays empty, so the dialog below never
+        ' For a read-only column, sourceProgramNumber stays empty, so the dialog below never
         ' opens.
-        If dgv.Columns(iRowIndex).ReadOnly = False Then
-            sCopyColumnName = dgv.Columns(iRowIndex).Name
+        If dgv.Columns(sourceColumnIndex).ReadOnly = False Then
+            sCopyColumnName = dgv.Columns(sourceColumnIndex).Name
             For Each row As DataGridViewRow In dgv.Rows
                 itemName = row.Cells(0).Value.ToString
                 Select Case itemName
@@ -201,10 +200,9 @@ Partial Public Class uctSplicerSettings
                         ' limit.
                         frmSpliceProgram.copyDataInfo.nProgramNumberMax = Convert.ToInt32(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                         frmSpliceProgram.copyDataInfo.nProgramNumberMin = minimumValue
-                        ' Despite its name, this holds the source column's program number text.
-                        ' Later code relies on it being non-empty only when the Program Number row
-                        ' was found.
-                        programNumberRowIdx = dgv.Item(iRowIndex, row.Index).Value.ToString
+                        ' Later code relies on this being non-empty only when the Program Number
+                        ' row was found.
+                        sourceProgramNumber = dgv.Item(sourceColumnIndex, row.Index).Value.ToString
                         ' The proposed new number is one past the program number in the last
                         ' column, raised to the minimum when needed. For example, with a minimum
                         ' of 151: a last number of 120 proposes 151, and 160 proposes 161.
@@ -214,23 +212,23 @@ Partial Public Class uctSplicerSettings
                         End If
                         frmSpliceProgram.copyDataInfo.sProgramNumberVal = (lastValue + 1).ToString
                         frmSpliceProgram.copyDataInfo.sFormTxt = My.Resources.SPLICERSETTINGS_CMS_COPY _
-                                                             & Me.COPY_FORM_TITLE & dgv.Item(iRowIndex, 0).Value.ToString
+                                                             & Me.COPY_FORM_TITLE & dgv.Item(sourceColumnIndex, 0).Value.ToString
                     Case FUSION_TIME
                         frmSpliceProgram.copyDataInfo.nFusionTimeMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                         frmSpliceProgram.copyDataInfo.nFusionTimeMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
-                        frmSpliceProgram.copyDataInfo.sFusionTimeVal = dgv.Item(iRowIndex, row.Index).Value.ToString
+                        frmSpliceProgram.copyDataInfo.sFusionTimeVal = dgv.Item(sourceColumnIndex, row.Index).Value.ToString
                     Case PREFUSION_TIME
                         frmSpliceProgram.copyDataInfo.nPrefusionTimeMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                         frmSpliceProgram.copyDataInfo.nPrefusionTimeMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
-                        frmSpliceProgram.copyDataInfo.sPrefusionTimeVal = dgv.Item(iRowIndex, row.Index).Value.ToString
+                        frmSpliceProgram.copyDataInfo.sPrefusionTimeVal = dgv.Item(sourceColumnIndex, row.Index).Value.ToString
                     Case ARC_GAP
                         frmSpliceProgram.copyDataInfo.nArcGapMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                         frmSpliceProgram.copyDataInfo.nArcGapMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
-                        frmSpliceProgram.copyDataInfo.sArcGapVal = dgv.Item(iRowIndex, row.Index).Value.ToString
+                        frmSpliceProgram.copyDataInfo.sArcGapVal = dgv.Item(sourceColumnIndex, row.Index).Value.ToString
                     Case OVER_LAP
                         frmSpliceProgram.copyDataInfo.nOverLapMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                         frmSpliceProgram.copyDataInfo.nOverLapMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
-                        frmSpliceProgram.copyDataInfo.sOverLapVal = dgv.Item(iRowIndex, row.Index).Value.ToString
+                        frmSpliceProgram.copyDataInfo.sOverLapVal = dgv.Item(sourceColumnIndex, row.Index).Value.ToString
                     Case ARC_POWER
                         ' "Standard" is removed before Convert.ToDecimal, which cannot parse that
                         ' text.
@@ -238,21 +236,21 @@ Partial Public Class uctSplicerSettings
                                     row.Index).Value.ToString.Replace("Standard", ""))
                         frmSpliceProgram.copyDataInfo.nArcPowerMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, _
                                     row.Index).Value.ToString.Replace("Standard", ""))
-                        frmSpliceProgram.copyDataInfo.sArcPowerVal = dgv.Item(iRowIndex, row.Index).Value.ToString. _
+                        frmSpliceProgram.copyDataInfo.sArcPowerVal = dgv.Item(sourceColumnIndex, row.Index).Value.ToString. _
                                     Replace("Standard", "")
                     Case ARC_CENTER
                         frmSpliceProgram.copyDataInfo.nArcCenterMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index). _
                                     Value.ToString.Replace("Standard", ""))
                         frmSpliceProgram.copyDataInfo.nArcCenterMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index). _
                                     Value.ToString.Replace("Standard", ""))
-                        frmSpliceProgram.copyDataInfo.sArcCenterVal = dgv.Item(iRowIndex, row.Index).Value.ToString. _
+                        frmSpliceProgram.copyDataInfo.sArcCenterVal = dgv.Item(sourceColumnIndex, row.Index).Value.ToString. _
                                     Replace("Standard", "")
                     Case ALIGN_METHOD
-                        frmSpliceProgram.copyDataInfo.sAlignMethodVal = dgv.Item(iRowIndex, row.Index).Value.ToString
+                        frmSpliceProgram.copyDataInfo.sAlignMethodVal = dgv.Item(sourceColumnIndex, row.Index).Value.ToString
                     Case SPLICE_ID_NAME
                         ' The splice ID name is capped at 13 characters whatever the grid holds.
                         frmSpliceProgram.copyDataInfo.nSpliceIDNameMax = SPLICE_ID_NAME_MAX
-                        frmSpliceProgram.copyDataInfo.sSpliceIDNameVal = dgv.Item(iRowIndex, row.Index).Value.ToString
+                        frmSpliceProgram.copyDataInfo.sSpliceIDNameVal = dgv.Item(sourceColumnIndex, row.Index).Value.ToString
                 End Select
             Next
 
@@ -262,14 +260,14 @@ Partial Public Class uctSplicerSettings
         End If
 
         ' The dialog opens only when an editable column with a Program Number row was found.
-        If programNumberRowIdx <> "" Then
+        If sourceProgramNumber <> "" Then
             If frmSpliceProgram.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                 ' The add step is chosen by the same model flag that set the minimum number and
                 ' align list.
                 If frm.isZ1CPlus = True Then
-                    Me.spliceProgramAddProcessZ1CPlus(frmSpliceProgram.copyDataInfo, programNumberRowIdx)
+                    Me.spliceProgramAddProcessZ1CPlus(frmSpliceProgram.copyDataInfo, sourceProgramNumber)
                 Else
-                    Me.spliceProgramAddProcess(frmSpliceProgram.copyDataInfo, programNumberRowIdx)
+                    Me.spliceProgramAddProcess(frmSpliceProgram.copyDataInfo, sourceProgramNumber)
                 End If
                 Me.setCopyDataRowValue(frmSpliceProgram.copyDataInfo, programNumberList, sCopyColumnName)
                 ' Data types, formats and tooltips are applied again only after the copied values

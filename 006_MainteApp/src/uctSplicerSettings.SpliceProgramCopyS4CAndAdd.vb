@@ -26,28 +26,28 @@ Partial Public Class uctSplicerSettings
 
         ' Only the first selected cell counts, so a selection across several columns copies the
         ' left-most one picked first, and an empty selection throws here.
-        Dim cell As Integer = dgv.SelectedCells(0).ColumnIndex
+        Dim sourceColumn As Integer = dgv.SelectedCells(0).ColumnIndex
         ' Fiber Pulling is offered as an ON/OFF choice and Wavelength from the wavelength list, so
         ' both are passed as strings with no min or max.
         frmAddSpliceProgramS4C.copyDataInfo.comboBoxFiberPulling = comboBoxONOFF
         frmAddSpliceProgramS4C.copyDataInfo.comboBoxWavelength = comboBoxWavelengthPlus
 
 #Region "選択Row設定"
-        Dim val As String = ""
+        Dim itemName As String = ""
         Dim max As Integer
 
         ' 書き込み可能なColumnの場合
-        If dgv.Columns(cell).ReadOnly <> True Then
-            key = dgv.Columns(cell).Name
+        If dgv.Columns(sourceColumn).ReadOnly <> True Then
+            key = dgv.Columns(sourceColumn).Name
             For Each row As DataGridViewRow In dgv.Rows
                 ' Column 0 holds the row label, which must match one of the constants above
                 ' exactly. A row whose label cell is Nothing throws here.
-                val = row.Cells(0).Value.ToString
+                itemName = row.Cells(0).Value.ToString
                 ' An empty cell in the source column is skipped, so its dialog field keeps the
                 ' value it had when the dialog was created.
-                If dgv.Item(cell, row.Index).Value Is Nothing Then
+                If dgv.Item(sourceColumn, row.Index).Value Is Nothing Then
 
-                ElseIf val = PROGRAM_NUMBER Then
+                ElseIf itemName = PROGRAM_NUMBER Then
                     ' The dialog checks the new number against this list, and the same list is
                     ' used again when the copied values are placed in the grid.
                     programNumberList = getProgramNumberList(row)
@@ -57,7 +57,7 @@ Partial Public Class uctSplicerSettings
                     frmAddSpliceProgramS4C.copyDataInfo.nProgramNumberMax = Convert.ToInt32(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                     ' The lower bound is fixed at 151 and does not come from the grid.
                     frmAddSpliceProgramS4C.copyDataInfo.nProgramNumberMin = 151 ' +1済み
-                    copyProgramNumber = dgv.Item(cell, row.Index).Value.ToString
+                    copyProgramNumber = dgv.Item(sourceColumn, row.Index).Value.ToString
                     ' The last grid column holds the highest program number shown so far, and the
                     ' next free number is proposed from it.
                     max = Convert.ToInt32(dgv.Item(dgv.Columns.Count - 1, row.Index).Value)
@@ -70,85 +70,85 @@ Partial Public Class uctSplicerSettings
                     frmAddSpliceProgramS4C.copyDataInfo.sProgramNumberVal = (max + 1).ToString
                     ' The title ends with the row 0 value of the source column, not necessarily
                     ' the Program Number row.
-                    frmAddSpliceProgramS4C.copyDataInfo.sFormTxt = My.Resources.SPLICERSETTINGS_CMS_COPY & COPY_FORM_TITLE & dgv.Item(cell, 0).Value.ToString
-                ElseIf val = NAME_NAME Then
-                    frmAddSpliceProgramS4C.copyDataInfo.sNameNameVal = dgv.Item(cell, row.Index).Value.ToString
+                    frmAddSpliceProgramS4C.copyDataInfo.sFormTxt = My.Resources.SPLICERSETTINGS_CMS_COPY & COPY_FORM_TITLE & dgv.Item(sourceColumn, 0).Value.ToString
+                ElseIf itemName = NAME_NAME Then
+                    frmAddSpliceProgramS4C.copyDataInfo.sNameNameVal = dgv.Item(sourceColumn, row.Index).Value.ToString
                     ' The dialog caps the name at 13 characters.
                     frmAddSpliceProgramS4C.copyDataInfo.nNameNameMax = SPLICE_ID_NAME_MAX
-                ElseIf val = TEMPLATE Then
-                    frmAddSpliceProgramS4C.copyDataInfo.sTemplateVal = dgv.Item(cell, row.Index).Value.ToString
-                ElseIf val = ARC_TIME Then
+                ElseIf itemName = TEMPLATE Then
+                    frmAddSpliceProgramS4C.copyDataInfo.sTemplateVal = dgv.Item(sourceColumn, row.Index).Value.ToString
+                ElseIf itemName = ARC_TIME Then
                     frmAddSpliceProgramS4C.copyDataInfo.nArcTimeMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.nArcTimeMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.sArcTimeVal = dgv.Item(cell, row.Index).Value.ToString
-                ElseIf val = PREFUSION_TIME Then
+                    frmAddSpliceProgramS4C.copyDataInfo.sArcTimeVal = dgv.Item(sourceColumn, row.Index).Value.ToString
+                ElseIf itemName = PREFUSION_TIME Then
                     frmAddSpliceProgramS4C.copyDataInfo.nPrefuseTimeMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.nPrefuseTimeMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.sPrefuseTimeVal = dgv.Item(cell, row.Index).Value.ToString
-                ElseIf val = GAP Then
+                    frmAddSpliceProgramS4C.copyDataInfo.sPrefuseTimeVal = dgv.Item(sourceColumn, row.Index).Value.ToString
+                ElseIf itemName = GAP Then
                     frmAddSpliceProgramS4C.copyDataInfo.nGapMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.nGapMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.sGapVal = dgv.Item(cell, row.Index).Value.ToString
-                ElseIf val = OVERLAP Then
+                    frmAddSpliceProgramS4C.copyDataInfo.sGapVal = dgv.Item(sourceColumn, row.Index).Value.ToString
+                ElseIf itemName = OVERLAP Then
                     frmAddSpliceProgramS4C.copyDataInfo.nOverlapMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.nOverlapMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.sOverlapVal = dgv.Item(cell, row.Index).Value.ToString
-                ElseIf val = ARC_POWER Then
+                    frmAddSpliceProgramS4C.copyDataInfo.sOverlapVal = dgv.Item(sourceColumn, row.Index).Value.ToString
+                ElseIf itemName = ARC_POWER Then
                     ' "Standard" is removed before parsing so that min, max and value can become
                     ' decimals. Any other non-numeric text left over still makes Convert.ToDecimal
                     ' throw.
                     frmAddSpliceProgramS4C.copyDataInfo.nArcPowerMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value.ToString.Replace("Standard", ""))
                     frmAddSpliceProgramS4C.copyDataInfo.nArcPowerMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value.ToString.Replace("Standard", ""))
-                    frmAddSpliceProgramS4C.copyDataInfo.sArcPowerVal = dgv.Item(cell, row.Index).Value.ToString.Replace("Standard", "")
-                ElseIf val = GAPSET_POSITION Then
+                    frmAddSpliceProgramS4C.copyDataInfo.sArcPowerVal = dgv.Item(sourceColumn, row.Index).Value.ToString.Replace("Standard", "")
+                ElseIf itemName = GAPSET_POSITION Then
                     ' Stripped the same way as Arc Power so the text parses.
                     frmAddSpliceProgramS4C.copyDataInfo.nGapsetPositionMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value.ToString.Replace("Standard", ""))
                     frmAddSpliceProgramS4C.copyDataInfo.nGapsetPositionMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value.ToString.Replace("Standard", ""))
-                    frmAddSpliceProgramS4C.copyDataInfo.sGapsetPositionVal = dgv.Item(cell, row.Index).Value.ToString.Replace("Standard", "")
-                ElseIf val = CLEANING_ARC_TIME Then
+                    frmAddSpliceProgramS4C.copyDataInfo.sGapsetPositionVal = dgv.Item(sourceColumn, row.Index).Value.ToString.Replace("Standard", "")
+                ElseIf itemName = CLEANING_ARC_TIME Then
                     frmAddSpliceProgramS4C.copyDataInfo.nCleaningArcTimeMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.nCleaningArcTimeMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.sCleaningArcTimeVal = dgv.Item(cell, row.Index).Value.ToString
-                ElseIf val = REARC_TIME Then
+                    frmAddSpliceProgramS4C.copyDataInfo.sCleaningArcTimeVal = dgv.Item(sourceColumn, row.Index).Value.ToString
+                ElseIf itemName = REARC_TIME Then
                     frmAddSpliceProgramS4C.copyDataInfo.nRearcTimeMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.nRearcTimeMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.sRearcTimeVal = dgv.Item(cell, row.Index).Value.ToString
-                ElseIf val = CLEAVE_ANGLE_LIMIT Then
+                    frmAddSpliceProgramS4C.copyDataInfo.sRearcTimeVal = dgv.Item(sourceColumn, row.Index).Value.ToString
+                ElseIf itemName = CLEAVE_ANGLE_LIMIT Then
                     frmAddSpliceProgramS4C.copyDataInfo.nCleaveAngleLimitMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.nCleaveAngleLimitMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.sCleaveAngleLimitVal = dgv.Item(cell, row.Index).Value.ToString
-                ElseIf val = EST_LOSS_LIMIT Then
+                    frmAddSpliceProgramS4C.copyDataInfo.sCleaveAngleLimitVal = dgv.Item(sourceColumn, row.Index).Value.ToString
+                ElseIf itemName = EST_LOSS_LIMIT Then
                     frmAddSpliceProgramS4C.copyDataInfo.nEstLossLimitMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.nEstLossLimitMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.sEstLossLimitVal = dgv.Item(cell, row.Index).Value.ToString
-                ElseIf val = FIBER_PULLING Then
-                    frmAddSpliceProgramS4C.copyDataInfo.sFiberPullingVal = dgv.Item(cell, row.Index).Value.ToString
-                ElseIf val = FIBER_PULLING_START Then
+                    frmAddSpliceProgramS4C.copyDataInfo.sEstLossLimitVal = dgv.Item(sourceColumn, row.Index).Value.ToString
+                ElseIf itemName = FIBER_PULLING Then
+                    frmAddSpliceProgramS4C.copyDataInfo.sFiberPullingVal = dgv.Item(sourceColumn, row.Index).Value.ToString
+                ElseIf itemName = FIBER_PULLING_START Then
                     frmAddSpliceProgramS4C.copyDataInfo.nFiberPullingStartMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.nFiberPullingStartMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.sFiberPullingStartVal = dgv.Item(cell, row.Index).Value.ToString
-                ElseIf val = FIBER_PULLING_SPEED Then
+                    frmAddSpliceProgramS4C.copyDataInfo.sFiberPullingStartVal = dgv.Item(sourceColumn, row.Index).Value.ToString
+                ElseIf itemName = FIBER_PULLING_SPEED Then
                     frmAddSpliceProgramS4C.copyDataInfo.nFiberPullingSpeedMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.nFiberPullingSpeedMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.sFiberPullingSpeedVal = dgv.Item(cell, row.Index).Value.ToString
-                ElseIf val = FIBER_PULLING_LENGTH Then
+                    frmAddSpliceProgramS4C.copyDataInfo.sFiberPullingSpeedVal = dgv.Item(sourceColumn, row.Index).Value.ToString
+                ElseIf itemName = FIBER_PULLING_LENGTH Then
                     frmAddSpliceProgramS4C.copyDataInfo.nFiberPullingLengthMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.nFiberPullingLengthMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.sFiberPullingLengthVal = dgv.Item(cell, row.Index).Value.ToString
-                ElseIf val = MFD_L Then
+                    frmAddSpliceProgramS4C.copyDataInfo.sFiberPullingLengthVal = dgv.Item(sourceColumn, row.Index).Value.ToString
+                ElseIf itemName = MFD_L Then
                     frmAddSpliceProgramS4C.copyDataInfo.nMFDLMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.nMFDLMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.sMFDLVal = dgv.Item(cell, row.Index).Value.ToString
-                ElseIf val = MFD_R Then
+                    frmAddSpliceProgramS4C.copyDataInfo.sMFDLVal = dgv.Item(sourceColumn, row.Index).Value.ToString
+                ElseIf itemName = MFD_R Then
                     frmAddSpliceProgramS4C.copyDataInfo.nMFDRMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.nMFDRMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.sMFDRVal = dgv.Item(cell, row.Index).Value.ToString
-                ElseIf val = WAVELENGTH Then
-                    frmAddSpliceProgramS4C.copyDataInfo.sWavelengthVal = dgv.Item(cell, row.Index).Value.ToString
-                ElseIf val = MINIMUM_LOSS Then
+                    frmAddSpliceProgramS4C.copyDataInfo.sMFDRVal = dgv.Item(sourceColumn, row.Index).Value.ToString
+                ElseIf itemName = WAVELENGTH Then
+                    frmAddSpliceProgramS4C.copyDataInfo.sWavelengthVal = dgv.Item(sourceColumn, row.Index).Value.ToString
+                ElseIf itemName = MINIMUM_LOSS Then
                     frmAddSpliceProgramS4C.copyDataInfo.nMinimumLossMax = Convert.ToDecimal(dgv.Item(SP_MAX_VALUE_COL_NUM, row.Index).Value)
                     frmAddSpliceProgramS4C.copyDataInfo.nMinimumLossMin = Convert.ToDecimal(dgv.Item(SP_MIN_VALUE_COL_NUM, row.Index).Value)
-                    frmAddSpliceProgramS4C.copyDataInfo.sMinimumLossVal = dgv.Item(cell, row.Index).Value.ToString
+                    frmAddSpliceProgramS4C.copyDataInfo.sMinimumLossVal = dgv.Item(sourceColumn, row.Index).Value.ToString
 
                 End If
             Next

@@ -408,7 +408,7 @@ Partial Public Class uctSplicerSettings
     ''' All four Function dictionaries use this list for TEMPERATURE_UNIT under this exact name. A
     ''' rename must update all four.
     ''' </summary>
-    Dim ccomboBoxTemperatureUnit As String() = New String() _
+    Dim comboBoxTemperatureUnit As String() = New String() _
         {
             TEMP_UNIT_C,
             TEMP_UNIT_F
@@ -528,7 +528,7 @@ Partial Public Class uctSplicerSettings
         },
          {
             TEMPERATURE_UNIT, _
-            ccomboBoxTemperatureUnit
+            comboBoxTemperatureUnit
         },
         {
             HEATER_AUTO_START, _
@@ -612,7 +612,7 @@ Partial Public Class uctSplicerSettings
         },
          {
             TEMPERATURE_UNIT, _
-            ccomboBoxTemperatureUnit
+            comboBoxTemperatureUnit
         },
         {
             HEATER_AUTO_START, _
@@ -704,7 +704,7 @@ Partial Public Class uctSplicerSettings
         },
          {
             TEMPERATURE_UNIT, _
-            ccomboBoxTemperatureUnit
+            comboBoxTemperatureUnit
         },
         {
             FIBER_INSERT_SCREEN, _
@@ -780,7 +780,7 @@ Partial Public Class uctSplicerSettings
         },
          {
             TEMPERATURE_UNIT, _
-            ccomboBoxTemperatureUnit
+            comboBoxTemperatureUnit
         },
         {
             FIBER_INSERT_SCREEN, _

@@ -177,7 +177,7 @@ Public Class uctImageHistory_T72M
             If Not _columnModes Is Nothing And _columnModes.Length > _column Then
                 ' A ColumnModes entry for the current column overrides Mode; Mode only applies to
                 ' columns past the end of the array.
-                _mode = CType(_columnModes(_column), ComparerMode)
+                _mode = _columnModes(_column)
             End If
 
             ' モードに応じた処理（ソート実処理）

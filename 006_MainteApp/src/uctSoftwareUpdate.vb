@@ -247,7 +247,7 @@ Public Class uctSoftwareUpdate
                     showErrMsgbox(frm, e.Error.Message, My.Resources.COMMON_MSG_ERR_CAPTION, e.Error, "uctSoftwareUpdate_3")
                 ElseIf TypeOf e.Error Is Exception Then
                     '予想外のエラーの場合
-                    pbLogWriter.writeError(CType(e.Error, Exception))
+                    pbLogWriter.writeError(e.Error)
                     showErrMsgbox(frm, My.Resources.COMMON_MSG_ERR_UNDEFINED, My.Resources.COMMON_MSG_ERR_CAPTION, e.Error, "uctSoftwareUpdate_4")
                 End If
 

@@ -36,8 +36,7 @@ Public Class uctBase
     Protected Overrides Function ScrollToControl(ByVal activeControl As System.Windows.Forms.Control) As System.Drawing.Point
         ' Returning the current position keeps the scroll where it is when a child control takes
         ' focus, so the view does not jump.
-        Dim result As System.Drawing.Point = Me.AutoScrollPosition
-        Return result
+        Return Me.AutoScrollPosition
     End Function
 
 

@@ -493,11 +493,11 @@ Public Class uctConnectionHistory_T72_Z2C
     End Sub
     Private Function spliceDataPlusRead(ByVal csvPath As String) As List(Of String())
         Dim rtn As New List(Of String())
-        Dim sjisEnc As System.Text.Encoding = Encoding.GetEncoding("UTF-8")
+        Dim utf8Enc As System.Text.Encoding = Encoding.GetEncoding("UTF-8")
 
         'CSVファイルをオープン。
         '２行目以降はすべて表示するため、制限はつけない。
-        Using tfp As New FileIO.TextFieldParser(csvPath, sjisEnc, False)
+        Using tfp As New FileIO.TextFieldParser(csvPath, utf8Enc, False)
             Dim values As String()
 
             tfp.Delimiters = New String() {","}

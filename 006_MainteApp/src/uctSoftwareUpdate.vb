@@ -1750,7 +1750,7 @@ Public Class uctSoftwareUpdate
         'Update.binがない場合は作成(T72Cの1.013の不具合対応)
         'T72Cの1.013→1.014にアップデートする際に、Update.binがない場合1.013をインストールするため、
         'Update.binを空で作成して1.013用のパッケージ更新プログラムを走らせる
-        If nam(2).fver = "1.013" AndAlso Me.frm.is72CMinimal Then
+        If nam(FwType.APP).fver = "1.013" AndAlso Me.frm.is72CMinimal Then
             If U_BIN = "" Then
                 U_BIN = Path.Combine(softwareUpdateDirPath, "Update.bin")
             End If

@@ -223,7 +223,7 @@ Public Class frmConnectionHistoryDetailPlus
         searchLine = "20" & Me.displayInfo.year.ToString().PadLeft(2, "0"c) & "_" & Me.displayInfo.month.ToString().PadLeft(2, "0"c) & "_" & Me.displayInfo.day.ToString().PadLeft(2, "0"c) & "_" & Me.displayInfo.hour.ToString().PadLeft(2, "0"c) & Me.displayInfo.min.ToString().PadLeft(2, "0"c) & Me.displayInfo.sec.ToString().PadLeft(2, "0"c)
         cmdRes = com.doCommand("FL000" & searchLine & "*.jpg", Nothing, Nothing, Nothing, Nothing, "0")
         ' No matching image and a failed listing both return Nothing.
-        If cmdRes.result <> 0 Then
+        If cmdRes.result <> com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
             '画像がない場合はComサービス側でエラーとなる
             Return Nothing
         End If
@@ -278,7 +278,7 @@ Public Class frmConnectionHistoryDetailPlus
 
                         ' A file that fails to download is left out silently, so the list can end
                         ' up empty even when the listing had entries.
-                        If cmdRes.result = 0 Then
+                        If cmdRes.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                             fileInfo = New ImageHistoryInfo
 

@@ -268,7 +268,7 @@ Public Class frmMainteApp
                                 Dim result As clsCmdResInfo = serviceHelper.doCommand(command, Nothing, Nothing, Nothing, Nothing, "0")
                                 ' Result 0 means the splicer still answered, so the link is
                                 ' treated as alive.
-                                If result.result = 0 Then
+                                If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                                     ' コマンドが送信できているのでシリアル通信可能と判断する(HIF-24)
                                     pbLogWriter.writeDebug("コマンド実行が可能なので融着機との接続（COM）をクローズしない")
                                     ' This Return still runs both Finally blocks, so the saved

@@ -692,7 +692,7 @@ Public Class uctApplication
         Dim cmdResInfo As clsCmdResInfo _
             = comServiceHelper.doCommand(cmd)
         ' A result of 1 skips this step without error, and the sequence moves on to the next one.
-        If cmdResInfo.result = 1 Then
+        If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.COM_FILE_NOT_FOUND Then
             Return uploadSplicerSettings
         End If
         checkSerialComResult(cmdResInfo) ' エラーならExceptionが発生
@@ -726,7 +726,7 @@ Public Class uctApplication
 
         Dim cmdResInfo As clsCmdResInfo _
             = comServiceHelper.doCommand(cmd)
-        If cmdResInfo.result = 1 Then
+        If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.COM_FILE_NOT_FOUND Then
             Return uploadSpliceData
         End If
         checkSerialComResult(cmdResInfo) ' エラーならExceptionが発生
@@ -799,7 +799,7 @@ Public Class uctApplication
         ' エラーログを取得する
         Dim cmdResError As clsCmdResInfo _
             = comServiceHelper.doCommand("FT01012")
-        If cmdResError.result = 1 Then
+        If cmdResError.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.COM_FILE_NOT_FOUND Then
             Return uploadErrorLog
         End If
         checkSerialComResult(cmdResError) ' エラーならExceptionが発生
@@ -838,7 +838,7 @@ Public Class uctApplication
         Do Until cmdIndex > 564
             Dim cmdResInfo As clsCmdResInfo = comServiceHelper.doCommand(cmdbaseNmae & cmdIndex.ToString())
 
-            If cmdResInfo.result = 1 OrElse cmdResInfo.result = 8 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.COM_FILE_NOT_FOUND OrElse cmdResInfo.result = 8 Then
                 'スプライスデータ数=0
                 Exit Do
             End If
@@ -1271,7 +1271,7 @@ Public Class uctApplication
         Dim cmd As String = "FT110splicedataPlus.csv"
         Dim cmdResInfo As clsCmdResInfo _
         = comServiceHelper.doCommand(cmd)
-        If cmdResInfo.result = 1 Then
+        If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.COM_FILE_NOT_FOUND Then
             Return uploadSpliceData_T72C_Z2C_old
         End If
         ' A result of 10 means the file does not exist. It returns True with isDt False, so
@@ -1395,7 +1395,7 @@ Public Class uctApplication
         Dim cmd As String = "FT110spliceerrlog.csv"
 
         Dim cmdResError As clsCmdResInfo = comServiceHelper.doCommand(cmd)
-        If cmdResError.result = 1 Then
+        If cmdResError.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.COM_FILE_NOT_FOUND Then
             Return uploadErrorLog_T72C_Z2C
         End If
 

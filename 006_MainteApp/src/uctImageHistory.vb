@@ -656,7 +656,7 @@ Public Class uctImageHistory
                     cmdRes = serialComService.doCommand(cmd_args, Nothing, Nothing, Nothing, Nothing, "0")
                     ' Here a failed transfer skips only that file, while getImageFiles passes
                     ' every result to checkSerialComResult.
-                    If cmdRes.result <> 0 Then
+                    If cmdRes.result <> com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                         Continue For
                     End If
 

@@ -2011,16 +2011,16 @@ Partial Public Class uctMaintenance
         ' Result codes are handled as follows: 0 is success, 2 shows the busy message, 3 the
         ' serial I/O message, and anything else the generic text-send error. Reply bytes are
         ' decoded as Shift-JIS.
-        If result.result = 0 Then
+        If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
             Dim resStr As String = System.Text.Encoding.GetEncoding("shift-jis").GetString(result.resData)
             addCommandLog(txtLogReceiveText, My.Resources.COMMAND_MSG_INFO_RESULT + resStr)
 
-        ElseIf result.result = 2 Then
+        ElseIf result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.FUSION_SPLICER_STATUS_BUSY Then
             addCommandLog(txtLogReceiveText, My.Resources.COMMAND_MSG_INFO_ERROR + result.errMsg)
             Dim errMsg As String = My.Resources.COMMON_MSG_ERR_FUSION_SPLICER_STATUS_BUSY
             modUtil.showErrMsgbox(frm, errMsg, My.Resources.COMMON_MSG_ERR_CAPTION, New clsMainteAppException(errMsg), "")
 
-        ElseIf result.result = 3 Then
+        ElseIf result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.SERIAL_COM_IO_ERROR Then
             addCommandLog(txtLogReceiveText, My.Resources.COMMAND_MSG_INFO_ERROR + result.errMsg)
             Dim errMsg As String = My.Resources.COMMON_MSG_ERR_SERIAL_COM_IO_ERROR
             modUtil.showErrMsgbox(frm, errMsg, My.Resources.COMMON_MSG_ERR_CAPTION, New clsMainteAppException(errMsg), "")
@@ -2104,16 +2104,16 @@ Partial Public Class uctMaintenance
 
         ' This uses the same code mapping as text sending, except that other codes show the
         ' file-send error.
-        If result.result = 0 Then
+        If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
             Dim resStr As String = System.Text.Encoding.GetEncoding("shift-jis").GetString(result.resData)
             addCommandLog(txtLogSendFile, My.Resources.COMMAND_MSG_INFO_RESULT + resStr)
 
-        ElseIf result.result = 2 Then
+        ElseIf result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.FUSION_SPLICER_STATUS_BUSY Then
             addCommandLog(txtLogSendFile, My.Resources.COMMAND_MSG_INFO_ERROR + result.errMsg)
             Dim errMsg As String = My.Resources.COMMON_MSG_ERR_FUSION_SPLICER_STATUS_BUSY
             modUtil.showErrMsgbox(frm, errMsg, My.Resources.COMMON_MSG_ERR_CAPTION, New clsMainteAppException(errMsg), "")
 
-        ElseIf result.result = 3 Then
+        ElseIf result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.SERIAL_COM_IO_ERROR Then
             addCommandLog(txtLogSendFile, My.Resources.COMMAND_MSG_INFO_ERROR + result.errMsg)
             Dim errMsg As String = My.Resources.COMMON_MSG_ERR_SERIAL_COM_IO_ERROR
             modUtil.showErrMsgbox(frm, errMsg, My.Resources.COMMON_MSG_ERR_CAPTION, New clsMainteAppException(errMsg), "")
@@ -2162,7 +2162,7 @@ Partial Public Class uctMaintenance
 
         ' Only binary receive handles code 1, as file-not-found, and it logs the reply text under
         ' the result prefix.
-        If result.result = 0 Then
+        If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
             ' After logging, the upload question is asked only when canCenterService() returns
             ' True, because AndAlso skips the dialog otherwise. The upload happens only on Yes.
             Dim resStr As String = result.resText
@@ -2174,17 +2174,17 @@ Partial Public Class uctMaintenance
                 addCommandLog(txtLogReceiveBinary, My.Resources.COMMAND_MSG_INFO_BINARY_RECEIVE_CLIENT_INFO & Path.GetFileName(result.resFileName) & vbCrLf)
             End If
 
-        ElseIf result.result = 2 Then
+        ElseIf result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.FUSION_SPLICER_STATUS_BUSY Then
             addCommandLog(txtLogReceiveBinary, My.Resources.COMMAND_MSG_INFO_ERROR + result.errMsg)
             Dim errMsg As String = My.Resources.COMMON_MSG_ERR_FUSION_SPLICER_STATUS_BUSY
             modUtil.showErrMsgbox(frm, errMsg, My.Resources.COMMON_MSG_ERR_CAPTION, New clsMainteAppException(errMsg), "")
 
-        ElseIf result.result = 3 Then
+        ElseIf result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.SERIAL_COM_IO_ERROR Then
             addCommandLog(txtLogReceiveBinary, My.Resources.COMMAND_MSG_INFO_ERROR + result.errMsg)
             Dim errMsg As String = My.Resources.COMMON_MSG_ERR_SERIAL_COM_IO_ERROR
             modUtil.showErrMsgbox(frm, errMsg, My.Resources.COMMON_MSG_ERR_CAPTION, New clsMainteAppException(errMsg), "")
 
-        ElseIf result.result = 1 Then
+        ElseIf result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.COM_FILE_NOT_FOUND Then
             addCommandLog(txtLogReceiveBinary, My.Resources.COMMAND_MSG_INFO_RESULT + result.resText)
             Dim errMsg As String = My.Resources.COMMON_MSG_ERR_SERIAL_COM_FILE_NOT_FOUND
             modUtil.showErrMsgbox(frm, errMsg, My.Resources.COMMON_MSG_ERR_CAPTION, New clsMainteAppException(errMsg), "")

@@ -3324,7 +3324,7 @@ Public Class uctSoftwareUpdate
                 Dim resultModel As com_service.clsCmdResInfo = comServiceHelper.doCommand(command, Nothing, Nothing, Nothing, Nothing, "0")
                 If watch.ElapsedMilliseconds > 30000 Then '30s経過でタイムアウト
                     Exit Do
-                ElseIf resultModel.result = 0 Then
+                ElseIf resultModel.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                     retBool = True
                     Exit Do
                 End If
@@ -3387,7 +3387,7 @@ Public Class uctSoftwareUpdate
 
             tempfile = infoModel.resFileName
 
-            If infoModel.result = 0 Then
+            If infoModel.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 Dim data As com_service.clsAnalyzeBinaryForSplicerAlvaria.clsSplicerAlvariaDataInfo =
                     binLoader.analyze(infoModel.resData, True)
 
@@ -4355,22 +4355,22 @@ Public Class uctSoftwareUpdate
 
     Protected Sub checkSerialComResult_forSoftwareUpdate(ByVal result As com_service.clsCmdResInfo)
         '通信エラーなし true
-        If result.result = 0 Then
+        If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
             Return
         End If
 
         '融着機ステータス異常（年.5以降）true
-        If result.result = 2 Then
+        If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.FUSION_SPLICER_STATUS_BUSY Then
             Throw New clsMainteAppException(My.Resources.COMMON_MSG_ERR_FUSION_SPLICER_STATUS_BUSY_SOFTWAREUPDATE)
         End If
 
         'シリアルポートI/Oエラーtrue
-        If result.result = 3 Then
+        If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.SERIAL_COM_IO_ERROR Then
             Throw New clsMainteAppException(My.Resources.COMMON_MSG_ERR_SERIAL_COM_IO_ERROR_SOFTWAREUPDATE)
         End If
 
         'シリアルポートタイムアウトエラーtrue
-        If result.result = 7 Then
+        If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.SERIAL_COM_TIMEOUT Then
             Throw New clsMainteAppException(My.Resources.COMMON_MSG_ERR_SERIAL_COM_TIMEOUT_SOFTWAREUPDATE) 'タイムアウトは応答なし
         End If
 

@@ -66,7 +66,7 @@ Public Class frmConnectionHistoryDetail_T72M
 
         '各部の名称が入ったLine[0]と各部の値が入ったLine[1]
         If (IsNothing(conHistory.displayDataList)) OrElse _
-            (CInt(conHistory.displayDataList.Count) - 1) < 2 Then
+            (conHistory.displayDataList.Count - 1) < 2 Then
             '表示可能な変数がみつかりません
             Throw New clsMainteAppException(My.Resources.COMMON_MSG_ERR_UNDEFINED & " splice data(3)")
         End If
@@ -151,7 +151,7 @@ Public Class frmConnectionHistoryDetail_T72M
                 Dim cntCmdSkip As Boolean = False
                 ' Columns 42 to 45 are added only when the name line reaches index 45. For
                 ' example, a length of 46 gives 46 - 1 = 45, which is true.
-                If CInt(arrVarNames.Length - 1) >= 45 Then
+                If arrVarNames.Length - 1 >= 45 Then
                     cntCmdSkip = True
                 End If
 

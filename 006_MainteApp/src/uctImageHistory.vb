@@ -721,8 +721,8 @@ Public Class uctImageHistory
         Dim strData As String = ""
         ' Uses decimal units. 1,500,000 gives "1.5 MB", 1,000 gives "1.0 KB", and 999 gives "999
         ' B". The decimal separator follows the current culture.
-        Dim ddataMB As Double = CDbl(data / CDbl(1000000))
-        Dim ddataKB As Double = CDbl(data / CDbl(1000))
+        Dim ddataMB As Double = data / 1000000
+        Dim ddataKB As Double = data / 1000
 
         If ddataMB >= 1 Then
             strData = ddataMB.ToString("0.0") & " MB"

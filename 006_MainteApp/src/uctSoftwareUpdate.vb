@@ -911,8 +911,8 @@ Public Class uctSoftwareUpdate
                                 "fonts_temp.nand.squashfs",
                                 "Update.bin"}
 
-        Dim _c As com_service.clsCmdResInfo = Nothing
-        Dim _s As String = ""
+        Dim updateCmdRes As com_service.clsCmdResInfo = Nothing
+        Dim updateReply As String = ""
 
         ' 初期化
         Dim nam() As FwProperty
@@ -1309,13 +1309,13 @@ Public Class uctSoftwareUpdate
             '追加:(2016/03/30)
             System.Threading.Thread.Sleep(settingInfoAccessHelper.getFixedMainteAppInfo.commandInterval)
 
-            _c = comServiceHelper.doCommand("PU00000", Nothing, Nothing, Nothing, Nothing, "0")
-            checkSerialComResult(_c)
+            updateCmdRes = comServiceHelper.doCommand("PU00000", Nothing, Nothing, Nothing, Nothing, "0")
+            checkSerialComResult(updateCmdRes)
 
-            _s = _c.resText.Replace(vbCr, "").Replace(vbLf, "").Replace(" ", "")
+            updateReply = updateCmdRes.resText.Replace(vbCr, "").Replace(vbLf, "").Replace(" ", "")
 
             '応答が"PU00E00"のレスポンスの場合は成功の可能性大
-            If Not _s.StartsWith("PU00E00") Then
+            If Not updateReply.StartsWith("PU00E00") Then
 
                 'KERNEL,RFS,APPの内いずれかがレスポンス対象の可能性がある
                 'K:0 R:0 A:0 U-BOOT:0 -> lst=PU00E00000000BU010 ノーマルパターン(00)
@@ -1324,31 +1324,31 @@ Public Class uctSoftwareUpdate
 
             End If
 
-            _s = _s.Substring(_s.IndexOf(":") + 1)
+            updateReply = updateReply.Substring(updateReply.IndexOf(":") + 1)
 
             'BU010専用変数
             Dim _bu010 As Boolean = False
 
             If nam(FwType.KERNEL).flgInstall Then
 
-                nam(FwType.KERNEL).kekka = _s.Substring(_s.Length - 1, 1)
+                nam(FwType.KERNEL).kekka = updateReply.Substring(updateReply.Length - 1, 1)
 
             End If
 
             If nam(FwType.RFS).flgInstall Then
-                nam(FwType.RFS).kekka = _s.Substring(_s.Length - 2, 1)
+                nam(FwType.RFS).kekka = updateReply.Substring(updateReply.Length - 2, 1)
             End If
 
             If nam(FwType.APP).flgInstall Then
-                nam(FwType.APP).kekka = _s.Substring(_s.Length - 3, 1)
+                nam(FwType.APP).kekka = updateReply.Substring(updateReply.Length - 3, 1)
             End If
 
             If nam(FwType.FONT).flgInstall Then
-                nam(FwType.FONT).kekka = _s.Substring(_s.Length - 4, 1)
+                nam(FwType.FONT).kekka = updateReply.Substring(updateReply.Length - 4, 1)
             End If
 
             If nam(FwType.UBOOT).flgInstall Then
-                nam(FwType.UBOOT).kekka = _s.Substring(_s.Length - 7, 1)
+                nam(FwType.UBOOT).kekka = updateReply.Substring(updateReply.Length - 7, 1)
             End If
 
             'アップデートの結果を確認
@@ -1357,7 +1357,7 @@ Public Class uctSoftwareUpdate
                 If nam(i).kekka <> "1" Then
 
                     '0:起動後毎回再起動 (REBOOT)
-                    pbLogWriter.writeWarning("FwUpdate(S4C) : The update failed.[" & _s & "]")
+                    pbLogWriter.writeWarning("FwUpdate(S4C) : The update failed.[" & updateReply & "]")
                     Throw New clsMainteAppException(My.Resources.SOFTWAREUPDATE_MSG_ERR_UPDATE)
 
                 End If
@@ -1413,8 +1413,8 @@ Public Class uctSoftwareUpdate
                                 "", '★T72C拡張フォント対応
                                 "Update.bin"}
 
-        Dim _c As com_service.clsCmdResInfo = Nothing
-        Dim lst1 As String = ""
+        Dim updateCmdRes As com_service.clsCmdResInfo = Nothing
+        Dim updateReply As String = ""
 
         ' 初期化
         Dim nam() As FwProperty
@@ -1828,16 +1828,16 @@ Public Class uctSoftwareUpdate
 
             If flg_t72c_ver1013_update Then
                 '1.013から1.014へのアップデートはPU00000ではなくPU00003を送信して1.013用のパッケージ更新を走らせる(T72C向け)
-                _c = comServiceHelper.doCommand("PU00003", Nothing, Nothing, Nothing, Nothing, "0")
+                updateCmdRes = comServiceHelper.doCommand("PU00003", Nothing, Nothing, Nothing, Nothing, "0")
             Else
-                _c = comServiceHelper.doCommand("PU00000", Nothing, Nothing, Nothing, Nothing, "0")
+                updateCmdRes = comServiceHelper.doCommand("PU00000", Nothing, Nothing, Nothing, Nothing, "0")
             End If
-            checkSerialComResult_forSoftwareUpdate(_c)
+            checkSerialComResult_forSoftwareUpdate(updateCmdRes)
 
-            lst1 = _c.resText.Replace(vbCr, "").Replace(vbLf, "").Replace(" ", "")
+            updateReply = updateCmdRes.resText.Replace(vbCr, "").Replace(vbLf, "").Replace(" ", "")
 
             '応答が"PU00E00"のレスポンスの場合は成功の可能性大
-            If Not lst1.StartsWith("PU00E00") Then
+            If Not updateReply.StartsWith("PU00E00") Then
 
                 'KERNEL,RFS,APPの内いずれかがレスポンス対象の可能性がある
                 'K:0 R:0 A:0 U-BOOT:0 -> lst=PU00E00000000BU010 ノーマルパターン(00)
@@ -1846,31 +1846,31 @@ Public Class uctSoftwareUpdate
 
             End If
 
-            lst1 = lst1.Substring(lst1.IndexOf(":") + 1)
+            updateReply = updateReply.Substring(updateReply.IndexOf(":") + 1)
 
             'BU010専用変数
             Dim _bu010 As Boolean = False
 
             If nam(FwType.KERNEL).flgInstall Then
 
-                nam(FwType.KERNEL).kekka = lst1.Substring(lst1.Length - 1, 1)
+                nam(FwType.KERNEL).kekka = updateReply.Substring(updateReply.Length - 1, 1)
 
             End If
 
             If nam(FwType.RFS).flgInstall Then
-                nam(FwType.RFS).kekka = lst1.Substring(lst1.Length - 2, 1)
+                nam(FwType.RFS).kekka = updateReply.Substring(updateReply.Length - 2, 1)
             End If
 
             If nam(FwType.APP).flgInstall Then
-                nam(FwType.APP).kekka = lst1.Substring(lst1.Length - 3, 1)
+                nam(FwType.APP).kekka = updateReply.Substring(updateReply.Length - 3, 1)
             End If
 
             If nam(FwType.FONT).flgInstall Then
-                nam(FwType.FONT).kekka = lst1.Substring(lst1.Length - 4, 1)
+                nam(FwType.FONT).kekka = updateReply.Substring(updateReply.Length - 4, 1)
             End If
 
             If nam(FwType.UBOOT).flgInstall Then
-                nam(FwType.UBOOT).kekka = lst1.Substring(lst1.Length - 7, 1)
+                nam(FwType.UBOOT).kekka = updateReply.Substring(updateReply.Length - 7, 1)
             End If
 
             '1.013から1.014へのアップデート時はPU00000ではなくPU00003を送信してCPパッケージ更新を走らせるため、チェックを分ける
@@ -1878,7 +1878,7 @@ Public Class uctSoftwareUpdate
             If flg_t72c_ver1013_update Then
                 If nam(FwType.APP).kekka <> "1" Then
                     '0:起動後毎回再起動 (REBOOT)
-                    pbLogWriter.writeWarning("FwUpdate(T72C) : The update failed.[" & lst1 & "]")
+                    pbLogWriter.writeWarning("FwUpdate(T72C) : The update failed.[" & updateReply & "]")
                     Throw New clsMainteAppException(My.Resources.SOFTWAREUPDATE_MSG_ERR_UPDATE)
                 End If
             Else
@@ -1888,7 +1888,7 @@ Public Class uctSoftwareUpdate
                     If nam(i).kekka <> "1" Then
 
                         '0:起動後毎回再起動 (REBOOT)
-                        pbLogWriter.writeWarning("FwUpdate(T72C) : The update failed.[" & lst1 & "]")
+                        pbLogWriter.writeWarning("FwUpdate(T72C) : The update failed.[" & updateReply & "]")
                         Throw New clsMainteAppException(My.Resources.SOFTWAREUPDATE_MSG_ERR_UPDATE)
 
                     End If

@@ -567,12 +567,12 @@ Public Class frmConnectionHistoryDetail_T72_Z2C
 
             Dim nowFile As String = System.IO.Path.Combine(imageDir, imageList(llFiles))
 
-            Dim zz As New System.Text.StringBuilder(imageList(llFiles))
+            Dim pairNameBuilder As New System.Text.StringBuilder(imageList(llFiles))
             ' Only the last "_x." or "_y." is swapped: the range starts at that index and spans 3
             ' characters, which works because both markers have the same length. For example,
             ' "a_x.b_x.jpg" gives "a_x.b_y.jpg".
-            Dim ziFile As String = zz.Replace(q_str, c_str, imageList(llFiles).LastIndexOf(q_str), c_str.Length).ToString
-            Dim zyFile As String = System.IO.Path.Combine(imageDir, ziFile)
+            Dim pairFileName As String = pairNameBuilder.Replace(q_str, c_str, imageList(llFiles).LastIndexOf(q_str), c_str.Length).ToString
+            Dim pairFilePath As String = System.IO.Path.Combine(imageDir, pairFileName)
 
             ' もう読み込み済？
             Dim moveOn As Boolean = True
@@ -591,9 +591,9 @@ Public Class frmConnectionHistoryDetail_T72_Z2C
             Dim isPair As Boolean = True
             ' imageList holds bare names here, while imageFileList holds full paths. A partner
             ' that is already used elsewhere leaves this entry unpaired.
-            If imageList.Contains(ziFile) Then
+            If imageList.Contains(pairFileName) Then
                 For [iF] = 0 To imageFileList.Count - 1
-                    If imageFileList([iF]).fileName_X = zyFile OrElse imageFileList([iF]).fileName_Y = zyFile Then
+                    If imageFileList([iF]).fileName_X = pairFilePath OrElse imageFileList([iF]).fileName_Y = pairFilePath Then
                         ' ペア存在しない
                         isPair = False
                         Exit For
@@ -609,12 +609,12 @@ Public Class frmConnectionHistoryDetail_T72_Z2C
             If q_str = x_str Then
                 imageData.fileName_X = nowFile
                 If isPair = True Then
-                    imageData.fileName_Y = zyFile
+                    imageData.fileName_Y = pairFilePath
                 End If
             Else
                 imageData.fileName_Y = nowFile
                 If isPair = True Then
-                    imageData.fileName_X = zyFile
+                    imageData.fileName_X = pairFilePath
                 End If
             End If
 

@@ -996,7 +996,7 @@ Public Class uctSoftwareUpdate
         Next
 
         'アップデートリストからu-bootバージョン情報を取得
-        Dim uverbat As String = modIniFile.readIniFile(U_LIST, "UPD_U_BOOT", "APP_VER")
+        Dim ubootAppVersionsText As String = modIniFile.readIniFile(U_LIST, "UPD_U_BOOT", "APP_VER")
 
         'アップデートバージョンのチェック
         addSoftwareUpdateLog(My.Resources.SOFTWAREUPDATE_MSG_INFO_SOFTWARE_UPDATE_CHECK_VERSION)
@@ -1087,10 +1087,10 @@ Public Class uctSoftwareUpdate
 
         Else
 
-            Dim amarr As String() = Split(uverbat, ",")
-            If amarr.Length > 0 Then
+            Dim ubootAppVersions As String() = Split(ubootAppVersionsText, ",")
+            If ubootAppVersions.Length > 0 Then
 
-                For Each chkstr As String In amarr
+                For Each chkstr As String In ubootAppVersions
 
                     If chkstr = nam(FwType.APP).fver Then
 

@@ -1951,8 +1951,6 @@ Partial Public Class uctMaintenance
         Dim ds As DataSet = New DataSet()  'データセットの宣言
         Dim dt As DataTable = New DataTable() 'データテーブルの宣言
 
-        Dim what As Integer = 0
-
         'カラム作製
         dt.Columns.Add(SERIES_NAME_LINE, Type.GetType("System.Int32"))
         dt.Columns.Add(SERIES_NAME_LUMINANCE, Type.GetType("System.Int32"))

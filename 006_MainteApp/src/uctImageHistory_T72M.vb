@@ -883,14 +883,14 @@ Public Class uctImageHistory_T72M
             pbLogWriter.writeDebug("Cancel(3)")
             Return Nothing
         End If
-        Dim resStr As com_service.clsCmdResInfo = imgComm.doCommand("FL000splice_cap", Nothing, Nothing, Nothing, Nothing, "0")
-        checkSerialComResult(resStr)
+        Dim cmdRes As com_service.clsCmdResInfo = imgComm.doCommand("FL000splice_cap", Nothing, Nothing, Nothing, Nothing, "0")
+        checkSerialComResult(cmdRes)
 
         Dim resImgFiles As com_service.clsCmdResInfo = imgComm.doCommand("FL000splice_cap/*/*/*/*", Nothing, Nothing, Nothing, Nothing, "0")
         checkSerialComResult(resImgFiles)
         ' Both listings are joined and split on CRLF; FLE00 lines are skipped in both passes
         ' below.
-        Dim resStrs() As String = Split(resStr.resText & resImgFiles.resText, vbCrLf)
+        Dim resStrs() As String = Split(cmdRes.resText & resImgFiles.resText, vbCrLf)
         'ファイルパスの文字列をスペースで分解するための正規表現オブジェクト
         Dim sp As New Regex("\s+")
 
@@ -944,13 +944,13 @@ Public Class uctImageHistory_T72M
                 Dim command_110 As String = "FT110splice_cap/" + viewFilePath(8)
 
                 '画像元ファイルの取得FT110を実行
-                resStr = imgComm.doCommand(command_110, Nothing, Nothing, Nothing, Nothing, "0")
-                checkSerialComResult(resStr)
-                imageFilePath = Path.Combine(settingInfoAccessHelper.getFixedMainteAppInfo.tempFolderPath, resStr.resFileName)
+                cmdRes = imgComm.doCommand(command_110, Nothing, Nothing, Nothing, Nothing, "0")
+                checkSerialComResult(cmdRes)
+                imageFilePath = Path.Combine(settingInfoAccessHelper.getFixedMainteAppInfo.tempFolderPath, cmdRes.resFileName)
                 Dim creationInfo As New ImageHistoryInfo()
                 ' fileName is the local downloaded copy, while fileSize comes from the device
                 ' listing, not from the local file.
-                creationInfo.fileName = Path.Combine(settingInfoAccessHelper.getFixedMainteAppInfo.tempFolderPath, resStr.resFileName)
+                creationInfo.fileName = Path.Combine(settingInfoAccessHelper.getFixedMainteAppInfo.tempFolderPath, cmdRes.resFileName)
                 creationInfo.fileSize = Convert.ToInt32(viewFilePath(4))
                 Dim splitFileName() As String = Path.GetFileName(viewFilePath(8)).Split(CChar("_"))
                 '日付部分をDateTime型にパース作成する

@@ -342,10 +342,10 @@ Public Class uctConnectionHistory
             column.SortMode = DataGridViewColumnSortMode.NotSortable
         Next
 
-        Dim clsAnalyzeBinaryForSplicedataBin As New clsAnalyzeBinaryForSplicedataBin()
+        Dim splicedataInfoAnalyzer As New clsAnalyzeBinaryForSplicedataBin()
         ' The byte order comes from the serial settings and is passed to the parser so multi-byte
         ' fields read correctly.
-        Dim splicedataBinInfoList As List(Of clsAnalyzeBinaryForSplicedataBin.clsSplicedataBinInfo) = clsAnalyzeBinaryForSplicedataBin.analyze(binaryData, settingInfoAccessHelper.getSerialComSettingInfo.isLittleEndian)
+        Dim splicedataBinInfoList As List(Of clsAnalyzeBinaryForSplicedataBin.clsSplicedataBinInfo) = splicedataInfoAnalyzer.analyze(binaryData, settingInfoAccessHelper.getSerialComSettingInfo.isLittleEndian)
 
         Dim _clsSpliceDataLogic As New clsSpliceDataLogic()
         ' The language is passed so the display strings are built for the current setting.
@@ -402,8 +402,8 @@ Public Class uctConnectionHistory
             column.SortMode = DataGridViewColumnSortMode.NotSortable
         Next
 
-        Dim clsAnalyzeBinaryForSplicedataBin As New clsAnalyzeBinaryForSplicedataBinMass()
-        Dim splicedataBinInfoList As List(Of clsAnalyzeBinaryForSplicedataBinMass.clsSplicedataBinInfo) = clsAnalyzeBinaryForSplicedataBin.analyze(binaryData, settingInfoAccessHelper.getSerialComSettingInfo.isLittleEndian)
+        Dim splicedataInfoAnalyzerMass As New clsAnalyzeBinaryForSplicedataBinMass()
+        Dim splicedataBinInfoList As List(Of clsAnalyzeBinaryForSplicedataBinMass.clsSplicedataBinInfo) = splicedataInfoAnalyzerMass.analyze(binaryData, settingInfoAccessHelper.getSerialComSettingInfo.isLittleEndian)
 
         Dim _clsSpliceDataLogic As New clsSpliceDataLogic()
         displayInfoListForMass = _clsSpliceDataLogic.getDisplayInfoForMass(splicedataBinInfoList, settingInfoAccessHelper.getFixedMainteAppInfo.language)
@@ -451,8 +451,8 @@ Public Class uctConnectionHistory
             column.SortMode = DataGridViewColumnSortMode.NotSortable
         Next
 
-        Dim clsAnalyzeBinaryForSplicedataBin As New clsAnalyzeBinaryForSplicedataBinPlus()
-        Dim splicedataBinInfoList As List(Of clsAnalyzeBinaryForSplicedataBinPlus.clsSplicedataBinInfo) = clsAnalyzeBinaryForSplicedataBin.analyze(binaryData, settingInfoAccessHelper.getSerialComSettingInfo.isLittleEndian)
+        Dim splicedataInfoAnalyzerPlus As New clsAnalyzeBinaryForSplicedataBinPlus()
+        Dim splicedataBinInfoList As List(Of clsAnalyzeBinaryForSplicedataBinPlus.clsSplicedataBinInfo) = splicedataInfoAnalyzerPlus.analyze(binaryData, settingInfoAccessHelper.getSerialComSettingInfo.isLittleEndian)
 
         Dim _clsSpliceDataLogic As New clsSpliceDataLogic()
         displayInfoListForPlus = _clsSpliceDataLogic.getDisplayInfoForPlus(splicedataBinInfoList, settingInfoAccessHelper.getFixedMainteAppInfo.language)
@@ -505,8 +505,8 @@ Public Class uctConnectionHistory
             column.SortMode = DataGridViewColumnSortMode.NotSortable
         Next
 
-        Dim clsAnalyzeBinaryForSplicedataBin As New clsAnalyzeBinaryForSplicedataBinPlus()
-        Dim splicedataBinInfoList As List(Of clsAnalyzeBinaryForSplicedataBinPlus.clsSplicedataBinInfo) = clsAnalyzeBinaryForSplicedataBin.analyze(binaryData, settingInfoAccessHelper.getSerialComSettingInfo.isLittleEndian)
+        Dim splicedataInfoAnalyzerPlus As New clsAnalyzeBinaryForSplicedataBinPlus()
+        Dim splicedataBinInfoList As List(Of clsAnalyzeBinaryForSplicedataBinPlus.clsSplicedataBinInfo) = splicedataInfoAnalyzerPlus.analyze(binaryData, settingInfoAccessHelper.getSerialComSettingInfo.isLittleEndian)
 
         Dim _clsSpliceDataLogic As New clsSpliceDataLogic()
         displayInfoListForPlus = _clsSpliceDataLogic.getDisplayInfoForPlus(splicedataBinInfoList, settingInfoAccessHelper.getFixedMainteAppInfo.language)

@@ -1371,8 +1371,8 @@ Public Class uctSoftwareUpdate
             pbLogWriter.writeDebug("FwUpdate(S4C) : ALL updated")
 
             'UIから求める為STUZですべてのファイルを封止する
-            Dim _c_serial As New com_service.clsComFusionSplicer(Nothing)
-            _c_serial.close()
+            Dim comFusionSplicer As New com_service.clsComFusionSplicer(Nothing)
+            comFusionSplicer.close()
 
         End If
 
@@ -1903,8 +1903,8 @@ Public Class uctSoftwareUpdate
             pbLogWriter.writeDebug("FwUpdate(T72C) : ALL updated")
 
             'UIから求める為STUZですべてのファイルを封止する
-            Dim _c_serial As New com_service.clsComFusionSplicer(Nothing)
-            _c_serial.close()
+            Dim comFusionSplicer As New com_service.clsComFusionSplicer(Nothing)
+            comFusionSplicer.close()
 
         End If
 
@@ -1931,8 +1931,8 @@ Public Class uctSoftwareUpdate
 
     Private Sub sendCommandFT10_s4ct72c(ByVal sendFile As String, ByVal workDir As String, Optional ByVal sendDrive As String = "0")
         '★T72C,S4Cで共用かつ繰り返しFT10送信処理
-        Dim _c As com_service.clsCmdResInfo = Nothing
-        Dim _s As String = ""
+        Dim sendCmdRes As com_service.clsCmdResInfo = Nothing
+        Dim sendReply As String = ""
 
         System.Threading.Thread.Sleep(settingInfoAccessHelper.getFixedMainteAppInfo.commandInterval)
 
@@ -1940,26 +1940,26 @@ Public Class uctSoftwareUpdate
 
             commonLogic.sendDummyCommand()
             System.Threading.Thread.Sleep(settingInfoAccessHelper.getFixedMainteAppInfo.commandInterval)
-            _c = comServiceHelper.doCommand("FT10", sendFile, workDir, Nothing, Nothing, sendDrive)
+            sendCmdRes = comServiceHelper.doCommand("FT10", sendFile, workDir, Nothing, Nothing, sendDrive)
 
-            checkSerialComResult_forSoftwareUpdate(_c)
-            _s = _c.resText.Replace(vbCr, "").Replace(vbLf, "").Replace(" ", "")
+            checkSerialComResult_forSoftwareUpdate(sendCmdRes)
+            sendReply = sendCmdRes.resText.Replace(vbCr, "").Replace(vbLf, "").Replace(" ", "")
 
-            If _s.StartsWith("FT10E00") Then
-                pbLogWriter.writeDebug("Send " & sendFile & " count=" & (i + 1) & " resText=" & _s)
+            If sendReply.StartsWith("FT10E00") Then
+                pbLogWriter.writeDebug("Send " & sendFile & " count=" & (i + 1) & " resText=" & sendReply)
                 Exit For
-            ElseIf _s.StartsWith("FT10E99") Then
-                pbLogWriter.writeInfomation("Send " & sendFile & " count=" & (i + 1) & " resText=" & _s)
+            ElseIf sendReply.StartsWith("FT10E99") Then
+                pbLogWriter.writeInfomation("Send " & sendFile & " count=" & (i + 1) & " resText=" & sendReply)
                 System.Threading.Thread.Sleep(1000)
             Else
-                pbLogWriter.writeDebug("Send " & sendFile & " count=" & (i + 1) & " resText=" & _s)
+                pbLogWriter.writeDebug("Send " & sendFile & " count=" & (i + 1) & " resText=" & sendReply)
                 Exit For
             End If
 
         Next
 
         'EComを除き更新失敗
-        If Not _s.StartsWith("FT10E00") Then
+        If Not sendReply.StartsWith("FT10E00") Then
 
             Throw New clsMainteAppException(My.Resources.COMMON_MSG_ERR_SERIAL_COM_SOFTWAREUPDATE.Replace("XX", ERR_NO_5))
 
@@ -2182,8 +2182,8 @@ Public Class uctSoftwareUpdate
             checkSerialComResult_forSoftwareUpdate(resultComService) 'PO00Eの場合、正常応答の場合もあるため
 
             ' 融着機ポートの解放 切断処理
-            Dim _c As New com_service.clsComFusionSplicer(Nothing)
-            _c.close()
+            Dim comFusionSplicer As New com_service.clsComFusionSplicer(Nothing)
+            comFusionSplicer.close()
 
         End If
 
@@ -2575,8 +2575,8 @@ Public Class uctSoftwareUpdate
         checkSerialComResult(versionModel)
 
         ' 融着機ポートの解放 切断処理(2015/02/23)
-        Dim _c As New com_service.clsComFusionSplicer(Nothing)
-        _c.close()
+        Dim comFusionSplicer As New com_service.clsComFusionSplicer(Nothing)
+        comFusionSplicer.close()
 
     End Sub
 

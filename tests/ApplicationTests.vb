@@ -134,7 +134,7 @@ Public Class ApplicationTests
                 Assert.Equal(Enumerable.Repeat("/coop/ClientInfo", 4), peer.Paths)
                 Assert.Contains("spliceprogramPlus.csv", posted(peer, 0))
                 Assert.Contains("SM AUTO", posted(peer, 0))
-                Assert.Contains(vbLf & "15/12/2026,10:00,Normal,100,SM AUTO,", posted(peer, 1).Replace(vbCr, ""))
+                Assert.Contains(vbLf & Today.ToString("dd/MM/yyyy") & ",10:00,Normal,100,SM AUTO,", posted(peer, 1).Replace(vbCr, ""))
                 Assert.Contains(vbLf & "02/01/2024 10:07:05,1081" & vbLf & "03/01/2024 11:20:41,2010" & vbLf, posted(peer, 2).Replace(vbCr, ""))
                 Assert.Contains("Images.zip", posted(peer, 3))
                 Assert.NotEmpty(zipEntries(posted(peer, 3)).Where(Function(n) n.EndsWith(".jpg")))

@@ -13,7 +13,7 @@ Public Class clsAnalyzeBinaryForSplicedataBin
     ''' <returns>解析（分割）結果リスト</returns>
     Public Function analyze(binaryData As Byte(), Optional isLittleEndian As Boolean = True) As List(Of clsSplicedataBinInfo)
         '行数(94バイトで1行)
-        Dim count As Integer = CInt(binaryData.Length / 94)
+        Dim count As Integer = binaryData.Length \ 94
         ' idx runs across all records and is never reset. Each pass must advance it by exactly 94
         ' bytes, which is what the increments below add up to. If one pass moves it by any other
         ' amount, every later record is read from the wrong offset.
@@ -21,7 +21,7 @@ Public Class clsAnalyzeBinaryForSplicedataBin
 
         Dim retList As New List(Of clsSplicedataBinInfo)
 
-        ' The record count is the length divided by 94 and passed through CInt, so a 940-byte
+        ' The record count is the length integer-divided by 94, so a 940-byte
         ' buffer gives 10 records. An empty array gives a count of 0, the loop never runs, and an
         ' empty list is returned.
         For i As Integer = 0 To count - 1

@@ -65,7 +65,7 @@ Public Class clsAnalyzeBinaryForSplicedataBinMass
     ''' </summary>
     Public Function analyze(ByVal binaryData As Byte(), Optional ByVal isLittleEndian As Boolean = True) As List(Of clsSplicedataBinInfo)
 
-        Dim counter As Integer = CInt(binaryData.Length / 192)
+        Dim counter As Integer = binaryData.Length \ 192
         Dim pos As Integer = 0
 
         Dim result As New List(Of clsSplicedataBinInfo)

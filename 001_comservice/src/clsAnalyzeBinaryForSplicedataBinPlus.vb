@@ -16,7 +16,7 @@ Public Class clsAnalyzeBinaryForSplicedataBinPlus
     Public Function analyze(ByVal binaryData() As Byte, Optional ByVal isLittleEndian As Boolean = True) As List(Of clsSplicedataBinInfo)
         ' Each record is a fixed 144 bytes, so the input is expected to be a whole multiple of
         ' 144. Empty input gives an empty list, and a Nothing array throws on Length.
-        Dim dataCount As Integer = binaryData.Length / 144  ' 全データ数=全バイト数/144
+        Dim dataCount As Integer = binaryData.Length \ 144  ' 全データ数=全バイト数/144
         Dim currentPos As Integer = 0
         Dim infoArray As New List(Of clsSplicedataBinInfo)
 

@@ -1083,10 +1083,9 @@ Public Class clsComFusionSplicer
                     If remain > readByte Then
                         pos += readByte
                         remain -= readByte
-                        retry += 1
-                        ' Five partial reads end the receive. Example with 508 bytes: four reads
-                        ' of 120 leave 28, so the fifth read must return all 28 or an exception is
-                        ' thrown.
+                        If readByte = 0 Then retry += 1 Else retry = 0
+                        ' Five reads in a row that return no bytes end the receive. Partial reads
+                        ' that deliver data only advance pos and read again for the rest.
                         If retry >= RECV_RETRY_COUNT Then
                             Throw New ApplicationException("recv error : retry => " + CStr(retry))
                         End If

@@ -149,7 +149,7 @@ Public Class clsComServiceLogWriter
 
         ' Frame 0 is this function, frame 1 the write method, frame 2 its caller. Putting another
         ' layer between them would report that layer instead.
-        Dim st As New System.Diagnostics.StackTrace()
+        Dim st As New System.Diagnostics.StackTrace(True)
         Dim className As String = st.GetFrame(2).GetMethod().ReflectedType.Name
         Dim methodName As String = st.GetFrame(2).GetMethod().Name
         Dim filename As String = st.GetFrame(2).GetFileName()

@@ -23,7 +23,7 @@ Public Module modBinaryUtil
         Dim rtnData As String
 
         'バイト配列から文字列にする
-        rtnData = data(offset).ToString()
+        rtnData = ChrW(data(offset)).ToString()
 
         Return rtnData
     End Function

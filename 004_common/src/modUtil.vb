@@ -446,6 +446,9 @@ Public Module modUtil
             Dim key As String = ""
             ret = 0
             For Each key In baseKey
+                If Not reg Is Nothing Then
+                    reg.Close()
+                End If
                 reg = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(key)
                 If Not reg Is Nothing Then
                     Dim tmp() As String = reg.GetSubKeyNames()
@@ -523,6 +526,9 @@ Public Module modUtil
 
             subKeyNames = reg.GetSubKeyNames()
             For Each subKeyName As String In subKeyNames
+                If Not regName Is Nothing Then
+                    regName.Close()
+                End If
                 regName = reg.OpenSubKey(subKeyName)
                 Version = regName.GetValue("DisplayName")
 
@@ -558,6 +564,13 @@ Public Module modUtil
             pbLogWriter.writeError(ex)
             ' A missing Uninstall key, or an entry that cannot be opened, also ends here as -1.
             Return -1
+        Finally
+            If Not regName Is Nothing Then
+                regName.Close()
+            End If
+            If Not reg Is Nothing Then
+                reg.Close()
+            End If
         End Try
     End Function
     '<summary>
@@ -731,6 +744,7 @@ Public Module modUtil
         ' The value is written only if it already exists. Otherwise nothing changes and False is
         ' returned.
         If tmp Is Nothing Then
+            reg.Close()
             Return ret
         End If
         ' ONの時：1
@@ -763,6 +777,7 @@ Public Module modUtil
 
         Dim tmp = reg.GetValue("EnableAeroPeek")
         If tmp Is Nothing Then
+            reg.Close()
             Return ret
         End If
         ' 1：有効
@@ -770,6 +785,7 @@ Public Module modUtil
             ret = True
         End If
 
+        reg.Close()
         Return ret
     End Function
 

@@ -159,6 +159,7 @@ Public Class clsGetFirmwareUpdateService
         Else
             log.writeDebug("updatePermissionFlg is invalid.")
             model.resStatus = "CERR"
+            Return False
         End If
 
         '----------------------------------------------------------
@@ -172,6 +173,7 @@ Public Class clsGetFirmwareUpdateService
         Else
             log.writeDebug("updateLimitCount is invalid.")
             model.resStatus = "CERR"
+            Return False
         End If
 
         '----------------------------------------------------------

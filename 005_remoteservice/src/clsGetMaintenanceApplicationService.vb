@@ -98,7 +98,13 @@ Public Class clsGetMaintenanceApplicationService
     Private Function analyzeResXml(ByVal resData As String, ByVal model As clsGetMaintenanceApplicationModel) As Boolean
         Dim xd As New System.Xml.XmlDocument
         ' Whitespace before an XML declaration makes LoadXml fail, so it is stripped first.
-        xd.LoadXml(resData.TrimStart)
+        Try
+            xd.LoadXml(resData.TrimStart)
+        Catch ex As System.Xml.XmlException
+            setLastErrorMsg("XML解析 [応答XML不正] => " + ex.Message)
+            model.resStatus = "CERR"
+            Return False
+        End Try
 
         ' [response]
         Dim root As System.Xml.XmlElement = xd.DocumentElement

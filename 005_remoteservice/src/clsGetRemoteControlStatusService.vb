@@ -86,7 +86,12 @@ Public Class clsGetRemoteControlStatusService
     Private Function analyzeResXml(ByVal resData As String, ByVal model As clsGetRemoteControlStatusModel) As Boolean
         Dim xd As New System.Xml.XmlDocument
         ' Whitespace before an XML declaration makes LoadXml fail, so it is stripped first.
-        xd.LoadXml(resData.TrimStart)
+        Try
+            xd.LoadXml(resData.TrimStart)
+        Catch ex As System.Xml.XmlException
+            log.writeDebug("LoadXml() => " & ex.Message)
+            Return False
+        End Try
 
         ' [response]
         Dim root As System.Xml.XmlElement = xd.DocumentElement

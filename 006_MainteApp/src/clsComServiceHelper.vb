@@ -122,11 +122,11 @@ Public Class clsComServiceHelper
         Dim oldWriteTimeOut As New Integer
 
         Dim isTimeoutSetted As Boolean = False
-        oldReadTimeOut = settingInfoAccessHelper.getSerialComSettingInfo().readTimeout
-        oldWriteTimeOut = settingInfoAccessHelper.getSerialComSettingInfo().writeTimeout
 
         '並列実行制御 2016.12.02
         SyncLock syncObject
+            oldReadTimeOut = settingInfoAccessHelper.getSerialComSettingInfo().readTimeout
+            oldWriteTimeOut = settingInfoAccessHelper.getSerialComSettingInfo().writeTimeout
 
             'タイムアウト設定があるコマンドはタイムアウトを一時的に変更する('頭部タイムアウト'なし)
             If settingInfoAccessHelper.getFixedMainteAppInfo().commandTimeoutInfo.ContainsKey(command) Then

@@ -849,6 +849,10 @@ Partial Public Class clsCommandSet
             'ロギング
             pbLogWriter.writeError(ex)
 
+            If isRecording Then
+                stopRec(frm, False, "")
+            End If
+
             'エラーメッセージを返す
             msg = "EXCEPTION." & vbCrLf
             sendMessage(frm, msg)
@@ -1035,6 +1039,10 @@ Partial Public Class clsCommandSet
             'ロギング
             pbLogWriter.writeError(ex)
 
+            If isRecording Then
+                stopRec(frm, False, "")
+            End If
+
             'エラーメッセージを返す
             msg = "EXCEPTION." & vbCrLf
             sendMessage(frm, msg)
@@ -1187,6 +1195,10 @@ Partial Public Class clsCommandSet
 
             'ロギング
             pbLogWriter.writeError(ex)
+
+            If isRecording Then
+                stopRec(frm, False, "")
+            End If
 
             'エラーメッセージを返す
             msg = "EXCEPTION." & vbCrLf

@@ -282,6 +282,9 @@ Partial Public Class clsCommandSet
 			' Any exception, including a reply value that fails to parse, is logged and reported
 			' as EXCEPTION. No completion message follows.
 			pbLogWriter.writeError(ex)
+			If isRecording Then
+				stopRec(frm, False, "")
+			End If
 
 			sendMsg = "EXCEPTION." & ControlChars.NewLine
 			sendMessage(frm, sendMsg)
@@ -584,6 +587,9 @@ Partial Public Class clsCommandSet
 
 		Catch ex As Exception
 			pbLogWriter.writeError(ex)
+			If isRecording Then
+				stopRec(frm, False, "")
+			End If
 
 			sendMsg = "EXCEPTION." & ControlChars.NewLine
 			sendMessage(frm, sendMsg)

@@ -186,9 +186,13 @@ Partial Public Class clsCommandSet
                 Me.stopRec(frm, True, "")
             End If
         Catch ex As Exception
-            ' Exceptions are only logged and reported as "EXCEPTION.", so the caller always
-            ' sees a normal return.
+            ' Exceptions are logged, recording is stopped if requested, and "EXCEPTION." is
+            ' reported, so the caller always sees a normal return.
             pbLogWriter.writeError(ex)
+            If isRecording Then
+                '異常終了の処理
+                Me.stopRec(frm, False, "")
+            End If
 
             message = "EXCEPTION." & vbCrLf
             Me.sendMessage(frm, message)

@@ -536,6 +536,9 @@ Partial Public Class clsCommandSet
             ' Exceptions are logged and reported to the client as "EXCEPTION." but are not
             ' rethrown, so the dispatcher still finishes its closing steps.
             pbLogWriter.writeError(ex)
+            If isRecording Then
+                stopRec(frm, False, "")
+            End If
             message = MESSAGE_EXCEPTION & vbNewLine
             sendMessage(frm, message)
         End Try
@@ -636,6 +639,9 @@ Partial Public Class clsCommandSet
 
         Catch ex As Exception
             pbLogWriter.writeError(ex)
+            If isRecording Then
+                stopRec(frm, False, "")
+            End If
             message = MESSAGE_EXCEPTION & vbNewLine
             sendMessage(frm, message)
         End Try

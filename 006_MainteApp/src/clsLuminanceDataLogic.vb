@@ -464,6 +464,7 @@ Public Class clsLuminanceDataLogic
                         ElseIf (pcct = 9) Then
 
                             peek = pc_dat(5)
+                            highpeekpos = pc_pos(5)
                             If (pc_dat(3) > peek) Then
                                 peek = pc_dat(3)
                                 highpeekpos = pc_pos(3)
@@ -475,6 +476,7 @@ Public Class clsLuminanceDataLogic
 
 
                             peeksa = pc_dat(1)
+                            kdpps = pc_pos(1)
                             If (pc_dat(3) > peeksa) Then
                                 peeksa = pc_dat(3)
                                 kdpps = pc_pos(3)
@@ -482,6 +484,7 @@ Public Class clsLuminanceDataLogic
 
 
                             aves = pc_dat(9)
+                            lwpecps = pc_pos(9)
                             If (pc_dat(7) > aves) Then
                                 aves = pc_dat(7)
                                 lwpecps = pc_pos(7)

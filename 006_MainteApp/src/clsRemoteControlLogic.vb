@@ -990,11 +990,11 @@ Public Class clsRemoteControlLogic
                         LdInfo.samplingDirection = SamplingDirection
                         LdInfo.samplingLine = SamplingLine
                         LdInfo.imageCount = ImageCount
+                        regString = getLuminanceDataRegistString(LdInfo)
                     Catch ex As Exception
                         pbLogWriter.writeDebug(ex.ToString)
                         regString = "LUMINANCE_DATA" & vbLf & "1"
                     End Try
-                    regString = getLuminanceDataRegistString(LdInfo)
 
                 Else
                     regString = "LUMINANCE_DATA" & vbLf & "1"

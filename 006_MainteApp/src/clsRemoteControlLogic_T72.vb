@@ -222,8 +222,8 @@ Partial Public Class clsRemoteControlLogic_T72
                 '遠隔操作処理停止待ち、タイムアウトなら強制停止
                 If (remoteControlThread.Join(6000) = False) Then
                     remoteControlThread.Abort()
+                    remoteControlReset(frm)
                 End If
-                remoteControlReset(frm)
             End If
         End If
 

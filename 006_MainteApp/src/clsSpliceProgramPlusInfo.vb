@@ -746,6 +746,9 @@ Public Class clsSpliceProgramPlusInfo
                     sData = String.Format("{0:D4}", Convert.ToInt32(sData))
                 Case DATA_TYPE_DBL
                     ''3
+                    If sUnit = "Degree C" Then
+                        sData = common.modUtil.ConvertFahrenheit(Convert.ToDouble(sData)).ToString
+                    End If
                     If chkType = DECIMAL_POINT_1 Then
                         ' The decimal-point code picks the scale. With F2, 1.25 becomes 125 and
                         ' then "0125". Convert.ToInt32 rounds halves to even. F0 or any other code
@@ -768,9 +771,9 @@ Public Class clsSpliceProgramPlusInfo
                     sData = String.Format("{0:D4}", Convert.ToInt32(Val(sData.Replace("Standard", "")) + 100))
             End Select
             '華氏の場合摂氏に変換
-            If sUnit = "Degree C" Then
-                ' This runs after the formatting above, so it parses the padded text, and for
-                ' decimal rows that is the scaled value. Its result is plain ToString text, and
+            If sUnit = "Degree C" AndAlso iType <> DATA_TYPE_DBL Then
+                ' Decimal rows are converted before scaling above. For other rows this runs after
+                ' the formatting, so it parses the padded text. Its result is plain ToString text, and
                 ' only the yyyy padding restores the width. It also runs for string rows, where
                 ' non-numeric text throws.
                 Dim dVal As Double = Convert.ToDouble(sData)

@@ -874,6 +874,9 @@ Public Class clsStartupAuthLogic
             Catch ex As Exception
               pbLogWriter.writeError(ex)
               ' インストーラーの起動に失敗しました。ダウンロードフォルダを開き、手動で起動してください。
+              showErrMsgbox(frmSplash.Form, My.Resources.COMMON_MSG_ERR_UNDEFINED + vbCrLf + downloadPath, My.Resources.COMMON_MSG_ERR_CAPTION, ex, "")
+              ' 処理を継続する
+              isUpdateMainteApp = 2
             End Try
           End If
         ElseIf ret_val = Windows.Forms.DialogResult.No Then

@@ -113,9 +113,11 @@ Public Class frmConnectionHistoryDetailImage_T72
         ' Cleared first so a failed load leaves the panel empty rather than still showing the
         ' previous pair.
         If Not pnlImageHistory1.BackgroundImage Is Nothing Then
+            pnlImageHistory1.BackgroundImage.Dispose()
             pnlImageHistory1.BackgroundImage = Nothing
         End If
         If Not pnlImageHistory2.BackgroundImage Is Nothing Then
+            pnlImageHistory2.BackgroundImage.Dispose()
             pnlImageHistory2.BackgroundImage = Nothing
         End If
 
@@ -135,7 +137,9 @@ Public Class frmConnectionHistoryDetailImage_T72
                     New System.IO.FileStream(imageFileInfoList(imageIndex).fileName_X,
                                              System.IO.FileMode.Open, System.IO.FileAccess.Read)
                     ' The X file fills the second panel and the Y file fills the first.
-                    Me.pnlImageHistory2.BackgroundImage = System.Drawing.Image.FromStream(fs)
+                    Using img As System.Drawing.Image = System.Drawing.Image.FromStream(fs)
+                        Me.pnlImageHistory2.BackgroundImage = New System.Drawing.Bitmap(img)
+                    End Using
                 End Using
             Else
                 Dim strLog As String = "count=" & imageIndex & " X file does not exist."
@@ -147,7 +151,9 @@ Public Class frmConnectionHistoryDetailImage_T72
                 Using fs As System.IO.FileStream = _
                     New System.IO.FileStream(imageFileInfoList(imageIndex).fileName_Y,
                                              System.IO.FileMode.Open, System.IO.FileAccess.Read)
-                    Me.pnlImageHistory1.BackgroundImage = System.Drawing.Image.FromStream(fs)
+                    Using img As System.Drawing.Image = System.Drawing.Image.FromStream(fs)
+                        Me.pnlImageHistory1.BackgroundImage = New System.Drawing.Bitmap(img)
+                    End Using
                 End Using
             Else
                 Dim strLog As String = "count=" & imageIndex & " Y file does not exist."

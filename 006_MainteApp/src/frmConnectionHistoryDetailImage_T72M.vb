@@ -114,10 +114,14 @@ Public Class frmConnectionHistoryDetailImage_T72M
         ' Cleared first so a failed load leaves the panel empty rather than still showing the
         ' previous pair.
         If Not pnlImageHistory1.BackgroundImage Is Nothing Then
+            Dim oldImage1 As System.Drawing.Image = pnlImageHistory1.BackgroundImage
             pnlImageHistory1.BackgroundImage = Nothing
+            oldImage1.Dispose()
         End If
         If Not pnlImageHistory2.BackgroundImage Is Nothing Then
+            Dim oldImage2 As System.Drawing.Image = pnlImageHistory2.BackgroundImage
             pnlImageHistory2.BackgroundImage = Nothing
+            oldImage2.Dispose()
         End If
 
         ' Wraps to 0 after the last pair. With count 3 the index runs 0, 1, 2, 0; with count 0 or
@@ -136,7 +140,9 @@ Public Class frmConnectionHistoryDetailImage_T72M
                     New System.IO.FileStream(imageFileInfoList(imageIndex).fileName_X,
                                              System.IO.FileMode.Open, System.IO.FileAccess.Read)
                     ' The X file fills the second panel and the Y file fills the first.
-                    Me.pnlImageHistory2.BackgroundImage = System.Drawing.Image.FromStream(fs)
+                    Using img As System.Drawing.Image = System.Drawing.Image.FromStream(fs)
+                        Me.pnlImageHistory2.BackgroundImage = New System.Drawing.Bitmap(img)
+                    End Using
                 End Using
             Else
                 Dim strLog As String = "count=" & imageIndex & " X file does not exist."
@@ -148,7 +154,9 @@ Public Class frmConnectionHistoryDetailImage_T72M
                 Using fs As System.IO.FileStream = _
                     New System.IO.FileStream(imageFileInfoList(imageIndex).fileName_Y,
                                              System.IO.FileMode.Open, System.IO.FileAccess.Read)
-                    Me.pnlImageHistory1.BackgroundImage = System.Drawing.Image.FromStream(fs)
+                    Using img As System.Drawing.Image = System.Drawing.Image.FromStream(fs)
+                        Me.pnlImageHistory1.BackgroundImage = New System.Drawing.Bitmap(img)
+                    End Using
                 End Using
             Else
                 Dim strLog As String = "count=" & imageIndex & " Y file does not exist."

@@ -64,7 +64,9 @@ Public Class frmConnectionHistoryDetailImage_Z2C
             If IO.File.Exists(imageFileInfoList(imageIndex).fileName_X) Then
                 ' The X file goes to the second panel and the Y file to the first.
                 Using img As IO.FileStream = New IO.FileStream(imageFileInfoList(imageIndex).fileName_X, IO.FileMode.Open, IO.FileAccess.Read)
-                    pnlImageHistory2.BackgroundImage = Image.FromStream(img)
+                    Using src As Image = Image.FromStream(img)
+                        pnlImageHistory2.BackgroundImage = New Bitmap(src)
+                    End Using
                 End Using
             Else
                 pbLogWriter.writeDebug("count=" & imageIndex & " X file does not exist.")
@@ -73,7 +75,9 @@ Public Class frmConnectionHistoryDetailImage_Z2C
 
             If IO.File.Exists(imageFileInfoList(imageIndex).fileName_Y) Then
                 Using img As IO.FileStream = New IO.FileStream(imageFileInfoList(imageIndex).fileName_Y, IO.FileMode.Open, IO.FileAccess.Read)
-                    pnlImageHistory1.BackgroundImage = Image.FromStream(img)
+                    Using src As Image = Image.FromStream(img)
+                        pnlImageHistory1.BackgroundImage = New Bitmap(src)
+                    End Using
                 End Using
             Else
                 pbLogWriter.writeDebug("count=" & imageIndex & " Y file does not exist.")

@@ -187,9 +187,12 @@ Public Class frmConnectionHistoryDetailPlus
             If Me.pnlImageHistory.BackgroundImage IsNot Nothing Then
                 ' Releases the previous image before the next one is loaded.
                 Me.pnlImageHistory.BackgroundImage.Dispose()
+                Me.pnlImageHistory.BackgroundImage = Nothing
             End If
             Using ms As New FileStream(Me.imagePathList(Me.ImgIdx).fileName, FileMode.Open, FileAccess.Read)
-                Me.pnlImageHistory.BackgroundImage = Image.FromStream(ms)
+                Using img As Image = Image.FromStream(ms)
+                    Me.pnlImageHistory.BackgroundImage = New Bitmap(img)
+                End Using
             End Using
 
             Me.lblImageName.Text = Path.GetFileName(Me.imagePathList(Me.ImgIdx).fileName)
@@ -375,6 +378,7 @@ Public Class frmConnectionHistoryDetailPlus
                 previewImage()
 
             Catch ex As Exception
+                Call pbLogWriter.writeError(ex)
             End Try
 
         End If

@@ -107,7 +107,8 @@ Public Class frmConnectionVerification
                 If Not modUtil.ChkDriverSetuped(False, False) Then
                     System.Threading.Thread.Sleep(500)
                     If Not modUtil.ChkDriverSetuped(True, False) Then
-                        updateView(enmCvStatus.RETRY)
+                        cvStatus = enmCvStatus.RETRY
+                        updateView(cvStatus)
                         Exit Sub
                     End If
                 End If
@@ -119,7 +120,7 @@ Public Class frmConnectionVerification
 
             Case enmCvStatus.RETRY
                 '次画面設定
-                portNameListBefore = New String(-1) {}
+                portNameListBefore = SerialPort.GetPortNames()
                 portNameListAfter = New String(-1) {}
 
                 cvStatus = enmCvStatus.CHECKING
@@ -289,7 +290,8 @@ Public Class frmConnectionVerification
                         Directory.Delete(settingInfoAccessHelper.getFixedMainteAppInfo.tempFolderPath, True)
                     Catch ex As Exception
                     End Try
-                    Application.Restart()
+                    Invoke(New MethodInvoker(AddressOf Application.Restart))
+                    Exit While
                 End If
 
                 If (portNameListAfter.Length - portNameListBefore.Length) = 1 Then
@@ -332,6 +334,12 @@ Public Class frmConnectionVerification
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwConnectionVerification.RunWorkerCompleted
+        If Me.IsDisposed OrElse Not Me.Visible OrElse e.Cancelled Then
+            Exit Sub
+        End If
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(e.Error.Message)
+        End If
         '画面更新 (タイムアウト)
         cvStatus = enmCvStatus.RETRY
         updateView(cvStatus)
@@ -354,6 +362,7 @@ Public Class frmConnectionVerification
         userControlChecking.Dock = DockStyle.Fill
         userControlRetry.Dock = DockStyle.Fill
 
+        portNameListBefore = SerialPort.GetPortNames()
         cvStatus = enmCvStatus.CHECKING
         updateView(cvStatus)
 

@@ -343,15 +343,15 @@ Public Class frmMainteApp
 
 
     ''' <summary>
-    ''' init builds and trims the menu, then discriminateSplicer sets the model flags and rejects
-    ''' unsupported firmware. Any exception from either shows the generic init error and closes the
+    ''' discriminateSplicer sets the model flags and rejects unsupported firmware, then init builds
+    ''' and trims the menu. Any exception from either shows the generic init error and closes the
     ''' form.
     ''' </summary>
     Private Sub frmMainteApp_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
+            Call discriminateSplicer()
             '初期化
             Call init()
-            Call discriminateSplicer()
             Call RegisterDeviceNotifications()
         Catch ex As Exception
             pbLogWriter.writeError(ex)
@@ -1230,8 +1230,12 @@ Public Class frmMainteApp
                     ' type.
                     If Me.is72MPlus Then
                         ' 何も表示しないと対応可能
-                        Me.trvSidemenu.Nodes.Remove(Me.trvSidemenu.Nodes.Item("nodSplicerSettings"))
-                        Me.trvSidemenu.Nodes.Remove(Me.trvSidemenu.Nodes.Item("nodConnectionHistory"))
+                        If Me.trvSidemenu.Nodes.ContainsKey("nodSplicerSettings") Then
+                            Me.trvSidemenu.Nodes.Remove(Me.trvSidemenu.Nodes.Item("nodSplicerSettings"))
+                        End If
+                        If Me.trvSidemenu.Nodes.ContainsKey("nodConnectionHistory") Then
+                            Me.trvSidemenu.Nodes.Remove(Me.trvSidemenu.Nodes.Item("nodConnectionHistory"))
+                        End If
                     End If
                 Else
                     ' Inside this branch the code is only 0 or 1. -1 is returned only outside the

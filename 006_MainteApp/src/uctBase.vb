@@ -100,13 +100,12 @@ Public Class uctBase
     ''' <param name="e">イベントオブジェクト</param>
     ''' <param name="showLoading">(省略可能)ローディング画面を表示するか否か ※未使用 ※下位互換 </param>
     Protected Sub eventCommonProc(ByVal callback As System.EventHandler, ByVal sender As Object, ByVal e As System.EventArgs, Optional ByVal showLoading As Boolean = False)
+        ' イベント処理中なら終了
+        If getIsEventProcessing() Then
+            ' Returning before the Try leaves the flag and cursor to the handler that is running.
+            Return
+        End If
         Try
-            ' イベント処理中なら終了
-            If getIsEventProcessing() Then
-                ' Exit Try still runs the Finally block, so the flag is cleared and the cursor
-                ' reset even when this event is skipped.
-                Exit Try
-            End If
 
             ' ビジーにする
             setIsEventProcessing(True)
@@ -144,11 +143,11 @@ Public Class uctBase
     ''' <param name="e">イベントオブジェクト</param>
     ''' <param name="showLoading">(省略可能)ローディング画面を表示するか否か ※未使用 ※下位互換 </param>
     Protected Sub eventCommonProc(ByVal callback As System.Windows.Forms.MouseEventHandler, ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs, Optional ByVal showLoading As Boolean = False)
+        ' イベント処理中なら終了
+        If getIsEventProcessing() Then
+            Return
+        End If
         Try
-            ' イベント処理中なら終了
-            If getIsEventProcessing() Then
-                Exit Try
-            End If
 
             ' ビジーにする
             setIsEventProcessing(True)

@@ -78,6 +78,8 @@ Public Class uctConnectionHistory
             If cmsConnectionHistory.Items.Contains(cmiOutputCsvAddSn) Then
                 cmsConnectionHistory.Items.Remove(cmiOutputCsvAddSn)
             End If
+        ElseIf Not cmsConnectionHistory.Items.Contains(cmiOutputCsvAddSn) Then
+            cmsConnectionHistory.Items.Add(cmiOutputCsvAddSn)
         End If
 
         Try

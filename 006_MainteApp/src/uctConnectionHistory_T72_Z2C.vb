@@ -1005,7 +1005,7 @@ Public Class uctConnectionHistory_T72_Z2C
         Else
             csvFileName = "SpliceData_" + DateTime.Now().ToString("yyyyMMddHHmmss") + ".csv"
         End If
-        Dim dialog As New SaveFileDialog()
+        Using dialog As New SaveFileDialog()
         dialog.FileName = csvFileName
         dialog.InitialDirectory = System.Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
         dialog.Filter = "CSV Files(Comma Separated)(*.csv)|*.CSV|All Files(*.*)|*.*"
@@ -1019,6 +1019,7 @@ Public Class uctConnectionHistory_T72_Z2C
         Else
             Exit Sub
         End If
+        End Using
 
         'CSVファイルを保存パスにコピー。
         If System.IO.File.Exists(Me.receiveCsvPath) Then

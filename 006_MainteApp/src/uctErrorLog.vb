@@ -158,6 +158,9 @@ Public Class uctErrorLog
     Private Sub dgvErrorLog_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
         ' This opens the first selected row rather than the row at e.RowIndex. With FullRowSelect
         ' that is the row that was clicked.
+        If CType(sender, DataGridView).SelectedRows.Count = 0 Then
+            Exit Sub
+        End If
         dispDetailForm(frm, CType(sender, DataGridView).SelectedRows(0))
     End Sub
 
@@ -190,7 +193,9 @@ Public Class uctErrorLog
             setColumnVisible(Me.dgvErrorLog, visibleColumnList)
             ' Column 0 is the date column. Its width is widened here from the 210 set while
             ' building the grid.
-            dgvErrorLog.Columns(0).Width = 230
+            If dgvErrorLog.Columns.Count > 0 Then
+                dgvErrorLog.Columns(0).Width = 230
+            End If
             dgvErrorLog.Visible = True
 
         End If
@@ -231,6 +236,9 @@ Public Class uctErrorLog
             Dim yyyy_mm_dd As String
             Do
                 row = Parser.ReadFields()
+                If row Is Nothing Then
+                    Exit Do
+                End If
                 columnNumber = 1
                 ' A leading NUL is removed before the length check, so a first field carrying one
                 ' can still pass the 19-character test.

@@ -690,7 +690,7 @@ Public Class uctImageHistory
         Dim g As Graphics = Graphics.FromImage(bmp)
 
         '背景を白にする
-        g.FillRectangle(New SolidBrush(Color.White), 0, 0, w, h)
+        g.FillRectangle(Brushes.White, 0, 0, w, h)
 
         '幅と高さの比率を計算する
         Dim dw As Double = w / srcImage.Width
@@ -738,7 +738,7 @@ Public Class uctImageHistory
 #Region "チェックされた画像を保存します。"
     Private Sub SaveCheckFiles()
         Try
-            Dim pFileFBD As New FolderBrowserDialog
+            Using pFileFBD As New FolderBrowserDialog
             pFileFBD.Description = My.Resources.IMAGEHISTORY_FBD_CAPTION
             pFileFBD.RootFolder = Environment.SpecialFolder.Desktop
             pFileFBD.ShowNewFolderButton = True
@@ -754,6 +754,7 @@ Public Class uctImageHistory
                     File.Copy(FilePath, strCheckFilePath, True)
                 Next
             End If
+            End Using
         Catch ex As Exception
             Call showErrMsgbox(frm, My.Resources.IMAGEHISTORY_MSG_ERR_SAVE_FILES, My.Resources.COMMON_MSG_ERR_CAPTION, ex, "")
         End Try

@@ -719,7 +719,7 @@ Partial Public Class uctMaintenance
                 radMsx.Visible = False
             End If
             ' Double.Parse below runs only for a splicer that is not multi-core, 71C+ or Z1C+,
-            ' because AndAlso stops at the first False. It follows the current culture, and text
+            ' because AndAlso stops at the first False. It uses the invariant culture, and text
             ' it cannot parse throws into the general handler at the end.
             tmpFirmwareVersion = settingInfoAccessHelper.getConnectedFusionSplicerInfo().firmwareVersion
             ' Only the first five characters are parsed. A shorter version string is used whole.
@@ -732,7 +732,7 @@ Partial Public Class uctMaintenance
             If Not logic.isMultiCoreFusionSplicer _
             (settingInfoAccessHelper.getConnectedFusionSplicerInfo().fusionSplicerType) _
                     AndAlso Not frm.is71CPlus AndAlso Not frm.isZ1CPlus _
-                    AndAlso Double.Parse(tmpFirmwareVersion) < 1.05 Then
+                    AndAlso Double.Parse(tmpFirmwareVersion, System.Globalization.CultureInfo.InvariantCulture) < 1.05 Then
                 ' ファームウエアVer1.05未満（NetSplicerの場合）
                 modUtil.showInfoMsgbox(frm, My.Resources.COMMON_MSG_INFO_CHANGE_RIM_PLUS, My.Resources.COMMON_MSG_INFO_CAPTION)
 

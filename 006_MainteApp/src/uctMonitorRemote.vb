@@ -53,7 +53,9 @@ Public Class uctMonitorRemote
                 ' re-enter this handler behind a dialog.
                 tim.Stop()
                 remoteControlProcess(frm)
-                tim.Start()
+                If Not radDeny.Checked Then
+                    tim.Start()
+                End If
             End If
         Catch ex As Exception
             ''Set control

@@ -694,6 +694,7 @@ Partial Public Class uctOperation
             If oldVersionFlg = False Then
                 getSpliceProgram()
             End If
+            flg_kaisi = False
             If oldVersionFlg = False Then
                 getHeaterProgram()
             End If
@@ -754,8 +755,17 @@ Partial Public Class uctOperation
             If isRimplusMode = True Then
                 'レコードボタンを押して録画中の場合
                 If dShowLibLogic.isRunningRecoding() AndAlso bgwRec.IsBusy Then
-                    ' Only requests the cancel; this does not wait for bgwRec to finish.
+                    ' Requests the cancel, then pumps messages while waiting for bgwRec to finish,
+                    ' so its own capture restart is done before capture is stopped below.
                     bgwRec.CancelAsync()
+                    For cnt1 As Integer = 0 To 100
+                        System.Windows.Forms.Application.DoEvents()
+                        If bgwRec.IsBusy Then
+                            System.Threading.Thread.Sleep(1000)
+                        Else
+                            Exit For
+                        End If
+                    Next
                 End If
 
                 commonLogic.sendDummyCommand()
@@ -2335,8 +2345,8 @@ Partial Public Class uctOperation
 #Region "接続ファイル選択のインデックス変更イベント"
 
     Private Sub cmbSpliceProgram_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSpliceProgram.SelectedIndexChanged
-        ' The first index change after showProcess sets flg_kaisi is swallowed without contacting
-        ' the device. getSpliceProgram sets SelectedIndex while loading, which raises this event.
+        ' While showProcess loads the lists with flg_kaisi set, an index change is swallowed without
+        ' contacting the device. getSpliceProgram sets SelectedIndex while loading, which raises this event.
         ' With oldVersionFlg set, no change is ever sent.
         If oldVersionFlg OrElse flg_kaisi Then
             flg_kaisi = False

@@ -3922,6 +3922,7 @@ Public Class uctSoftwareUpdate
 
         Dim backupFolderPath As String = System.IO.Path.Combine(settingInfoAccessHelper.getFixedMainteAppInfo.applicationDataPath, settingInfoAccessHelper.getConnectedFusionSplicerInfo.serialNo)
         Dim tempFolderPath As String = System.IO.Path.Combine(settingInfoAccessHelper.getFixedMainteAppInfo.applicationDataPath, "tempimg")
+        Dim isMoved As Boolean = False
         If System.IO.Directory.Exists(tempFolderPath) Then
             System.IO.Directory.Delete(tempFolderPath, True)
         End If
@@ -3941,6 +3942,7 @@ Public Class uctSoftwareUpdate
                 System.IO.Directory.Delete(backupFolderPath, True)
             End If
             System.IO.Directory.Move(tempFolderPath, backupFolderPath)
+            isMoved = True
 
             deleteImgFiles(arList)
 
@@ -3951,7 +3953,7 @@ Public Class uctSoftwareUpdate
                 If System.IO.Directory.Exists(tempFolderPath) Then
                     System.IO.Directory.Delete(tempFolderPath, True)
                 End If
-                If System.IO.Directory.Exists(backupFolderPath) Then
+                If Not isMoved AndAlso System.IO.Directory.Exists(backupFolderPath) Then
                     System.IO.Directory.Delete(backupFolderPath, True)
                 End If
             Catch

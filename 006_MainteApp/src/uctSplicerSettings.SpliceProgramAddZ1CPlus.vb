@@ -206,7 +206,7 @@ Partial Public Class uctSplicerSettings
             ' written, e.g. "5" gives 105 and is sent as "0105", "-20" gives 80 and is sent as
             ' "0080". When the text is not numeric, the value is copied from the source program
             ' instead.
-            commandList.Add(SPLICE_CMD_SET + iadsIDNo + pictureType + (Convert.ToInt16(copyDataInfo.sArcPowerVal) + 100).ToString.PadLeft(4, "0"))
+            commandList.Add(SPLICE_CMD_SET + iadsIDNo + pictureType + (Convert.ToInt16(CDbl(copyDataInfo.sArcPowerVal)) + 100).ToString.PadLeft(4, "0"))
         Else
             commandList.Add(SPLICE_CMD_SET + iadsIDNo + pictureType + getCommandValue(SPLICE_CMD_GET + copyCode + pictureType))
         End If
@@ -217,7 +217,7 @@ Partial Public Class uctSplicerSettings
         If IsNumeric(copyDataInfo.sArcCenterVal) = True Then
             ' Same encoding as the right-direction item: the user's value plus 100, padded to four
             ' digits, e.g. "12" is sent as "0112".
-            commandList.Add(SPLICE_CMD_SET + iadsIDNo + pictureType + (Convert.ToInt16(copyDataInfo.sArcCenterVal) + 100).ToString.PadLeft(4, "0"))
+            commandList.Add(SPLICE_CMD_SET + iadsIDNo + pictureType + (Convert.ToInt16(CDbl(copyDataInfo.sArcCenterVal)) + 100).ToString.PadLeft(4, "0"))
         Else
             commandList.Add(SPLICE_CMD_SET + iadsIDNo + pictureType + getCommandValue(SPLICE_CMD_GET + copyCode + pictureType))
         End If

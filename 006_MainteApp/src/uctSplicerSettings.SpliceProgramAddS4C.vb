@@ -39,7 +39,7 @@ Partial Public Class uctSplicerSettings
 
         '3.アライメント方法
         strParam = "02"
-        copySPPCommand = SplicePlogramPlus_NumToCode(copyDataInfo.sArcTimeVal)
+        copySPPCommand = ""
         ' An empty converted code means no usable entered value. In that case the source program's
         ' current value is read with SC01 and written back unchanged under the new number. Any
         ' non-empty code is sent without reading the device.
@@ -60,7 +60,7 @@ Partial Public Class uctSplicerSettings
 
         '5.Opt.2 Knife use Select
         strParam = "04"
-        copySPPCommand = SplicePlogramPlus_NumToCode(copyDataInfo.sArcTimeVal)
+        copySPPCommand = ""
         If copySPPCommand <> "" Then
             lstCommand.Add(SPLICE_CMD_SET & strNewCode & strParam & copySPPCommand)
         Else

@@ -81,7 +81,7 @@ Partial Public Class uctSplicerSettings
                     End If
                     'E5AS---------------------------------------------------------------------------ここから
                 Case GAPSET_POSITION
-                    If (0 <= System.Convert.ToInt32(copyDataInfo.sArcPowerVal)) Then
+                    If (0 <= System.Convert.ToInt32(copyDataInfo.sGapsetPositionVal)) Then
                         dgvSpliceProgram.Item("col" & iColmn.ToString, row.Index).Value = "Standard+" & copyDataInfo.sGapsetPositionVal
                     Else
                         dgvSpliceProgram.Item("col" & iColmn.ToString, row.Index).Value = "Standard" & copyDataInfo.sGapsetPositionVal
@@ -278,7 +278,7 @@ Partial Public Class uctSplicerSettings
 
                     'E5AS---------------------------------------------------------------------------ここから
                 Case GAPSET_POSITION
-                    If (0 <= System.Convert.ToInt32(copyDataInfo.sArcPowerVal)) Then
+                    If (0 <= System.Convert.ToInt32(copyDataInfo.sGapsetPositionVal)) Then
                         dgvSpliceProgram.Item("col" & iColmn.ToString, row.Index).Value = "Standard+" & copyDataInfo.sGapsetPositionVal
                     Else
                         dgvSpliceProgram.Item("col" & iColmn.ToString, row.Index).Value = "Standard" & copyDataInfo.sGapsetPositionVal

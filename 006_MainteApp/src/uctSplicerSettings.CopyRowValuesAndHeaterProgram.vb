@@ -272,7 +272,11 @@ Partial Public Class uctSplicerSettings
                             copyDialog.copyDataInfo.nSleeveIDNameMax = SLEEVE_ID_NAME_MAX
                             copyDialog.copyDataInfo.sSleeveIDNameVal = dgv(Cell.ColumnIndex, Row.Index).Value.ToString()
                         Case HEATER_ID_NAME
-                            copyDialog.copyDataInfo.nHeaterIDNameMax = HEATER_ID_NAME_MAX
+                            If isMultiCore Then
+                                copyDialog.copyDataInfo.nHeaterIDNameMax = HEATER_ID_NAME_MAX_MULTI
+                            Else
+                                copyDialog.copyDataInfo.nHeaterIDNameMax = HEATER_ID_NAME_MAX
+                            End If
                             copyDialog.copyDataInfo.sHeaterIDNameVal = dgv(Cell.ColumnIndex, Row.Index).Value.ToString()
                         Case Else
                             '処理不要
@@ -302,10 +306,9 @@ Partial Public Class uctSplicerSettings
                 'ツールチップの再設定
                 setRowToolTipText(dgv, Me.readOnlyRowListHeaterProgram)
             End If
-            ' A form shown with ShowDialog is only hidden when closed, so it is disposed here.
-            copyDialog.Dispose()
-
         End If
+        ' A form shown with ShowDialog is only hidden when closed, so it is disposed here.
+        copyDialog.Dispose()
     End Sub
 
     Private Sub changeDegreeDisplay(degreeFlg As Boolean)

@@ -528,7 +528,7 @@ Partial Public Class uctSplicerSettings
 
                                     If res.resText.StartsWith("SC01E0:") Then
 
-                                        strValue = res.resText.Substring((res.resText.IndexOf("=") + 1), 4)
+                                        strValue = res.resText.Substring(res.resText.IndexOf("=") + 1).TrimStart().Substring(0, 4)
                                         ' The device value is in tenths: 0088 gives 8.8.
                                         strValue = Format(CInt(strValue) / 10, "#0.0")
 
@@ -592,7 +592,7 @@ Partial Public Class uctSplicerSettings
                                     If res.resText.StartsWith("SC01E0:") Then
 
                                         ' 解釈、画面・CSV表示用に変換
-                                        strValue = res.resText.Substring((res.resText.IndexOf("=") + 1), 4)
+                                        strValue = res.resText.Substring(res.resText.IndexOf("=") + 1).TrimStart().Substring(0, 4)
                                         ' The device value is in hundredths: 0025 gives 0.25.
                                         strValue = Format(CInt(strValue) / 100, "#0.00")
 

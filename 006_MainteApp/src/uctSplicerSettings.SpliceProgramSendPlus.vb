@@ -171,8 +171,8 @@ Partial Public Class uctSplicerSettings
                 Dim intVal As Integer = Convert.ToInt32(Val(replaceValue) + 100)
                 cmd = "SP10401" & String.Format("{0:D4}", intVal)
             Case ADD_ARC_WAITING_TIME
-                ' The text goes straight to Int32 with no Double step and no scaling.
-                Dim uIntVal As Integer = Convert.ToInt32(e.FormattedValue)
+                ' The text is only rounded to a whole number, with no scaling.
+                Dim uIntVal As Integer = Convert.ToInt32(Convert.ToDouble(e.FormattedValue))
                 cmd = "SP10020" & String.Format("{0:D4}", uIntVal)
             ' Rows with no matching name return without sending, so an empty command is never
             ' sent.

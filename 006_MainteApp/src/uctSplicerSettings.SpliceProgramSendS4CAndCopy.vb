@@ -149,7 +149,7 @@ Partial Public Class uctSplicerSettings
                             & String.Format("{0:D4}", Convert.ToInt32(Val(e.FormattedValue.ToString.Replace("Standard", "")) + 100))
             Case ADD_ARC_WAITING_TIME
                 command = "SP10020" _
-                            & String.Format("{0:D4}", Convert.ToInt32(e.FormattedValue))
+                            & String.Format("{0:D4}", Convert.ToInt32(Convert.ToDouble(e.FormattedValue)))
             Case Else
                 Exit Sub
         End Select
@@ -276,8 +276,8 @@ Partial Public Class uctSplicerSettings
                 Me.setRowFotmat(dgv, Me.formatRowListSpliceProgram)
                 Me.setRowToolTipText(dgv, Me.readOnlyRowListSpliceProgram)
             End If
-            frmSpliceProgram.Dispose()
         End If
+        frmSpliceProgram.Dispose()
     End Sub
 
 End Class

@@ -19,8 +19,7 @@ Partial Public Class uctSplicerSettings
         sProgramNumberStr = ""
         sDestinationDataName = ""
         rowProgramNumberList = New Dictionary(Of String, Integer)
-        ' The dialog is created before the checks below. On OK it is disposed at the end of the
-        ' method.
+        ' The dialog is created before the checks below and disposed on each way out.
         copyDialog = New frmAddSpliceProgramPlus(Me)
         'コピー元親画面で選択したコピー元列
         nColumn = dgv.SelectedCells(0).ColumnIndex
@@ -267,6 +266,7 @@ Partial Public Class uctSplicerSettings
 
         '入力なし時処理
         If sProgramNumberStr = "" Then
+            copyDialog.Dispose()
             Exit Sub
         End If
         'コピーデータ表示

@@ -191,11 +191,10 @@ Partial Public Class uctSplicerSettings_T72
                     Convert.ToDouble(dgv(3, e.RowIndex).Value) < Convert.ToDouble(e.FormattedValue) Then e.Cancel = True : Return
 
                 Select Case sPropaName
-                    ' These rows are sent through Convert.ToInt32 on the raw text or through FMT4,
+                    ' These rows are sent as whole numbers through Convert.ToInt32 or through FMT4,
                     ' with no scaling, so a fractional entry is rejected here. For example, 2.5
-                    ' fails while 3 passes. A string such as "2.5" would not parse in
-                    ' Convert.ToInt32.
-                    Case _2ND_ARC_WAITING_TIME, FIBER_PULLING_SPEED, PREFUSE_POWER
+                    ' fails while 3 passes.
+                    Case _2ND_ARC_WAITING_TIME, FIBER_PULLING_SPEED, PREFUSE_POWER, NANO_TUNE_THRESHOLD
                         If CDbl(e.FormattedValue) - Math.Floor(CDbl(e.FormattedValue)) <> 0 Then
                             e.Cancel = True
                             Return
@@ -330,7 +329,7 @@ Partial Public Class uctSplicerSettings_T72
                 param = String.Format("{0:D4}", Convert.ToInt32(Convert.ToDouble(e.FormattedValue) * 100))
                 cmd = SPLICE_CMD_SET & nprStr & FMT2(30) & param
             Case SP_INFO_PROPERTY.PREFUSE_POWER
-                param = String.Format("{0:D4}", Convert.ToInt32(e.FormattedValue))
+                param = String.Format("{0:D4}", Convert.ToInt32(Convert.ToDouble(e.FormattedValue)))
                 cmd = SPLICE_CMD_SET & nprStr & FMT2(29) & param
             Case SP_INFO_PROPERTY.OVERLAP
                 param = String.Format("{0:D4}", Convert.ToInt32(Convert.ToDouble(e.FormattedValue) * 100))
@@ -345,7 +344,7 @@ Partial Public Class uctSplicerSettings_T72
                 param = String.Format("{0:D4}", Convert.ToInt32(Convert.ToDouble(e.FormattedValue) * 100))
                 cmd = SPLICE_CMD_SET & nprStr & FMT2(36) & param
             Case SP_INFO_PROPERTY.FIBER_PULLING_SPEED
-                param = String.Format("{0:D4}", Convert.ToInt32(e.FormattedValue))
+                param = String.Format("{0:D4}", Convert.ToInt32(Convert.ToDouble(e.FormattedValue)))
                 cmd = SPLICE_CMD_SET & nprStr & FMT2(37) & param
             Case SP_INFO_PROPERTY.ALIGN_METHOD
                 param = SplicePlogramPlus_StrToCode(e.FormattedValue.ToString)
@@ -362,7 +361,7 @@ Partial Public Class uctSplicerSettings_T72
                 sendCommand(cmd)
                 cmd = SPLICE_CMD_SET_NEW & nprStr & FMT3(101) & param
             Case SP_INFO_PROPERTY.NANO_TUNE_THRESHOLD
-                cmd = SPLICE_CMD_SET_NEW & nprStr & FMT3(103) & String.Format("{0:D4}", Convert.ToInt32(param))
+                cmd = SPLICE_CMD_SET_NEW & nprStr & FMT3(103) & String.Format("{0:D4}", Convert.ToInt32(Convert.ToDouble(param)))
 
             Case SP_INFO_PROPERTY.SPLICE_METHOD
                 param = SplicePlogramPlus_StrToCode(e.FormattedValue.ToString)

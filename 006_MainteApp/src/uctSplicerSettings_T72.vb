@@ -127,7 +127,7 @@ Partial Public Class uctSplicerSettings_T72
                 End If
             End If
 
-            setRowToolTipText(dgvOperationSettings, readOnlyRowListFunction)
+            setRowToolTipText(dgvOperationSettings, readOnlyRowListOperationSettings)
             setRowToolTipText(dgvFunction, readOnlyRowListFunction)
 
             setColumnToolTipText(dgvSpliceProgram, readOnlyColumnListSpliceProgram)

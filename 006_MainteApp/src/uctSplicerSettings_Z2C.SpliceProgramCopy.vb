@@ -320,6 +320,7 @@ Partial Public Class uctSplicerSettings_Z2C
         ' The number is still empty when the selected column is read-only, so the dialog is never
         ' shown in that case.
         If copyFromProgramNumber = "" Then
+            dlgCopySpliceProgram.Dispose()
             Return
         End If
 
@@ -346,6 +347,7 @@ Partial Public Class uctSplicerSettings_Z2C
                 ' This runs in Finally, so the cursor is restored even if the add or the grid
                 ' update throws.
                 frm.changeCursor(Cursors.Default)
+                dlgCopySpliceProgram.Dispose()
             End Try
         End If
         ' A form shown with ShowDialog is not disposed when it closes, so it has to be disposed

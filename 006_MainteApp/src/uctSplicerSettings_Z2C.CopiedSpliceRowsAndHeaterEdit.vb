@@ -459,6 +459,7 @@ Partial Public Class uctSplicerSettings_Z2C
             End If
         Next
 
+        Try
         ' 選択されたプログラムがある場合にコピー処理実行
         If (c <> "") Then
 
@@ -489,9 +490,11 @@ Partial Public Class uctSplicerSettings_Z2C
                 End Try
             End If
 
+        End If
+        Finally
             ' A form shown with ShowDialog is not disposed when it closes, so it is disposed here.
             frmAddHeaterProgramZ2C1.Dispose()
-        End If
+        End Try
 
     End Sub ' heaterProgramCopyProcess
 End Class

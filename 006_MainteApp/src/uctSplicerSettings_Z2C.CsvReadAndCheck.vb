@@ -116,7 +116,7 @@ Partial Public Class uctSplicerSettings_Z2C
             '   末尾の空行検出
             For idx As Integer = csvAry.Length - 1 To 0 Step -1
                 If csvAry(idx) = "" Then
-                    ReDim Preserve csvAry(idx)
+                    ReDim Preserve csvAry(idx - 1)
                 Else
                     Exit For
                 End If
@@ -146,12 +146,18 @@ Partial Public Class uctSplicerSettings_Z2C
                     My.Resources.SPLICERSETTINGS_MSG_INFO_CSV_COPY_VERSION_1,
                                    My.Resources.COMMON_MSG_INFO_CAPTION)
                 If ret_msgbox = DialogResult.Cancel Then
+                    If val_format = "FunctionSettings" AndAlso dgv(1, 9).Value.ToString() = "OFF" Then
+                        Call Me.changeSound(False) '操作パネルのサウンドファンクション=OFFなら USBのサウンドを逆転
+                    End If
                     Return False
                 End If
             ElseIf CType(val_info_fw, Double) < CType(val_ver, Double) Then
                 ' 古いファームから、新しいファームの場合は、中止
                 common.modUtil.showInfoMsgbox(My.Resources.SPLICERSETTINGS_MSG_INFO_CSV_COPY_VERSION_2,
                                               My.Resources.COMMON_MSG_INFO_CAPTION)
+                If val_format = "FunctionSettings" AndAlso dgv(1, 9).Value.ToString() = "OFF" Then
+                    Call Me.changeSound(False) '操作パネルのサウンドファンクション=OFFなら USBのサウンドを逆転
+                End If
                 Return False
             End If
             ' 実機のデータとCsvより読込んだデータを参照し

@@ -43,7 +43,7 @@ Public Class clsRemoteServiceLogWriter
     ''' </summary>
     Private Function getCallerMethodInfo() As String
         ' Frame 2 is the caller of writeDebug.
-        Dim sf As StackFrame = New System.Diagnostics.StackTrace().GetFrame(2)
+        Dim sf As StackFrame = New System.Diagnostics.StackTrace(True).GetFrame(2)
         Return String.Format("[{0}:{1}.{2}:Ln{3}]", sf.GetFileName(), sf.GetMethod().ReflectedType.Name,
                              sf.GetMethod().Name, sf.GetFileLineNumber())
     End Function

@@ -159,4 +159,12 @@ Public Class ComServiceAnalyzerTests
         Assert.Equal(5UI, z2cp.detect_right.height2) : Assert.Equal(77L, z2cp.detect_right.core_bright)
     End Sub
 
+    <Fact>
+    Public Sub SpliceDataWithATrailingPartRecordGivesTheWholeRecordsOnly()
+        ' More than half a record left over: a whole record and 60% of one.
+        Assert.Single(New com_service.clsAnalyzeBinaryForSplicedataBin().analyze(New Byte(94 + 56 - 1) {}))
+        Assert.Single(New com_service.clsAnalyzeBinaryForSplicedataBinMass().analyze(New Byte(192 + 115 - 1) {}))
+        Assert.Single(New com_service.clsAnalyzeBinaryForSplicedataBinPlus().analyze(New Byte(144 + 86 - 1) {}))
+    End Sub
+
 End Class

@@ -85,7 +85,12 @@ Public Class clsClientCaptureService
 
         Dim doc As New XmlDocument
         doc.XmlResolver = Nothing
-        doc.LoadXml(resData.TrimStart)
+        Try
+            doc.LoadXml(resData.TrimStart)
+        Catch ex As System.Xml.XmlException
+            log.writeDebug("LoadXml() => " & ex.Message)
+            Return False
+        End Try
         Dim root As XmlElement = doc.DocumentElement
 
         If Not analyzeResCommonXml(root, "ClientCapture", model) Then

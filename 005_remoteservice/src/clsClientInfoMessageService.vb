@@ -86,8 +86,12 @@ Public Class clsClientInfoMessageService
         ' With no resolver, external DTDs and entities in the reply are not fetched.
         doc.XmlResolver = Nothing
         ' Whitespace before the declaration would make LoadXml throw, so it is trimmed first.
-        ' Malformed XML still throws XmlException out of sendHttp.
-        doc.LoadXml(resData.TrimStart)
+        Try
+            doc.LoadXml(resData.TrimStart)
+        Catch ex As System.Xml.XmlException
+            log.writeDebug("LoadXml() => " & ex.Message)
+            Return False
+        End Try
         Dim root As XmlElement = doc.DocumentElement
 
         If Not analyzeResCommonXml(root, "ClientInfoMessage", model) Then

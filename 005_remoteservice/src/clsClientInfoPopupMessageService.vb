@@ -83,9 +83,13 @@ Public Class clsClientInfoPopupMessageService
         Dim doc As New XmlDocument
         ' With no resolver, external DTDs and entities in the reply are not fetched.
         doc.XmlResolver = Nothing
-        ' Leading whitespace would make LoadXml throw, so it is trimmed. Malformed XML still
-        ' throws out of sendHttp.
-        doc.LoadXml(resData.TrimStart)
+        ' Leading whitespace would make LoadXml throw, so it is trimmed.
+        Try
+            doc.LoadXml(resData.TrimStart)
+        Catch ex As System.Xml.XmlException
+            log.writeDebug("LoadXml() => " & ex.Message)
+            Return False
+        End Try
         Dim root As XmlElement = doc.DocumentElement
 
         If Not analyzeResCommonXml(root, "ClientInfoPopupMessage", model) Then

@@ -88,7 +88,12 @@ Public Class clsClientInfoService
         doc.XmlResolver = Nothing
         ' With no resolver, external entities are not fetched. Trimming stops leading whitespace
         ' from making LoadXml throw.
-        doc.LoadXml(resData.TrimStart)
+        Try
+            doc.LoadXml(resData.TrimStart)
+        Catch ex As System.Xml.XmlException
+            log.writeDebug("LoadXml() => " & ex.Message)
+            Return False
+        End Try
         Dim root As XmlElement = doc.DocumentElement
 
         If Not analyzeResCommonXml(root, "ClientInfo", model) Then

@@ -95,7 +95,12 @@ Public Class clsFirmwareUpdateStatusService
         ' With no resolver, external entities are not fetched. Trimming stops leading whitespace
         ' from making LoadXml throw.
         doc.XmlResolver = Nothing
-        doc.LoadXml(resData.TrimStart)
+        Try
+            doc.LoadXml(resData.TrimStart)
+        Catch ex As System.Xml.XmlException
+            log.writeDebug("LoadXml() => " & ex.Message)
+            Return False
+        End Try
         Dim root As XmlElement = doc.DocumentElement
 
         ' A rejected reply returns False here without its own log line; the reason is in

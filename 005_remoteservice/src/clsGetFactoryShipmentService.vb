@@ -92,7 +92,12 @@ Public Class clsGetFactoryShipmentService
         doc.XmlResolver = Nothing
         ' With no resolver, external entities are not fetched. The reply is trimmed first because
         ' leading whitespace would make LoadXml throw.
-        doc.LoadXml(resData.TrimStart)
+        Try
+            doc.LoadXml(resData.TrimStart)
+        Catch ex As System.Xml.XmlException
+            log.writeDebug("LoadXml() => " & ex.Message)
+            Return False
+        End Try
         Dim root As XmlElement = doc.DocumentElement
 
         If Not analyzeResCommonXml(root, "GetFactoryShipmentInfo", model) Then

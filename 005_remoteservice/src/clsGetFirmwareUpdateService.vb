@@ -85,8 +85,12 @@ Public Class clsGetFirmwareUpdateService
 
     Private Function analyzeResXml(ByVal resData As String, ByVal model As clsGetFirmwareUpdateModel) As Boolean
         Dim xd As New System.Xml.XmlDocument
-        ' LoadXml throws XmlException on malformed text, and it is not caught here.
-        xd.LoadXml(resData.TrimStart)
+        Try
+            xd.LoadXml(resData.TrimStart)
+        Catch ex As System.Xml.XmlException
+            log.writeDebug("LoadXml() => " & ex.Message)
+            Return False
+        End Try
 
         ' [response]
         Dim root As System.Xml.XmlElement = xd.DocumentElement

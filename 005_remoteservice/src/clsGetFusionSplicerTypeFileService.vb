@@ -98,8 +98,12 @@ Public Class clsGetFusionSplicerTypeFileService
     Private Function analyzeResXml(ByVal resData As String, ByVal model As clsGetFusionSplicerTypeFileModel) As Boolean
         Dim xd As New System.Xml.XmlDocument
         ' Whitespace before an XML declaration makes LoadXml fail, so it is stripped first.
-        ' Malformed XML throws and is not caught here.
-        xd.LoadXml(resData.TrimStart)
+        Try
+            xd.LoadXml(resData.TrimStart)
+        Catch ex As System.Xml.XmlException
+            log.writeDebug("LoadXml() => " & ex.Message)
+            Return False
+        End Try
 
         ' [response]
         Dim root As System.Xml.XmlElement = xd.DocumentElement

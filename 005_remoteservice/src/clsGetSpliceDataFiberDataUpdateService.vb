@@ -121,9 +121,12 @@ Public Class clsGetSpliceDataFiberDataUpdateService
 
         Dim xd As New System.Xml.XmlDocument
         ' Whitespace before an XML declaration makes LoadXml fail, so it is stripped first.
-        ' Malformed XML throws XmlException, which is not caught here and reaches the caller of
-        ' sendHttp.
-        xd.LoadXml(resData.TrimStart)
+        Try
+            xd.LoadXml(resData.TrimStart)
+        Catch ex As System.Xml.XmlException
+            log.writeDebug("LoadXml() => " & ex.Message)
+            Return False
+        End Try
 
         ' [response]
         Dim root As System.Xml.XmlElement = xd.DocumentElement

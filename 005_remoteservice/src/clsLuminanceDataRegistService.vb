@@ -95,7 +95,12 @@ Public Class clsLuminanceDataRegistService
     '''<remarks></remarks>
     Private Function analyzeResXml(ByVal resData As String, ByVal model As clsLuminanceDataRegistModel) As Boolean
         Dim xd As New System.Xml.XmlDocument
-        xd.LoadXml(resData.TrimStart)
+        Try
+            xd.LoadXml(resData.TrimStart)
+        Catch ex As System.Xml.XmlException
+            log.writeDebug("LoadXml() => " & ex.Message)
+            Return False
+        End Try
 
         ' [response]
         Dim root As System.Xml.XmlElement = xd.DocumentElement

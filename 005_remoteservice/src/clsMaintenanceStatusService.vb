@@ -95,8 +95,12 @@ Public Class clsMaintenanceStatusService
 
     Private Function analyzeResXml(ByVal resData As String, ByVal model As clsMaintenanceStatusModel) As Boolean
         Dim xd As New System.Xml.XmlDocument
-        ' LoadXml throws on malformed XML, and the exception is not caught here.
-        xd.LoadXml(resData.TrimStart)
+        Try
+            xd.LoadXml(resData.TrimStart)
+        Catch ex As System.Xml.XmlException
+            log.writeDebug("LoadXml() => " & ex.Message)
+            Return False
+        End Try
 
         ' [response]
         Dim root As System.Xml.XmlElement = xd.DocumentElement

@@ -62,7 +62,12 @@ Public Class clsRemoteControlService
     ''' </summary>
     Private Function analyzeResXml(ByVal resData As String, ByVal model As clsRemoteControlModel) As Boolean
         Dim xd As New System.Xml.XmlDocument
-        xd.LoadXml(resData.TrimStart)
+        Try
+            xd.LoadXml(resData.TrimStart)
+        Catch ex As System.Xml.XmlException
+            log.writeDebug("LoadXml() => " & ex.Message)
+            Return False
+        End Try
         Dim root As System.Xml.XmlElement = xd.DocumentElement
 
         If Not analyzeResCommonXml(root, "RemoteControl", model) Then

@@ -47,7 +47,12 @@ Public Class clsSerialLoginService
     ''' </summary>
     Private Function analyzeResXml(ByVal resData As String, ByVal model As clsSerialLoginModel) As Boolean
         Dim xd As New System.Xml.XmlDocument
-        xd.LoadXml(resData.TrimStart)
+        Try
+            xd.LoadXml(resData.TrimStart)
+        Catch ex As System.Xml.XmlException
+            log.writeDebug("LoadXml() => " & ex.Message)
+            Return False
+        End Try
         Dim root As System.Xml.XmlElement = xd.DocumentElement
 
         If Not analyzeResCommonXml(root, "SerialLogin", model) Then

@@ -707,6 +707,9 @@ Partial Public Class clsCommandSet
 
 		Catch ex As Exception
 			pbLogWriter.writeError(ex)
+			If isRecording Then
+				stopRec(frm, False, "")
+			End If
 
 			sendMsg = "EXCEPTION." & ControlChars.NewLine
 			sendMessage(frm, sendMsg)
@@ -829,6 +832,9 @@ Partial Public Class clsCommandSet
 
 		Catch ex As Exception
 			pbLogWriter.writeError(ex)
+			If isRecording Then
+				stopRec(frm, False, "")
+			End If
 
 			sendMsg = "EXCEPTION." & ControlChars.NewLine
 			sendMessage(frm, sendMsg)
@@ -1038,6 +1044,9 @@ Partial Public Class clsCommandSet
 
 		Catch ex As Exception
 			pbLogWriter.writeError(ex)
+			If isRecording Then
+				stopRec(frm, False, "")
+			End If
 
 			sendMsg = "EXCEPTION." & ControlChars.NewLine
 			sendMessage(frm, sendMsg)

@@ -145,6 +145,9 @@ Partial Public Class clsCommandSet
             ' An exception from any step ends the run with only "EXCEPTION." sent, and no
             ' completion message follows.
             pbLogWriter.writeError(ex)
+            If isRecording Then
+                stopRec(frm, False, "")
+            End If
             sendText = "EXCEPTION." & vbCrLf
             sendMessage(frm, sendText)
         End Try
@@ -236,6 +239,9 @@ Partial Public Class clsCommandSet
 
         Catch ex As Exception
             pbLogWriter.writeError(ex)
+            If isRecording Then
+                stopRec(frm, False, "")
+            End If
             sendText = "EXCEPTION." & vbCrLf
             sendMessage(frm, sendText)
         End Try
@@ -305,6 +311,9 @@ Partial Public Class clsCommandSet
 
         Catch ex As Exception
             pbLogWriter.writeError(ex)
+            If isRecording Then
+                stopRec(frm, False, "")
+            End If
             sendText = "EXCEPTION." & vbCrLf
             sendMessage(frm, sendText)
         End Try
@@ -393,6 +402,9 @@ Partial Public Class clsCommandSet
 
         Catch ex As Exception
             pbLogWriter.writeError(ex)
+            If isRecording Then
+                stopRec(frm, False, "")
+            End If
             sendText = "EXCEPTION." & vbCrLf
             sendMessage(frm, sendText)
         End Try

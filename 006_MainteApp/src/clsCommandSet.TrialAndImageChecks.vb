@@ -308,9 +308,12 @@ Partial Public Class clsCommandSet
             Me.sendCompleteMessage(frm)
 
         Catch ex As Exception
-            ' This block only logs the exception and sends the EXCEPTION line. A recording in
-            ' progress is not stopped here, and no complete message is sent.
+            ' This block logs the exception, stops a recording in progress without upload and
+            ' sends the EXCEPTION line; no complete message is sent.
             pbLogWriter.writeError(ex)
+            If isRecording Then
+                Me.stopRec(frm, False, "")
+            End If
             sendMessage = "EXCEPTION." & vbCrLf
             Me.sendMessage(frm, sendMessage)
         End Try
@@ -559,6 +562,9 @@ Partial Public Class clsCommandSet
 
         Catch ex As Exception
             pbLogWriter.writeError(ex)
+            If isRecording Then
+                Me.stopRec(frm, False, "")
+            End If
             sendMessage = "EXCEPTION." & vbCrLf
             Me.sendMessage(frm, sendMessage)
         End Try
@@ -907,6 +913,9 @@ Partial Public Class clsCommandSet
 
         Catch ex As Exception
             pbLogWriter.writeError(ex)
+            If isRecording Then
+                Me.stopRec(frm, False, "")
+            End If
             sendMessage = "EXCEPTION." & vbCrLf
             Me.sendMessage(frm, sendMessage)
         End Try
@@ -1177,6 +1186,9 @@ Partial Public Class clsCommandSet
 
         Catch ex As Exception
             pbLogWriter.writeError(ex)
+            If isRecording Then
+                Me.stopRec(frm, False, "")
+            End If
             sendMessage = "EXCEPTION." & vbCrLf
             Me.sendMessage(frm, sendMessage)
         End Try
@@ -1501,6 +1513,9 @@ Partial Public Class clsCommandSet
 
         Catch ex As Exception
             pbLogWriter.writeError(ex)
+            If isRecording Then
+                Me.stopRec(frm, False, "")
+            End If
             sendMessage = "EXCEPTION." & vbCrLf
             Me.sendMessage(frm, sendMessage)
         End Try

@@ -205,9 +205,8 @@ Public Class clsRemoteControlLogic
             flgResetRc = True
             If (Not remoteControlThread.Join(6000)) Then
                 remoteControlThread.Abort()
+                remoteControlReset(frm)
             End If
-
-            remoteControlReset(frm)
 
         End If
 

@@ -240,6 +240,18 @@ Public Class OperationTests
     End Sub
 
     <Fact>
+    Public Sub FirstChoiceIsSetWhenTheSplicersProgramIsNotListed()
+        Dim frm As frmMainteApp = Nothing, page As uctOperation = Nothing
+        Try
+            page = openPage(splicer, frm, "RM01010999", "RM01030016")
+            DirectCast(member(page, "cmbSpliceProgram"), ComboBox).SelectedIndex = 1
+            Assert.Equal("151", splicer.param("RM:01"))
+        Finally
+            closePage(page, frm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub HeatingReportsDone()
         Dim frm As frmMainteApp = Nothing, page As uctOperation = Nothing
         Try

@@ -176,6 +176,27 @@ Public Class RemoteSupportTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub PollThatTurnsToDenyStopsPolling()
+        inSession("39X000000125", "OTHER",
+            Sub(frm, peer)
+                Dim timer As Timer = DirectCast(GetType(uctMonitorRemote).GetProperty("timRemoteControl", Flags).GetValue(page(frm), Nothing), Timer)
+                Try
+                    peer.answer("GetRemoteControlStatus", "<rcstatus>9</rcstatus><startinterval>10000</startinterval>" & Intervals)
+                    Call New clsSettingInfoAccessHelper().setCenterServicePermission(False)
+                    answerMessageBoxes()
+                    timer.Start()
+                    run(page(frm), "timRemoteControl_Tick", timer, EventArgs.Empty)
+
+                    Assert.True(DirectCast(GetType(uctMonitorRemote).GetProperty("radDeny", Flags).GetValue(page(frm), Nothing), RadioButton).Checked)
+                    Assert.False(timer.Enabled)
+                Finally
+                    Call New clsSettingInfoAccessHelper().setCenterServicePermission(True)
+                    page(frm).hideProcess()
+                End Try
+            End Sub)
+    End Sub
+
     <Theory>
     <MemberData(NameOf(Models))>
     Public Sub StartIsAcceptedThenMaintenanceBegins(ByVal serialNo As String, ByVal fsVariant As String)

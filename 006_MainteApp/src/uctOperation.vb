@@ -641,7 +641,7 @@ Partial Public Class uctOperation
             End If
 
             ' Only the first five characters are parsed, e.g. "1.0712" becomes "1.071" = 1.071.
-            ' Double.Parse uses the current culture and throws on text that is not a number, which
+            ' Double.Parse uses the invariant culture and throws on text that is not a number, which
             ' ends in the general error handler below.
             Dim firmVersion As String = settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion
             If firmVersion.Length >= 5 Then
@@ -651,7 +651,7 @@ Partial Public Class uctOperation
             ' Below VERSION_LIMIT, and only on a model that is not multi-core, not small and not
             ' frm.is71CPlus, oldVersionFlg is set. That means two-digit program keys, no reading
             ' of the current program, heater or mode from the device, and no arc test.
-            If Double.Parse(firmVersion) < VERSION_LIMIT AndAlso Not isMultiCore AndAlso Not isSmall AndAlso Not frm.is71CPlus Then
+            If Double.Parse(firmVersion, System.Globalization.CultureInfo.InvariantCulture) < VERSION_LIMIT AndAlso Not isMultiCore AndAlso Not isSmall AndAlso Not frm.is71CPlus Then
                 oldVersionFlg = True
             Else
                 oldVersionFlg = False
@@ -665,7 +665,7 @@ Partial Public Class uctOperation
 
             ' Arc test is also unavailable on multi-core, non-small units below firmware 1.03. In
             ' that case the mode button is hidden and btnSplice always splices.
-            If oldVersionFlg OrElse (isMultiCore AndAlso isSmall = False AndAlso Double.Parse(firmVersion) < 1.03) Then
+            If oldVersionFlg OrElse (isMultiCore AndAlso isSmall = False AndAlso Double.Parse(firmVersion, System.Globalization.CultureInfo.InvariantCulture) < 1.03) Then
                 enableArcTest = False
                 btnModeChange.Visible = False
             Else
@@ -719,7 +719,7 @@ Partial Public Class uctOperation
             ' For non-multi-core, non-frm.is71CPlus units below firmware 1.05 the mode is not
             ' switched by command. The user is told to change it, and isRimplusMode is set True
             ' regardless.
-            If isMultiCore = False AndAlso frm.is71CPlus = False AndAlso Double.Parse(firmVersion) < 1.05 Then
+            If isMultiCore = False AndAlso frm.is71CPlus = False AndAlso Double.Parse(firmVersion, System.Globalization.CultureInfo.InvariantCulture) < 1.05 Then
                 'ディスプレイモード 通常MODE（PC）に切り替える
                 modUtil.showInfoMsgbox(frm, My.Resources.COMMON_MSG_INFO_CHANGE_RIM_PLUS, My.Resources.Resources.COMMON_MSG_INFO_CAPTION)
                 isRimplusMode = True

@@ -314,7 +314,7 @@ Public Class clsRemoteControlLogic
 
         If Not logic.isMultiCoreFusionSplicer(settingInfoAccessHelper.getConnectedFusionSplicerInfo().fusionSplicerType) _
         AndAlso Not logic.is71CPlusFusionSplicer(settingInfoAccessHelper.getConnectedFusionSplicerInfo().fusionSplicerType) _
-        AndAlso Double.Parse(firmVersion) < 1.05 Then     '20141224 拡張:7.1Cplus追加
+        AndAlso Double.Parse(firmVersion, System.Globalization.CultureInfo.InvariantCulture) < 1.05 Then     '20141224 拡張:7.1Cplus追加
 
             ' Older firmware only gets a notice, and the session continues without switching to
             ' remote diagnosis mode.

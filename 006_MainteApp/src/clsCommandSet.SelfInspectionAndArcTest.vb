@@ -774,14 +774,14 @@ Partial Public Class clsCommandSet
             isLongbottemSplicer = fusionSplicerTypeLogic.is71CPlusFusionSplicer(settingInfoAccessHelper.getConnectedFusionSplicerInfo().fusionSplicerType)
 
             '操作不能
-            If ((Not isLongbottemSplicer) AndAlso (Not existsMultiConditon) AndAlso (Not existsSM) AndAlso Double.Parse(strFirmwareVersion) < ARCTEST_DISNABLE_VERSION_SINGLE_CORE) _
-            OrElse (existsMultiConditon AndAlso (Not existsSM) AndAlso Double.Parse(strFirmwareVersion) < ARCTEST_DISNABLE_VERSION_MULTI_CORE) Then
+            If ((Not isLongbottemSplicer) AndAlso (Not existsMultiConditon) AndAlso (Not existsSM) AndAlso Double.Parse(strFirmwareVersion, System.Globalization.CultureInfo.InvariantCulture) < ARCTEST_DISNABLE_VERSION_SINGLE_CORE) _
+            OrElse (existsMultiConditon AndAlso (Not existsSM) AndAlso Double.Parse(strFirmwareVersion, System.Globalization.CultureInfo.InvariantCulture) < ARCTEST_DISNABLE_VERSION_MULTI_CORE) Then
                 ' Blocked cases are single-core splicers below 1.08 that are neither small nor
                 ' 71CPlus, and multi-core splicers below 1.03 that are not small. For example,
                 ' "1.07" on a plain single-core splicer is refused, while "1.03" on a
                 ' multi-core splicer is allowed. Small splicers are never blocked. Because of
                 ' AndAlso, Double.Parse runs only when the earlier flags match, and it uses
-                ' the current culture. An unparsable version in those cases throws, which the
+                ' the invariant culture. An unparsable version in those cases throws, which the
                 ' outer Catch reports as "EXCEPTION.".
                 message = My.Resources.REMOTE_MSG_ERR_FIRMWARE_VERSION_NOT_SUPPORTED_COMMAND & vbCrLf
                 Me.remoteServiceHelper.sendClientInfoPopupMessage(frm, message)

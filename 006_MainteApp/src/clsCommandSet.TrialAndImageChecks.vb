@@ -1257,10 +1257,10 @@ Partial Public Class clsCommandSet
             If (Not (b71CPlus_ = True OrElse _
                      bMultiCore_ = True OrElse _
                      bSmall_ = True) AndAlso _
-                Double.Parse(fwString) < SELFINSPECTION_DISNABLE_VERSION_SINGLE_CORE) OrElse _
+                Double.Parse(fwString, System.Globalization.CultureInfo.InvariantCulture) < SELFINSPECTION_DISNABLE_VERSION_SINGLE_CORE) OrElse _
                (bMultiCore_ = True AndAlso _
                 bSmall_ = False AndAlso _
-                Double.Parse(fwString) < SELFINSPECTION_DISNABLE_VERSION_MULTI_CORE) OrElse _
+                Double.Parse(fwString, System.Globalization.CultureInfo.InvariantCulture) < SELFINSPECTION_DISNABLE_VERSION_MULTI_CORE) OrElse _
                bSmall_ = True Then
 
                 '1.17#6より前のバージョンの場合、2.0版未満

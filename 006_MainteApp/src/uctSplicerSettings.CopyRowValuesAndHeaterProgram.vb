@@ -61,8 +61,8 @@ Partial Public Class uctSplicerSettings
                 ' Non-negative offsets get an explicit plus sign: 5 becomes "Standard+5", 0
                 ' becomes "Standard+0", and -3 becomes "Standard-3". A non-numeric value makes
                 ' Convert.ToInt32 throw.
-                If 0 <= Convert.ToInt32(copyDataInfo.sArcPowerVal) Then
-                    Me.dgvSpliceProgram("col" + curColNum.ToString, Row.Index).Value = "Standard" + "+" + Convert.ToInt32(copyDataInfo.sArcPowerVal).ToString
+                If 0 <= Convert.ToInt32(CDbl(copyDataInfo.sArcPowerVal)) Then
+                    Me.dgvSpliceProgram("col" + curColNum.ToString, Row.Index).Value = "Standard" + "+" + Convert.ToInt32(CDbl(copyDataInfo.sArcPowerVal)).ToString
                 Else
                     Me.dgvSpliceProgram("col" + curColNum.ToString, Row.Index).Value = "Standard" + copyDataInfo.sArcPowerVal
                 End If
@@ -73,8 +73,8 @@ Partial Public Class uctSplicerSettings
             ElseIf Row.Cells(0).Value.ToString = FIBER_PULLING Then
                 Me.dgvSpliceProgram("col" + curColNum.ToString, Row.Index).Value = Me.dgvSpliceProgram(sCopyHeaderName, Row.Index).Value
             ElseIf Row.Cells(0).Value.ToString = ARC_CENTER Then
-                If 0 <= Convert.ToInt32(copyDataInfo.sArcCenterVal) Then
-                    Me.dgvSpliceProgram("col" + curColNum.ToString, Row.Index).Value = "Standard" + "+" + Convert.ToInt32(copyDataInfo.sArcCenterVal).ToString
+                If 0 <= Convert.ToInt32(CDbl(copyDataInfo.sArcCenterVal)) Then
+                    Me.dgvSpliceProgram("col" + curColNum.ToString, Row.Index).Value = "Standard" + "+" + Convert.ToInt32(CDbl(copyDataInfo.sArcCenterVal)).ToString
                 Else
                     Me.dgvSpliceProgram("col" + curColNum.ToString, Row.Index).Value = "Standard" + copyDataInfo.sArcCenterVal
                 End If

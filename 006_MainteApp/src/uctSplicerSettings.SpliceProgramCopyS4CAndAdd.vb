@@ -386,8 +386,8 @@ Partial Public Class uctSplicerSettings
             ' The dialog value is offset by +500 and zero-padded, so -20 becomes 480 and is sent
             ' as "0480", and 30 is sent as "0530". Values from -500 upward keep the four-digit
             ' field non-negative, and anything outside the Int16 range throws.
-            commandList.Add(SPLICE_CMD_SET & programNumber & "61" & (Convert.ToInt16(copyDataInfo.sArcPowerVal) + 500).ToString.PadLeft(4, "0"c))
-            commandList.Add(SPLICE_CMD_SET & programNumber & "62" & (Convert.ToInt16(copyDataInfo.sArcCenterVal) + 500).ToString.PadLeft(4, "0"c))
+            commandList.Add(SPLICE_CMD_SET & programNumber & "61" & (Convert.ToInt16(CDbl(copyDataInfo.sArcPowerVal)) + 500).ToString.PadLeft(4, "0"c))
+            commandList.Add(SPLICE_CMD_SET & programNumber & "62" & (Convert.ToInt16(CDbl(copyDataInfo.sArcCenterVal)) + 500).ToString.PadLeft(4, "0"c))
             commandList.Add(SPLICE_CMD_SET & programNumber & "63" & getCommandValue(SPLICE_CMD_GET & copyProgramNumber & "63"))
             commandList.Add(SPLICE_CMD_SET & programNumber & "64" & getCommandValue(SPLICE_CMD_GET & copyProgramNumber & "64"))
             commandList.Add(SPLICE_CMD_SET & programNumber & "65" & getCommandValue(SPLICE_CMD_GET & copyProgramNumber & "65"))
@@ -430,8 +430,8 @@ Partial Public Class uctSplicerSettings
         Else
             ' Same +500 offset as the multi-core branch, but the single-core item numbers are 54
             ' and 55.
-            commandList.Add(SPLICE_CMD_SET & programNumber & "54" & (Convert.ToInt16(copyDataInfo.sArcPowerVal) + 500).ToString.PadLeft(4, "0"c))
-            commandList.Add(SPLICE_CMD_SET & programNumber & "55" & (Convert.ToInt16(copyDataInfo.sArcCenterVal) + 500).ToString.PadLeft(4, "0"c))
+            commandList.Add(SPLICE_CMD_SET & programNumber & "54" & (Convert.ToInt16(CDbl(copyDataInfo.sArcPowerVal)) + 500).ToString.PadLeft(4, "0"c))
+            commandList.Add(SPLICE_CMD_SET & programNumber & "55" & (Convert.ToInt16(CDbl(copyDataInfo.sArcCenterVal)) + 500).ToString.PadLeft(4, "0"c))
             commandList.Add(SPLICE_CMD_SET & programNumber & "56" & getCommandValue(SPLICE_CMD_GET & copyProgramNumber & "56"))
             commandList.Add(SPLICE_CMD_SET & programNumber & "57" & getCommandValue(SPLICE_CMD_GET & copyProgramNumber & "57"))
             commandList.Add(SPLICE_CMD_SET & programNumber & "58" & getCommandValue(SPLICE_CMD_GET & copyProgramNumber & "58"))

@@ -138,6 +138,17 @@ Public Class SplicerSettings72CTests
     End Sub
 
     <Fact>
+    Public Sub AWholePrefusePowerWrittenWithADecimalPointIsWritten()
+        Load()
+        Dim splice As DataGridView = Grid("dgvSpliceProgram")
+        Dim row As Integer = splice.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = "Prefuse Power").Index
+        Dim e As DataGridViewCellValidatingEventArgs = ValidatingArgs(6, row, "31.0")
+        Assert.Empty(AnsweringDialogs(Sub() Invoke(page, "dgv_CellValidating", splice, e)))
+        Assert.False(e.Cancel)
+        Assert.Equal("31", SplicerRow("Prefuse Power")(6))
+    End Sub
+
+    <Fact>
     Public Sub AProgramCopyAddsTheNextUserProgram()
         Load()
         Dim splice As DataGridView = Grid("dgvSpliceProgram")

@@ -72,6 +72,23 @@ Public Class SplicerSettingsTests
     End Sub
 
     <Fact>
+    Public Sub ACopiedGapsetPositionTakesItsOwnSign()
+        ' A 71C+ copy with arc power 10 and gapset position -5, on a bare grid of a page built without its constructor.
+        Dim page As Object = Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(MainteApp.uctSplicerSettings))
+        Dim dgv As New DataGridView With {.AllowUserToAddRows = False}
+        For Each header As String In {"Splice Program", "Unit", "Min.", "Max.", "Data 1"}
+            dgv.Columns.Add("col" & (dgv.Columns.Count + 1), header)
+        Next
+        dgv.Rows.Add("Program Number", "", "0", "300", "1")
+        dgv.Rows.Add("Arc Power", "", "Standard-50", "Standard+50", "Standard+10")
+        dgv.Rows.Add("Gapset Position", "", "Standard-50", "Standard+50", "Standard-5")
+        page.GetType().GetProperty("dgvSpliceProgram", Flags).SetValue(page, dgv, Nothing)
+        Dim info As New MainteApp.frmAddSpliceProgramPlus.clsCopyDataInfoPlus With {.sProgramNumberVal = "152", .sArcPowerVal = "10", .sGapsetPositionVal = "-5"}
+        page.GetType().GetMethod("setCopyDataRowValuePlus", Flags).Invoke(page, {info, New Dictionary(Of String, Integer), "col5"})
+        Assert.Equal({"Standard+10", "Standard-5"}, {CStr(dgv(5, 1).Value), CStr(dgv(5, 2).Value)})
+    End Sub
+
+    <Fact>
     Public Sub Z2CPageReadsTheSplicerCsvIntoItsGrids()
         ' Built without its constructor (whose layout comes from the page's resources), with bare grids.
         Dim page As Object = Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(MainteApp.uctSplicerSettings_Z2C))

@@ -42,11 +42,15 @@ Public Class frmConnectionHistoryDetailImage_Z2C
     Private Sub previewImage()
 
         If Not pnlImageHistory1.BackgroundImage Is Nothing Then
+            Dim oldImage1 As Image = pnlImageHistory1.BackgroundImage
             pnlImageHistory1.BackgroundImage = Nothing
+            oldImage1.Dispose()
         End If
 
         If Not pnlImageHistory2.BackgroundImage Is Nothing Then
+            Dim oldImage2 As Image = pnlImageHistory2.BackgroundImage
             pnlImageHistory2.BackgroundImage = Nothing
+            oldImage2.Dispose()
         End If
 
         ' Wraps to the first pair after the last one; starting from -1 the first call shows index

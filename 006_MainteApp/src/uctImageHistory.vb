@@ -464,6 +464,7 @@ Public Class uctImageHistory
             ' The previous preview must be disposed before the copy below. Image.FromFile keeps
             ' its file locked, and the copy overwrites that same file.
             Me.pnlImageHistory.BackgroundImage.Dispose()
+            Me.pnlImageHistory.BackgroundImage = Nothing
         End If
         Dim strCopyFilePath As String = Path.Combine(settingInfoAccessHelper.getFixedMainteAppInfo().tempFolderPath, "imageHistoryCopy")
 

@@ -167,6 +167,20 @@ Public Class ApplicationTests
     End Sub
 
     <Fact>
+    Public Sub T72MPlusBelow104StartsWithoutSettingsAndConnectionHistory()
+        Using splicer As New TypedSplicer("AH0000000126", "--busy MM999 --error XX --firmware 1.02"), peer As New RemoteServiceTests.LocalPeer(replies(0))
+            Dim page As uctApplication = startPage(splicer, "ST_T72C", peer)
+            Try
+                Dim menu As TreeView = DirectCast(GetType(frmMainteApp).GetProperty("trvSidemenu", Flags).GetValue(page.FindForm(), Nothing), TreeView)
+                Assert.True(menu.Nodes.ContainsKey("nodErrorLog"))
+                Assert.False(menu.Nodes.ContainsKey("nodSplicerSettings") OrElse menu.Nodes.ContainsKey("nodConnectionHistory"))
+            Finally
+                closeAll(page)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub UploadOnABusySplicerShowsTheBusyMessageAndSendsNothing()
         Using splicer As New TypedSplicer("39X000000126", "--busy FT01015"), peer As New RemoteServiceTests.LocalPeer(replies(4))
             Dim page As uctApplication = startPage(splicer, "OTHER", peer)

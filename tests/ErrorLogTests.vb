@@ -140,6 +140,21 @@ Public Class ErrorLogTests
     End Sub
 
     <Fact>
+    Public Sub DoubleClickOnTheHeaderOfALogWithoutEntriesOpensNothing()
+        Using splicer As New TypedSplicer("39X000000124")
+            splicer.writeLog(LogHeader)
+            Dim page As uctErrorLog = startPage(splicer, "OTHER")
+            Try
+                fetch(page)
+                GetType(uctErrorLog).GetMethod("dgvErrorLog_CellDoubleClick", Flags).Invoke(page, {grid(page), New DataGridViewCellEventArgs(0, -1)})
+                Assert.Empty(Application.OpenForms.OfType(Of frmErrorLogDetail))
+            Finally
+                closeAll(page)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LogWithoutEntriesListsNothingAndAMissingLogGivesTheFileMessage()
         Using splicer As New TypedSplicer("39X000000124")
             splicer.writeLog(LogHeader)

@@ -901,19 +901,19 @@ Public Class frmMainteApp
 
 
         ' T-72M未対応のバージョンは弾く
-        If is72M AndAlso CDbl(settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion) < VER_T72M_OK Then
+        If is72M AndAlso Double.Parse(settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion, System.Globalization.CultureInfo.InvariantCulture) < VER_T72M_OK Then
             ' For example, firmware "1.000" fails here. The exception ends in the Load handler,
             ' which closes the form.
             Throw New clsMainteAppException(My.Resources.COMMON_MSG_ERR_SPLICER_TYPE_NOT_SUPPORTED)
         End If
 
 
-        If is502S AndAlso CDbl(settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion) < VER_T502S_OK Then
+        If is502S AndAlso Double.Parse(settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion, System.Globalization.CultureInfo.InvariantCulture) < VER_T502S_OK Then
             Throw New clsMainteAppException(My.Resources.COMMON_MSG_ERR_SPLICER_TYPE_NOT_SUPPORTED)
         End If
 
         ' z2cplus未対応のバージョン(v.1.002以下)は弾く
-        If isZ2CPlus AndAlso CDbl(settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion) < VER_Z2CP_OK Then
+        If isZ2CPlus AndAlso Double.Parse(settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion, System.Globalization.CultureInfo.InvariantCulture) < VER_Z2CP_OK Then
             ' For example, "1.002" fails and "1.003" passes.
             Throw New clsMainteAppException(My.Resources.COMMON_MSG_ERR_SPLICER_TYPE_NOT_SUPPORTED)
         End If
@@ -1122,7 +1122,7 @@ Public Class frmMainteApp
                     Me.applicationControl.gpbUpload_T72_Z2C.Visible = True
                     Me.applicationControl.isUpdLog = True
                     ' VER-1.005未満は設定関連と接続履歴関連の機能を使用不能とする
-                    If CDbl(settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion) < VER_Z2CP_SETTING_SPDATA_OK Then
+                    If Double.Parse(settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion, System.Globalization.CultureInfo.InvariantCulture) < VER_Z2CP_SETTING_SPDATA_OK Then
                         ' 使用不能項目の選択不能化
                         Me.trvSidemenu.Nodes.Remove(Me.trvSidemenu.Nodes.Item("nodSplicerSettings"))
                         Me.trvSidemenu.Nodes.Remove(Me.trvSidemenu.Nodes.Item("nodConnectionHistory"))
@@ -1181,7 +1181,7 @@ Public Class frmMainteApp
                 Me.applicationControl.gpbSyncServer.Visible = False
             Else
                 ' IF-250 に対応していないT-72C, Z2Cは遠隔機能と機器設定を使用不能とする
-                If CDbl(settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion) < VER_T72C_REMOTE_OK Then
+                If Double.Parse(settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion, System.Globalization.CultureInfo.InvariantCulture) < VER_T72C_REMOTE_OK Then
                     Me.trvSidemenu.Nodes.Remove(Me.trvSidemenu.Nodes.Item("nodMonitorRemote"))
                     Me.trvSidemenu.Nodes.Remove(Me.trvSidemenu.Nodes.Item("nodSplicerSettings"))
                 End If
@@ -1252,7 +1252,7 @@ Public Class frmMainteApp
                         Me.applicationControl.gpbUpload_T72_Z2C.Visible = True
                         Me.applicationControl.isUpdLog = True
                         ' A T-72C Plus below 1.19, e.g. "1.18", loses the settings page.
-                        If fusionSplicerTypeLogic.is72CPlusFusionSplicer(settingInfoAccessHelper.getConnectedFusionSplicerInfo.fusionSplicerType) AndAlso CDbl(settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion) < VER_T72C_SETTING_OK Then
+                        If fusionSplicerTypeLogic.is72CPlusFusionSplicer(settingInfoAccessHelper.getConnectedFusionSplicerInfo.fusionSplicerType) AndAlso Double.Parse(settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion, System.Globalization.CultureInfo.InvariantCulture) < VER_T72C_SETTING_OK Then
                             '-----  対象機種はT-72C Plus
                             '-----  機器設定を表示しない
                             ' アップロード不能項目の非表示化
@@ -1329,7 +1329,7 @@ Public Class frmMainteApp
             '-----  対象機種はT-72C, Z2C
             If (Me.fusionSplicerTypeLogic.isZ2CFusionSplicer(Me.settingInfoAccessHelper.getConnectedFusionSplicerInfo.fusionSplicerType) = True) Then
                 'Z2C
-                If (CDbl(Me.settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion) >= VER_T72C_REMOTE_OK) Then
+                If (Double.Parse(Me.settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion, System.Globalization.CultureInfo.InvariantCulture) >= VER_T72C_REMOTE_OK) Then
                     ' バージョン1.04以降の機種について
                     ret = True
                 Else
@@ -1341,7 +1341,7 @@ Public Class frmMainteApp
                     'T-72Mは未対応
                     ret = False
                 Else
-                    If (CDbl(Me.settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion) >= VER_T72C_SPDATA_OK) Then
+                    If (Double.Parse(Me.settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion, System.Globalization.CultureInfo.InvariantCulture) >= VER_T72C_SPDATA_OK) Then
                         ' バージョン1.09以降の機種
                         ret = True
                     Else
@@ -1366,7 +1366,7 @@ Public Class frmMainteApp
             '-----  対象機種はT-72C, Z2C, T-72M
             If (Me.fusionSplicerTypeLogic.isZ2CFusionSplicer(Me.settingInfoAccessHelper.getConnectedFusionSplicerInfo.fusionSplicerType) = True) Then
                 'Z2C
-                If (CDbl(Me.settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion) >= VER_Z2C_SPDATA_OK_2) Then
+                If (Double.Parse(Me.settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion, System.Globalization.CultureInfo.InvariantCulture) >= VER_Z2C_SPDATA_OK_2) Then
                     ' v1.05以降はT-72Cと同じく機器設定・接続履歴書き出し対応
                     ret = 1
                 Else
@@ -1379,7 +1379,7 @@ Public Class frmMainteApp
                     'T-72Mの場合のみ特別処理
                     ret = 2
                 Else
-                    If (CDbl(Me.settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion) >= VER_T72C_SPDATA_OK_2) Then
+                    If (Double.Parse(Me.settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion, System.Globalization.CultureInfo.InvariantCulture) >= VER_T72C_SPDATA_OK_2) Then
                         ' v1.10以降はZ2Cと同じく機器設定・接続履歴書き出し対応
                         ret = 1
                     Else
@@ -1405,7 +1405,7 @@ Public Class frmMainteApp
         '-----
         If (Me.fusionSplicerTypeLogic.is72MFusionSplicer(Me.settingInfoAccessHelper.getConnectedFusionSplicerInfo.fusionSplicerType) = True) Then
             '-----
-            Dim verTmp As Double = CDbl(Me.settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion)
+            Dim verTmp As Double = Double.Parse(Me.settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion, System.Globalization.CultureInfo.InvariantCulture)
             If verTmp < VER_T72M_OK Then
                 ret = 0
             ElseIf verTmp < VER_T72M_SPDATA_OK Then
@@ -1437,7 +1437,7 @@ Public Class frmMainteApp
         If 5 <= strfw.Length Then
             strfw = strfw.Substring(0, 5)
         End If
-        dblfw = CDbl(strfw)
+        dblfw = Double.Parse(strfw, System.Globalization.CultureInfo.InvariantCulture)
         '-----
         If dblfw < 1.032 Then
             '-----
@@ -1518,7 +1518,7 @@ Public Class frmMainteApp
 
     ''' <summary>T-72C機能制限</summary>
     Private Sub limitFunction_t72c()
-        Dim versionInfo As Double = CDbl(Me.settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion)
+        Dim versionInfo As Double = Double.Parse(Me.settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion, System.Globalization.CultureInfo.InvariantCulture)
 
         ' Below 1.26, e.g. "1.25", the common rules apply. From 1.26 the panel menu switches
         ' refine them.
@@ -1581,7 +1581,7 @@ Public Class frmMainteApp
 
     ''' <summary>T-502S機能制限</summary>
     Private Sub limitFunction_t502s()
-        Dim versionInfo As Double = CDbl(Me.settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion)
+        Dim versionInfo As Double = Double.Parse(Me.settingInfoAccessHelper.getConnectedFusionSplicerInfo.firmwareVersion, System.Globalization.CultureInfo.InvariantCulture)
 
         ' The threshold is the Z2C constant, 1.05. Firmware "1.04" loses all three data pages
         ' without reading the lock settings.

@@ -1047,14 +1047,14 @@ Public Class uctSoftwareUpdate
         End If
 
         'kernel,RFS
-        If nam(FwType.KERNEL).fver <> nam(FwType.KERNEL).uver OrElse Double.Parse(nam(FwType.APP).fver) < 1.02 Then
+        If nam(FwType.KERNEL).fver <> nam(FwType.KERNEL).uver OrElse Double.Parse(nam(FwType.APP).fver, System.Globalization.CultureInfo.InvariantCulture) < 1.02 Then
 
             '融着機バージョンが１.０２未満の時は強制的にtrue
             nam(FwType.KERNEL).flgInstall = True
 
         End If
 
-        If nam(FwType.RFS).fver <> nam(FwType.RFS).uver OrElse Double.Parse(nam(FwType.APP).fver) < 1.02 Then
+        If nam(FwType.RFS).fver <> nam(FwType.RFS).uver OrElse Double.Parse(nam(FwType.APP).fver, System.Globalization.CultureInfo.InvariantCulture) < 1.02 Then
 
             '融着機バージョンが１.０２未満の時は強制的にtrue
             nam(FwType.RFS).flgInstall = True
@@ -1062,7 +1062,7 @@ Public Class uctSoftwareUpdate
         End If
 
         '拡張フォントが実行対象ならフォントは実行しない
-        If Double.Parse(nam(FwType.APP).fver) < 1.02 Then
+        If Double.Parse(nam(FwType.APP).fver, System.Globalization.CultureInfo.InvariantCulture) < 1.02 Then
             nam(FwType.FONTEX).flgInstall = True
         End If
 
@@ -2066,7 +2066,7 @@ Public Class uctSoftwareUpdate
         fusionSplicerType = settingInfoAccessHelper.getConnectedFusionSplicerInfo.fusionSplicerType
         If fusionSplicerTypeLogic.is71CFusionSplicer(fusionSplicerType) AndAlso
                 Not Me.frm.isZ1CPlus AndAlso
-                Double.Parse(fusionSplicerVersion_Parts) <= CHECK_UPDBIN_SEND_DISNABLE_VERSION Then
+                Double.Parse(fusionSplicerVersion_Parts, System.Globalization.CultureInfo.InvariantCulture) <= CHECK_UPDBIN_SEND_DISNABLE_VERSION Then
             'LCD融着機の場合、単基板対応してなければ何もしないで処理を終える（融着機のR/W摩耗を考慮）
             isUpdateBin = False
             pbLogWriter.writeDebug("FwUpdate : Send Update.bin --> Skip(Type " & fusionSplicerType & " Ver " & fusionSplicerVersion_Parts & ")")
@@ -3694,7 +3694,7 @@ Public Class uctSoftwareUpdate
                 _checkNewTypeDisnableVersion = CHECK_NEW_HEATER_DISNABLE_VERSION_T201
             End If
 
-            If Double.Parse(_fusionSplicerVersion) < _checkNewTypeDisnableVersion Then
+            If Double.Parse(_fusionSplicerVersion, System.Globalization.CultureInfo.InvariantCulture) < _checkNewTypeDisnableVersion Then
                 isNewType = False
                 pbLogWriter.writeDebug("processNewTypeHeater : " _
                               & "checkNewTypeHeater --> Skip(Type " & _fusionSplicerType & " Ver " & _fusionSplicerVersion & ")")

@@ -75,7 +75,7 @@ Partial Public Class clsCommandSet
             resText = sendRecvResult.resText.Replace(vbCr, "").Replace(vbLf, "")
 
             '送受信結果判定
-            If sendRecvResult.result = 0 Then
+            If sendRecvResult.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 '正常受信時
 
                 If resText.StartsWith("AT3E00") _
@@ -176,7 +176,7 @@ Partial Public Class clsCommandSet
             resText = sendRecvResult.resText.Replace(vbCr, "").Replace(vbLf, "")
 
             '送受信結果判定
-            If sendRecvResult.result = 0 Then
+            If sendRecvResult.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 '正常受信時
 
                 If resText.StartsWith("AT3E00") _
@@ -261,7 +261,7 @@ Partial Public Class clsCommandSet
 
         ' conditionNo is assigned only on success. On either failure path the caller's value is
         ' left unchanged and recording is stopped.
-        If sendRecvResult.result = 0 Then
+        If sendRecvResult.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
             If resText.StartsWith("RM00E") Then
                 ' Substring(5) drops the five-character "RM00E" prefix, so "RM00E12" gives "12".
                 conditionNo = resText.Substring(5).Replace(vbCrLf, "")

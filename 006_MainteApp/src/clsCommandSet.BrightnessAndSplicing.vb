@@ -48,7 +48,7 @@ Partial Public Class clsCommandSet
             ' CR and LF are stripped so the reply can be compared exactly against the expected
             ' status string.
             resMes181 = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resMes181 = "MM18E00" Then
                     '正常応答の場合下記処理
                     sendOkMessage(frm)
@@ -69,7 +69,7 @@ Partial Public Class clsCommandSet
             cmdResInfo = comServiceHelper.doCommand("MM70", Nothing, Nothing, Nothing, Nothing, "0")
             Dim resMes70 As String = ""
             resMes70 = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 ' The MM70 reply carries measurement data besides the status, so it is matched
                 ' with Contains and passed whole to getBrightnessResultString. The first reading
                 ' is labelled (X) and the second (Y).
@@ -95,7 +95,7 @@ Partial Public Class clsCommandSet
             ' resMes181 is reused for the MM180 reply, which must match the same "MM18E00" as
             ' MM181.
             resMes181 = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resMes181 = "MM18E00" Then
                     '正常応答の場合下記処理
                     sendOkMessage(frm)
@@ -115,7 +115,7 @@ Partial Public Class clsCommandSet
             'MM70送信
             cmdResInfo = comServiceHelper.doCommand("MM70", Nothing, Nothing, Nothing, Nothing, "0")
             resMes70 = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resMes70.Contains("MM70E00") Then
                     '正常応答の場合下記処理
                     sendText = getBrightnessResultString(resMes70, "(Y)")
@@ -190,7 +190,7 @@ Partial Public Class clsCommandSet
             ' On this model MM701 and MM700 replace the MM181, MM70, MM180, MM70 sequence. Each
             ' reply is checked for "MM70E00" and labelled (X), then (Y).
             resMes70 = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resMes70.Contains("MM70E00") Then
                     '正常応答の場合下記処理
                     sendText = getBrightnessResultString(resMes70, "(X)")
@@ -211,7 +211,7 @@ Partial Public Class clsCommandSet
             'MM700送信
             cmdResInfo = comServiceHelper.doCommand("MM700", Nothing, Nothing, Nothing, Nothing, "0")
             resMes70 = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resMes70.Contains("MM70E00") Then
                     '正常応答の場合下記処理
                     sendText = getBrightnessResultString(resMes70, "(Y)")
@@ -285,7 +285,7 @@ Partial Public Class clsCommandSet
             'AF3送信
             Dim cmdResInfo = comServiceHelper.doCommand("AF3", Nothing, Nothing, Nothing, Nothing, "0")
             resMes = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resMes = "AF3E00" Then
                     '正常応答の場合下記処理
                     sendOkMessage(frm)
@@ -354,7 +354,7 @@ Partial Public Class clsCommandSet
             'IP0010送信
             cmdResInfo = comServiceHelper.doCommand("IP0010", Nothing, Nothing, Nothing, Nothing, "0")
             resMes = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 ' Replies are matched by prefix, so anything after "IP00E00" is ignored. IP0010
                 ' and IP0000 both expect the same prefix.
                 If resMes.StartsWith("IP00E00") Then
@@ -376,7 +376,7 @@ Partial Public Class clsCommandSet
             'IP0000送信
             cmdResInfo = comServiceHelper.doCommand("IP0000", Nothing, Nothing, Nothing, Nothing, "0")
             resMes = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resMes.StartsWith("IP00E00") Then
                     '正常応答の場合下記処理
                     sendOkMessage(frm)
@@ -440,7 +440,7 @@ Partial Public Class clsCommandSet
 
             Dim cmdResInfo = comServiceHelper.doCommand(realCommandStr, Nothing, Nothing, Nothing, Nothing, "0")
             resMes = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resMes.StartsWith("FT01E00") Then
                     '正常応答の場合下記処理
                     sendOkMessage(frm)
@@ -496,7 +496,7 @@ Partial Public Class clsCommandSet
             ' Here the command string is itself a file name, and the reply must start with
             ' "FT11E00".
             resMes = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resMes.StartsWith("FT11E00") Then
                     '正常応答の場合下記処理
                     sendOkMessage(frm)
@@ -573,7 +573,7 @@ Partial Public Class clsCommandSet
             'SP00001送信
             cmdResInfo = comServiceHelper.doCommand("SP00001", Nothing, Nothing, Nothing, Nothing, "0")
             resMes = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 ' A reply of "=0001" makes AT3 follow a successful AT1, and "=0000" skips it. Any
                 ' other reply ends the run before AT1, so AT2 is not sent either.
                 If resMes = "SP0E0:0001=0001" Then
@@ -630,7 +630,7 @@ Partial Public Class clsCommandSet
                 'AT1送信
                 cmdResInfo = comServiceHelper.doCommand(atCommand, Nothing, Nothing, Nothing, Nothing, "0")
                 resMes = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                If cmdResInfo.result = 0 Then
+                If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                     If resMes = "AT1E00" Then
                         '正常応答の場合下記処理
                         sendOkMessage(frm)
@@ -669,7 +669,7 @@ Partial Public Class clsCommandSet
                 'AT2送信
                 cmdResInfo = comServiceHelper.doCommand("AT2", Nothing, Nothing, Nothing, Nothing, "0")
                 resMes = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                If cmdResInfo.result = 0 Then
+                If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                     If resMes = "AT2E00" Then
                         '正常応答の場合下記処理
                         sendOkMessage(frm)
@@ -693,7 +693,7 @@ Partial Public Class clsCommandSet
                     'IP080送信
                     cmdResInfo = comServiceHelper.doCommand("IP080", Nothing, Nothing, Nothing, Nothing, "0")
                     resMes = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                    If cmdResInfo.result = 0 Then
+                    If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                         If resMes.StartsWith("IP08E0") Then
                             resMes = resMes.Replace("IP08E00", "")
                             ' The reply holds the loss in thousandths of a dB after the prefix.
@@ -745,7 +745,7 @@ Partial Public Class clsCommandSet
 
                     resMes = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
 
-                    If cmdResInfo.result = 0 Then
+                    If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                         If resMes.StartsWith("SC01E0") Then
                             ' The alignment core count is the integer after the first '='. A reply
                             ' ending in "=4" makes the IP65 loop below report the first four loss
@@ -775,7 +775,7 @@ Partial Public Class clsCommandSet
                     'IP65送信
                     cmdResInfo = comServiceHelper.doCommand("IP65", Nothing, Nothing, Nothing, Nothing, "0")
                     resMes = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                    If cmdResInfo.result = 0 Then
+                    If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                         If resMes.StartsWith("IP65E0") OrElse resMes.StartsWith("IP65E1") Then
 
                             Dim buff = ""

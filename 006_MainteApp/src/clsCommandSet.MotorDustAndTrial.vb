@@ -62,7 +62,7 @@ Partial Public Class clsCommandSet
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
 			' A nonzero result means the exchange itself failed and goes to sendComErrorMessage. A
 			' zero result with an unexpected reply goes to sendErrorMessage.
-			If (cmdResInfo.result = 0) Then
+			If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 				If (msg.StartsWith("AA10E00")) Then
 					sendOkMessage(frm)
 				Else
@@ -83,7 +83,7 @@ Partial Public Class clsCommandSet
 			cmdResInfo = comServiceHelper.doCommand("AA101002", Nothing, Nothing, Nothing, Nothing, "0")
 
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-			If (cmdResInfo.result = 0) Then
+			If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 				If (msg.StartsWith("AA10E00")) Then
 					sendOkMessage(frm)
 				Else
@@ -104,7 +104,7 @@ Partial Public Class clsCommandSet
 			cmdResInfo = comServiceHelper.doCommand("MC010101", Nothing, Nothing, Nothing, Nothing, "0")
 
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-			If (cmdResInfo.result = 0) Then
+			If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 				If (msg.StartsWith("MC01E0")) Then
 					resolutionText = cmdResInfo.resText.Replace("MC01E0:0101=", "")
 					resolution = System.Convert.ToDouble(resolutionText)
@@ -133,7 +133,7 @@ Partial Public Class clsCommandSet
 			cmdResInfo = comServiceHelper.doCommand("MC010201", Nothing, Nothing, Nothing, Nothing, "0")
 
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-			If (cmdResInfo.result = 0) Then
+			If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 				If (msg.StartsWith("MC01E0")) Then
 					resolutionText = cmdResInfo.resText.Replace("MC01E0:0201=", "")
 					resolution = System.Convert.ToDouble(resolutionText)
@@ -163,7 +163,7 @@ Partial Public Class clsCommandSet
 				cmdResInfo = comServiceHelper.doCommand("MC010301", Nothing, Nothing, Nothing, Nothing, "0")
 
 				msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-				If (cmdResInfo.result = 0) Then
+				If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 					If (msg.StartsWith("MC01E0")) Then
 						resolutionText = cmdResInfo.resText.Replace("MC01E0:0301=", "")
 						resolution = System.Convert.ToDouble(resolutionText)
@@ -188,7 +188,7 @@ Partial Public Class clsCommandSet
 				cmdResInfo = comServiceHelper.doCommand("MC010401", Nothing, Nothing, Nothing, Nothing, "0")
 
 				msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-				If (cmdResInfo.result = 0) Then
+				If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 					If (msg.StartsWith("MC01E0")) Then
 						resolutionText = cmdResInfo.resText.Replace("MC01E0:0401=", "")
 						resolution = System.Convert.ToDouble(resolutionText)
@@ -219,7 +219,7 @@ Partial Public Class clsCommandSet
 					cmdResInfo = comServiceHelper.doCommand("MC010501", Nothing, Nothing, Nothing, Nothing, "0")
 
 					msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-					If (cmdResInfo.result = 0) Then
+					If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 						If (msg.StartsWith("MC01E0")) Then
 							resolutionText = cmdResInfo.resText.Replace("MC01E0:0501=", "")
 							resolution = System.Convert.ToDouble(resolutionText)
@@ -244,7 +244,7 @@ Partial Public Class clsCommandSet
 					cmdResInfo = comServiceHelper.doCommand("MC010601", Nothing, Nothing, Nothing, Nothing, "0")
 
 					msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-					If (cmdResInfo.result = 0) Then
+					If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 						If (msg.StartsWith("MC01E0")) Then
 							resolutionText = cmdResInfo.resText.Replace("MC01E0:0601=", "")
 							resolution = System.Convert.ToDouble(resolutionText)
@@ -357,7 +357,7 @@ Partial Public Class clsCommandSet
 			cmdResInfo = comServiceHelper.doCommand("SP0" & sp0SettingType, Nothing, Nothing, Nothing, Nothing, "0")
 
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-			If (cmdResInfo.result = 0) Then
+			If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 				' This is an exact match on the stripped reply. "=0000" clears isSpacing and
 				' "=0001" sets it; any other value is treated as an error and aborts.
 				If (msg = "SP0E0:" & sp0SettingType & "=0000") Then
@@ -381,7 +381,7 @@ Partial Public Class clsCommandSet
 			cmdResInfo = comServiceHelper.doCommand("AA101000", Nothing, Nothing, Nothing, Nothing, "0")
 
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-			If (cmdResInfo.result = 0) Then
+			If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 				If (msg.StartsWith("AA10E00")) Then
 					sendOkMessage(frm)
 				Else
@@ -402,7 +402,7 @@ Partial Public Class clsCommandSet
 			cmdResInfo = comServiceHelper.doCommand("AA101002", Nothing, Nothing, Nothing, Nothing, "0")
 
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-			If (cmdResInfo.result = 0) Then
+			If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 				If (msg.StartsWith("AA10E00")) Then
 					sendOkMessage(frm)
 				Else
@@ -423,7 +423,7 @@ Partial Public Class clsCommandSet
 			cmdResInfo = comServiceHelper.doCommand("MC010101", Nothing, Nothing, Nothing, Nothing, "0")
 
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-			If (cmdResInfo.result = 0) Then
+			If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 				If (msg.StartsWith("MC01E0")) Then
 					resolutionText = cmdResInfo.resText.Replace("MC01E0:0101=", "")
 					resolution = System.Convert.ToDouble(resolutionText)
@@ -449,7 +449,7 @@ Partial Public Class clsCommandSet
 			cmdResInfo = comServiceHelper.doCommand("MC010201", Nothing, Nothing, Nothing, Nothing, "0")
 
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-			If (cmdResInfo.result = 0) Then
+			If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 				If (msg.StartsWith("MC01E0")) Then
 					resolutionText = cmdResInfo.resText.Replace("MC01E0:0201=", "")
 					resolution = System.Convert.ToDouble(resolutionText)
@@ -474,7 +474,7 @@ Partial Public Class clsCommandSet
 			cmdResInfo = comServiceHelper.doCommand("MC010301", Nothing, Nothing, Nothing, Nothing, "0")
 
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-			If (cmdResInfo.result = 0) Then
+			If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 				If (msg.StartsWith("MC01E0")) Then
 					resolutionText = cmdResInfo.resText.Replace("MC01E0:0301=", "")
 					resolution = System.Convert.ToDouble(resolutionText)
@@ -499,7 +499,7 @@ Partial Public Class clsCommandSet
 			cmdResInfo = comServiceHelper.doCommand("MC010401", Nothing, Nothing, Nothing, Nothing, "0")
 
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-			If (cmdResInfo.result = 0) Then
+			If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 				If (msg.StartsWith("MC01E0")) Then
 					resolutionText = cmdResInfo.resText.Replace("MC01E0:0401=", "")
 					resolution = System.Convert.ToDouble(resolutionText)
@@ -524,7 +524,7 @@ Partial Public Class clsCommandSet
 			cmdResInfo = comServiceHelper.doCommand("MC010501", Nothing, Nothing, Nothing, Nothing, "0")
 
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-			If (cmdResInfo.result = 0) Then
+			If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 				If (msg.StartsWith("MC01E0")) Then
 					resolutionText = cmdResInfo.resText.Replace("MC01E0:0501=", "")
 					resolution = System.Convert.ToDouble(resolutionText)
@@ -553,7 +553,7 @@ Partial Public Class clsCommandSet
 				cmdResInfo = comServiceHelper.doCommand("MC010601", Nothing, Nothing, Nothing, Nothing, "0")
 
 				msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-				If (cmdResInfo.result = 0) Then
+				If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 					If (msg.StartsWith("MC01E0")) Then
 						resolutionText = cmdResInfo.resText.Replace("MC01E0:0601=", "")
 						resolution = System.Convert.ToDouble(resolutionText)
@@ -637,7 +637,7 @@ Partial Public Class clsCommandSet
 			cmdResInfo = comServiceHelper.doCommand("MM2716017", Nothing, Nothing, Nothing, Nothing, "0")
 
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-			If (cmdResInfo.result = 0) Then
+			If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 				' Contains is used, not StartsWith, so the code may appear anywhere in the reply.
 				' E00 is tested first, so a reply holding both codes counts as OK.
 				If (msg.Contains("MM27E00")) Then
@@ -672,7 +672,7 @@ Partial Public Class clsCommandSet
 			cmdResInfo = comServiceHelper.doCommand("MM2706017", Nothing, Nothing, Nothing, Nothing, "0")
 
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-			If (cmdResInfo.result = 0) Then
+			If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 				If (msg.Contains("MM27E00")) Then
 					sendMsg = "Y : " & ControlChars.NewLine & "OK." & ControlChars.NewLine & cmdResInfo.resText.Replace("MM27E00" & ControlChars.NewLine, "")
 					sendMessage(frm, sendMsg)
@@ -769,7 +769,7 @@ Partial Public Class clsCommandSet
 			cmdResInfo = comServiceHelper.doCommand("MM2716" & dust_version, Nothing, Nothing, Nothing, Nothing, "0")
 
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-			If (cmdResInfo.result = 0) Then
+			If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 				If (msg.Contains("MM27E00")) Then
 					sendMsg = "X : " & ControlChars.NewLine & "OK." & ControlChars.NewLine & cmdResInfo.resText.Replace("MM27E00" & ControlChars.NewLine, "")
 					sendMessage(frm, sendMsg)
@@ -798,7 +798,7 @@ Partial Public Class clsCommandSet
 			cmdResInfo = comServiceHelper.doCommand("MM2706" & dust_version, Nothing, Nothing, Nothing, Nothing, "0")
 
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-			If (cmdResInfo.result = 0) Then
+			If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 				If (msg.Contains("MM27E00")) Then
 					sendMsg = "Y : " & ControlChars.NewLine & "OK." & ControlChars.NewLine & cmdResInfo.resText.Replace("MM27E00" & ControlChars.NewLine, "")
 					sendMessage(frm, sendMsg)
@@ -884,7 +884,7 @@ Partial Public Class clsCommandSet
 			cmdResInfo = comServiceHelper.doCommand("AA031500", Nothing, Nothing, Nothing, Nothing, "0")
 
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-			If (cmdResInfo.result = 0) Then
+			If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 				If (msg.StartsWith("AA03E00")) Then
 					sendOkMessage(frm)
 
@@ -921,7 +921,7 @@ Partial Public Class clsCommandSet
 			cmdResInfo = comServiceHelper.doCommand("AA031504", Nothing, Nothing, Nothing, Nothing, "0")
 
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-			If (cmdResInfo.result = 0) Then
+			If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 				If (msg.StartsWith("AA03E00")) Then
 					sendOkMessage(frm)
 
@@ -942,7 +942,7 @@ Partial Public Class clsCommandSet
 			cmdResInfo = comServiceHelper.doCommand("MM171", Nothing, Nothing, Nothing, Nothing, "0")
 
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-			If (cmdResInfo.result = 0) Then
+			If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 				If (msg.StartsWith("MM17E00")) Then
 					sendOkMessage(frm)
 
@@ -970,7 +970,7 @@ Partial Public Class clsCommandSet
 			cmdResInfo = comServiceHelper.doCommand("FT01306", Nothing, Nothing, Nothing, Nothing, "0")
 
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-			If (cmdResInfo.result = 0) Then
+			If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 				If (msg.StartsWith("FT01E00")) Then
 					sendOkMessage(frm)
 
@@ -1013,7 +1013,7 @@ Partial Public Class clsCommandSet
 			' Unlike FT01306, this file is uploaded as received, without CSV conversion, under the
 			' splicer's file name. Only the file-name part is shown in the message.
 			msg = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-			If (cmdResInfo.result = 0) Then
+			If (cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
 				If (msg.StartsWith("FT01E00")) Then
 					sendOkMessage(frm)
 

@@ -66,7 +66,7 @@ Partial Public Class clsCommandSet
             Me.sendMessage(frm, message)
             ' A non-zero result is reported as a communication error, and the reply text is
             ' not examined.
-            If cmdResultInfo.result = 0 Then
+            If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 ' This is a prefix match, so any text after AA30E00 is still taken as a pass.
                 ' The same prefix is the pass reply for all four sub-commands.
                 If recMessage.StartsWith("AA30E00") Then
@@ -101,7 +101,7 @@ Partial Public Class clsCommandSet
             recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
             message = My.Resources.REMOTE_MSG_INFO_COMMANDSET_SELF_INSPECTION_MOTOR
             Me.sendMessage(frm, message)
-            If cmdResultInfo.result = 0 Then
+            If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If recMessage.StartsWith("AA30E00") Then
                     Me.sendOkMessage(frm)
 
@@ -129,7 +129,7 @@ Partial Public Class clsCommandSet
             recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
             message = My.Resources.REMOTE_MSG_INFO_COMMANDSET_SELF_INSPECTION_OPTICAL_SYSTEM
             Me.sendMessage(frm, message)
-            If cmdResultInfo.result = 0 Then
+            If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If recMessage.StartsWith("AA30E00") Then
                     Me.sendOkMessage(frm)
 
@@ -157,7 +157,7 @@ Partial Public Class clsCommandSet
             recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
             message = My.Resources.REMOTE_MSG_INFO_COMMANDSET_SELF_INSPECTION_HEATER
             Me.sendMessage(frm, message)
-            If cmdResultInfo.result = 0 Then
+            If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If recMessage.StartsWith("AA30E00") Then
                     Me.sendOkMessage(frm)
                 Else
@@ -240,13 +240,13 @@ Partial Public Class clsCommandSet
                 ' RM00E001 means another command set is already running. In that case it
                 ' counts as OK, and RM01030001 is not sent, but the Finally still sends
                 ' RM01030000.
-                If cmdResultInfo.result = 0 Then
+                If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                     If recMessage = "RM00E000" Then
                         Me.sendOkMessage(frm)
                         '加圧モード
                         cmdResultInfo = comServiceHelper.doCommand("RM01030001", Nothing, Nothing, Nothing, Nothing, "0")
                         recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                        If cmdResultInfo.result = 0 Then
+                        If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                             If recMessage = "RM01E000" Then
                                 Me.sendOkMessage(frm)
                             Else
@@ -285,7 +285,7 @@ Partial Public Class clsCommandSet
                 '加圧検査モード設定
                 cmdResultInfo = comServiceHelper.doCommand("SP00001", Nothing, Nothing, Nothing, Nothing, "0")
                 recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                If cmdResultInfo.result = 0 Then
+                If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                     ' Only these two replies are accepted; any other reply ends the test.
                     ' Recording has not begun yet at this point.
                     If recMessage = "SP0E0:0001=0001" Then 'OKの場合のレスポンスは？
@@ -334,7 +334,7 @@ Partial Public Class clsCommandSet
 
                     cmdResultInfo = comServiceHelper.doCommand(cmdString, Nothing, Nothing, Nothing, Nothing, "0")
                     recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                    If cmdResultInfo.result = 0 Then
+                    If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                         ' The exact-match pass replies must be tested before the
                         ' StartsWith("AT1E01") branch. Otherwise "AT1E01700" would fall into
                         ' the error path.
@@ -373,7 +373,7 @@ Partial Public Class clsCommandSet
                     '融着登録線登録要求モード解除
                     cmdResultInfo = comServiceHelper.doCommand("AT2", Nothing, Nothing, Nothing, Nothing, "0")
                     recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                    If cmdResultInfo.result = 0 Then
+                    If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                         If recMessage = "AT2E00" Then
                             Me.sendOkMessage(frm)
                         Else
@@ -392,7 +392,7 @@ Partial Public Class clsCommandSet
                     '試験データ問い合せ
                     cmdResultInfo = comServiceHelper.doCommand("TD00", Nothing, Nothing, Nothing, Nothing, "0")
                     recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                    If cmdResultInfo.result = 0 Then
+                    If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                         ' The end marker is checked on the stripped text, but the buffer is
                         ' built from the raw text, so the device's line breaks are kept in the
                         ' output and the monitor file.
@@ -426,7 +426,7 @@ Partial Public Class clsCommandSet
                 ' set by RM01030001 whichever path was taken.
                 cmdResultInfo = comServiceHelper.doCommand("RM01030000", Nothing, Nothing, Nothing, Nothing, "0")
                 recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                If cmdResultInfo.result = 0 Then
+                If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                     ' OKの場合のレスポンスは0005
                     If recMessage = "RM01E000" Then
                         Me.sendOkMessage(frm)
@@ -501,13 +501,13 @@ Partial Public Class clsCommandSet
                 recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
                 ' RM00E001 is treated as OK without sending RM01030001. RM01030000 is still
                 ' sent in the Finally.
-                If cmdResultInfo.result = 0 Then
+                If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                     If recMessage = "RM00E000" Then
                         Me.sendOkMessage(frm)
                         '加圧モード
                         cmdResultInfo = comServiceHelper.doCommand("RM01030001", Nothing, Nothing, Nothing, Nothing, "0")
                         recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                        If cmdResultInfo.result = 0 Then
+                        If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                             If recMessage = "RM01E000" Then
                                 Me.sendOkMessage(frm)
                             Else
@@ -546,7 +546,7 @@ Partial Public Class clsCommandSet
                 recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
                 ' Any reply other than these two ends the test before recording begins. The
                 ' Finally still sends RM01030000.
-                If cmdResultInfo.result = 0 Then
+                If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                     If recMessage = "SP0E0:0001=0001" Then 'OKの場合のレスポンスは？
                         Me.sendOkMessage(frm)
                         inspectionOfPressurized = True
@@ -602,7 +602,7 @@ Partial Public Class clsCommandSet
 
                     cmdResultInfo = comServiceHelper.doCommand(cmdString, Nothing, Nothing, Nothing, Nothing, "0")
                     recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                    If cmdResultInfo.result = 0 Then
+                    If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                         ' This is exact matching and must come before the StartsWith branch.
                         ' "AT1E017000" is the only AT1E01 reply treated as a pass for this
                         ' command set.
@@ -641,7 +641,7 @@ Partial Public Class clsCommandSet
                     '融着登録線登録要求モード解除
                     cmdResultInfo = comServiceHelper.doCommand("AT2", Nothing, Nothing, Nothing, Nothing, "0")
                     recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                    If cmdResultInfo.result = 0 Then
+                    If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                         If recMessage = "AT2E00" Then
                             Me.sendOkMessage(frm)
                         Else
@@ -659,7 +659,7 @@ Partial Public Class clsCommandSet
                     '試験データ問い合せ
                     cmdResultInfo = comServiceHelper.doCommand("TD00", Nothing, Nothing, Nothing, Nothing, "0")
                     recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                    If cmdResultInfo.result = 0 Then
+                    If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                         If recMessage.EndsWith("TD00E00") Then
                             Me.sendOkMessage(frm)
                             ' The buffer is built from the raw reply, with the end marker
@@ -689,7 +689,7 @@ Partial Public Class clsCommandSet
                 ' Always sent, even after failures or a cancel. Its outcome is only reported.
                 cmdResultInfo = comServiceHelper.doCommand("RM01030000", Nothing, Nothing, Nothing, Nothing, "0")
                 recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                If cmdResultInfo.result = 0 Then
+                If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                     ' OKの場合のレスポンスは0005
                     If recMessage = "RM01E000" Then
                         Me.sendOkMessage(frm)
@@ -799,14 +799,14 @@ Partial Public Class clsCommandSet
                 recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
                 ' Here the busy reply is RM00E016 rather than RM00E001. On that reply,
                 ' RM01030016 is skipped.
-                If cmdResultInfo.result = 0 Then
+                If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                     If recMessage = "RM00E000" Then
                         Me.sendOkMessage(frm)
                         '単線アークモード
                         cmdResultInfo = comServiceHelper.doCommand("RM01030016", Nothing, Nothing, Nothing, Nothing, "0")
 
                         recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                        If cmdResultInfo.result = 0 Then
+                        If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                             If recMessage = "RM01E000" Then
                                 Me.sendOkMessage(frm)
                             Else
@@ -845,7 +845,7 @@ Partial Public Class clsCommandSet
                 recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
                 ' Any reply other than these two ends the test before recording begins. The
                 ' Finally still sends RM01030000.
-                If cmdResultInfo.result = 0 Then
+                If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                     If recMessage = "SP0E0:0001=0001" Then 'OKの場合のレスポンスは？
                         Me.sendOkMessage(frm)
                         inspectionOfPressurized = True
@@ -899,7 +899,7 @@ Partial Public Class clsCommandSet
 
                     cmdResultInfo = comServiceHelper.doCommand(cmdString, Nothing, Nothing, Nothing, Nothing, "0")
                     recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                    If cmdResultInfo.result = 0 Then
+                    If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                         ' Unlike the t72m and t72c variants, every AT1E01 reply goes to the
                         ' error branch, so the error is reported even when AT3 is then sent.
                         If recMessage = "AT1E00" Then
@@ -937,7 +937,7 @@ Partial Public Class clsCommandSet
                     '融着登録線登録要求モード解除
                     cmdResultInfo = comServiceHelper.doCommand("AT2", Nothing, Nothing, Nothing, Nothing, "0")
                     recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                    If cmdResultInfo.result = 0 Then
+                    If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                         If recMessage = "AT2E00" Then
                             Me.sendOkMessage(frm)
                         Else
@@ -955,7 +955,7 @@ Partial Public Class clsCommandSet
                     '試験データ問い合せ
                     cmdResultInfo = comServiceHelper.doCommand("TD00", Nothing, Nothing, Nothing, Nothing, "0")
                     recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                    If cmdResultInfo.result = 0 Then
+                    If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                         If recMessage.EndsWith("TD00E00") Then
                             Me.sendOkMessage(frm)
                             ' The buffer keeps the device's own line breaks, because it is
@@ -985,7 +985,7 @@ Partial Public Class clsCommandSet
                 ' Always sent, even after failures or a cancel. The reply is only reported.
                 cmdResultInfo = comServiceHelper.doCommand("RM01030000", Nothing, Nothing, Nothing, Nothing, "0")
                 recMessage = cmdResultInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                If cmdResultInfo.result = 0 Then
+                If cmdResultInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                     ' OKの場合のレスポンスは0005
                     If recMessage = "RM01E000" Then
                         Me.sendOkMessage(frm)

@@ -83,7 +83,7 @@ Partial Public Class clsCommandSet
             '正常の場合はスキップ、それ以外は、終了する
             retString = result.resText.Replace(vbCr, "").Replace(vbLf, "")
 
-            If result.result = 0 Then
+            If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 ' HAD is True only for "SP0E0:0001=0001". "SP0E0:0001=0000" also continues but
                 ' leaves it False. Any other reply ends the method before recording starts and
                 ' before AT1, so no AT2 is needed.
@@ -169,7 +169,7 @@ Partial Public Class clsCommandSet
                 'レスポンスは、「AT1E00」の場合、正常であれば処理を継続し、それ以外の場合、終了する
                 retString = result.resText.Replace(vbCr, "").Replace(vbLf, "")
 
-                If result.result = 0 Then
+                If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                     If retString = "AT1E00" Then
 
@@ -239,7 +239,7 @@ Partial Public Class clsCommandSet
 
                     retString = result.resText.Replace(vbCr, "").Replace(vbLf, "")
 
-                    If result.result = 0 Then
+                    If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                         'Lossデータ
                         If retString.StartsWith("IP08E0") Then
@@ -327,7 +327,7 @@ Partial Public Class clsCommandSet
 
                 ' The AT2 result overwrites result and retString. Anything logged after this point
                 ' refers to AT2, not to the earlier step.
-                If result.result = 0 Then
+                If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                     If retString = "AT2E00" Then
 
                         sendOkMessage(frm)
@@ -438,7 +438,7 @@ Partial Public Class clsCommandSet
             '正常の場合はスキップ、それ以外は、終了する
             retString = result.resText.Replace(vbCr, "").Replace(vbLf, "")
 
-            If result.result = 0 Then
+            If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 ' HAD is True only for "SP0E0:0001=0001". Any other reply besides
                 ' "SP0E0:0001=0000" ends the method before recording starts and before AT1.
                 If retString = "SP0E0:0001=0001" Then
@@ -510,7 +510,7 @@ Partial Public Class clsCommandSet
                 'レスポンスは、「AT1E00」の場合、正常であれば処理を継続し、それ以外の場合、終了する
                 retString = result.resText.Replace(vbCr, "").Replace(vbLf, "")
 
-                If result.result = 0 Then
+                If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                     If retString = "AT1E00" Then
 
@@ -604,7 +604,7 @@ Partial Public Class clsCommandSet
 
                     retString = result.resText.Replace(vbCr, "").Replace(vbLf, "")
 
-                    If result.result = 0 Then
+                    If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                         If retString.StartsWith("SC01E0") Then
                             ' cnt is the integer after the first "=" in the SC01 response, and it
                             ' limits how many IP65 loss values are shown. A response with no "="
@@ -636,7 +636,7 @@ Partial Public Class clsCommandSet
 
                     retString = result.resText.Replace(vbCr, "").Replace(vbLf, "")
 
-                    If result.result = 0 Then
+                    If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                         Dim strEth As String
                         Dim isE As Boolean
                         Dim lossInfos() As String
@@ -717,7 +717,7 @@ Partial Public Class clsCommandSet
 
                 retString = result.resText.Replace(vbCr, "").Replace(vbLf, "")
 
-                If result.result = 0 Then
+                If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                     If retString = "AT2E00" Then
 
                         sendOkMessage(frm)
@@ -811,7 +811,7 @@ Partial Public Class clsCommandSet
 
             retString = result.resText.Replace(vbCr, "").Replace(vbLf, "")
 
-            If result.result = 0 Then
+            If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 ' Only the prefix is checked, so any text after "MM17E00" is accepted.
                 If retString.StartsWith("MM17E00") Then
@@ -906,7 +906,7 @@ Partial Public Class clsCommandSet
 
             retString = result.resText.Replace(vbCr, "").Replace(vbLf, "")
 
-            If result.result = 0 Then
+            If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 If retString.StartsWith("IP00E00") Then
 
@@ -936,7 +936,7 @@ Partial Public Class clsCommandSet
 
             retString = result.resText.Replace(vbCr, "").Replace(vbLf, "")
 
-            If result.result = 0 Then
+            If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 ' IP0010 is answered with the same "IP00E00" prefix as IP0000.
                 If retString.StartsWith("IP00E00") Then
@@ -970,7 +970,7 @@ Partial Public Class clsCommandSet
 
                 retString = result.resText.Replace(vbCr, "").Replace(vbLf, "")
 
-                If result.result = 0 Then
+                If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                     If retString.StartsWith("IP52E0") Then
 
@@ -1000,7 +1000,7 @@ Partial Public Class clsCommandSet
 
                 retString = result.resText.Replace(vbCr, "").Replace(vbLf, "")
 
-                If result.result = 0 Then
+                If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                     If retString.StartsWith("IP01E00") Then
 
@@ -1096,7 +1096,7 @@ Partial Public Class clsCommandSet
 
             retString = result.resText.Replace(vbCr, "").Replace(vbLf, "")
 
-            If result.result = 0 Then
+            If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 If retString.StartsWith("IP00E00") Then
 
@@ -1126,7 +1126,7 @@ Partial Public Class clsCommandSet
 
             retString = result.resText.Replace(vbCr, "").Replace(vbLf, "")
 
-            If result.result = 0 Then
+            If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 ' IP0010 is answered with the same "IP00E00" prefix as IP0000.
                 If retString.StartsWith("IP00E00") Then
@@ -1156,7 +1156,7 @@ Partial Public Class clsCommandSet
 
             retString = result.resText.Replace(vbCr, "").Replace(vbLf, "")
 
-            If result.result = 0 Then
+            If result.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 ' IP521 is accepted on the "IP52E0" prefix, the same prefix insertFiber checks for
                 ' IP52.

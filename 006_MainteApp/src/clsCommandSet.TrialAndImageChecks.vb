@@ -64,7 +64,7 @@ Partial Public Class clsCommandSet
 
             ' コマンド制御結果
             '  コマンド受信していた
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 '      OK応答の場合、正常処理を継続する
                 If resValue.StartsWith("AA03E00") Then
@@ -119,7 +119,7 @@ Partial Public Class clsCommandSet
 
             ' コマンド制御結果
             '  コマンド受信していた
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 '      OK応答の場合、正常処理を継続する
                 If resValue.StartsWith("AA03E00") Then
@@ -151,7 +151,7 @@ Partial Public Class clsCommandSet
 
             ' コマンド制御結果
             '  コマンド受信していた
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 '      OK応答の場合、正常処理を継続する
                 If resValue.StartsWith("MM17E00") Then
@@ -200,7 +200,7 @@ Partial Public Class clsCommandSet
 
             resValue = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
 
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resValue.StartsWith("FT11E00") Then
                     sendOkMessage(frm)
 
@@ -251,7 +251,7 @@ Partial Public Class clsCommandSet
                 cmdResInfo = Me.comServiceHelper.doCommand("FT110InspectS1x.bmp", Nothing, Nothing, Nothing, Nothing, "0")
             End If
             resValue = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resValue.StartsWith("FT11E00") Then
                     sendOkMessage(frm)
                     ' クライアントへファイルを送信する
@@ -280,7 +280,7 @@ Partial Public Class clsCommandSet
                 cmdResInfo = Me.comServiceHelper.doCommand("FT110InspectS1y.bmp", Nothing, Nothing, Nothing, Nothing, "0")
             End If
             resValue = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resValue.StartsWith("FT11E00") Then
                     sendOkMessage(frm)
                     ' クライアントへファイルを送信する
@@ -386,7 +386,7 @@ Partial Public Class clsCommandSet
 
             '  コマンド制御結果
             '  コマンド受信していた（複数行想定：MM27E00\r\n0.001, 0.005, 0.999, \r\n
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 ' Contains accepts the code anywhere in the reply. E00 is tested first, so a reply
                 ' holding both codes counts as OK.
                 If resValue.Contains("MM27E00") Then
@@ -432,7 +432,7 @@ Partial Public Class clsCommandSet
 
             '  コマンド制御結果
             '  コマンド受信していた（複数行想定：MM27E00\r\n0.001, 0.005, 0.999, \r\n
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resValue.Contains("MM27E00") Then
                     resValue = resValue.Replace("MM27E00" & vbCrLf, "")
                     sendMessage = "OK." & vbCrLf & resValue
@@ -474,7 +474,7 @@ Partial Public Class clsCommandSet
 
             '  コマンド制御結果
             '  コマンド受信していた（複数行想定：MM27E00\r\n0.001, 0.005, 0.999, \r\n
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resValue.Contains("MM27E00") Then
                     resValue = resValue.Replace("MM27E00" & vbCrLf, "")
                     sendMessage = "OK." & vbCrLf & resValue
@@ -516,7 +516,7 @@ Partial Public Class clsCommandSet
 
             '  コマンド制御結果
             '  コマンド受信していた（複数行想定：MM27E00\r\n0.001, 0.005, 0.999, \r\n
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resValue.Contains("MM27E00") Then
                     resValue = resValue.Replace("MM27E00" & vbCrLf, "")
                     sendMessage = "OK." & vbCrLf & resValue
@@ -624,7 +624,7 @@ Partial Public Class clsCommandSet
 
             ' コマンド制御結果
             '  コマンド受信していた
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 '      OK応答の場合、正常処理を継続する
                 If resValue.StartsWith("MM17E00") Then
@@ -658,7 +658,7 @@ Partial Public Class clsCommandSet
 
             ' コマンド制御結果
             '  コマンド受信していた
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 '      OK応答の場合、正常処理を継続する
                 If resValue.StartsWith("IP00E00") Then
@@ -696,7 +696,7 @@ Partial Public Class clsCommandSet
 
             ' コマンド制御結果
             '  コマンド受信していた
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 '      OK応答の場合、正常処理を継続する
                 If resValue.StartsWith("IP00E00") Then
@@ -735,7 +735,7 @@ Partial Public Class clsCommandSet
 
             ' コマンド制御結果
             '  コマンド受信していた
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 '      OK応答の場合、正常処理を継続する
                 If resValue.StartsWith("MM999E0") Then
@@ -769,7 +769,7 @@ Partial Public Class clsCommandSet
 
             ' コマンド制御結果
             '  コマンド受信していた
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 '      OK応答の場合、正常処理を継続する
                 If resValue.StartsWith("MM18E00") Then
@@ -806,7 +806,7 @@ Partial Public Class clsCommandSet
 
             '  コマンド制御結果
             '  コマンド受信していた（複数行想定：MM27E00\r\n0.001, 0.005, 0.999, \r\n
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 ' This reply keeps its line breaks and is matched with Contains. Only MM65E0
                 ' followed by CRLF is removed for the OK text, and an NG reply is reported with
                 ' its line breaks intact.
@@ -841,7 +841,7 @@ Partial Public Class clsCommandSet
 
             ' コマンド制御結果
             '  コマンド受信していた
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 '      OK応答の場合、正常処理を継続する
                 If resValue.StartsWith("MM18E00") Then
@@ -875,7 +875,7 @@ Partial Public Class clsCommandSet
 
             '  コマンド制御結果
             '  コマンド受信していた（複数行想定：MM27E00\r\n0.001, 0.005, 0.999, \r\n
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resValue.Contains("MM65E0") Then
                     sendMessage = "OK." & vbCrLf & resValue.Replace("MM65E0" & vbCrLf, "")
                     Me.sendMessage(frm, sendMessage)
@@ -973,7 +973,7 @@ Partial Public Class clsCommandSet
 
             ' コマンド制御結果
             '  コマンド受信していた
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 '      OK応答の場合、正常処理を継続する
                 If resValue.StartsWith("MM17E00") Then
@@ -1007,7 +1007,7 @@ Partial Public Class clsCommandSet
 
             ' コマンド制御結果
             '  コマンド受信していた
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 '      OK応答の場合、正常処理を継続する
                 If resValue.StartsWith("IP00E00") Then
@@ -1044,7 +1044,7 @@ Partial Public Class clsCommandSet
 
             ' コマンド制御結果
             '  コマンド受信していた
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 '      OK応答の場合、正常処理を継続する
                 If resValue.StartsWith("IP00E00") Then
@@ -1079,7 +1079,7 @@ Partial Public Class clsCommandSet
 
             ' コマンド制御結果
             '  コマンド受信していた
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 '      OK応答の場合、正常処理を継続する
                 If resValue.StartsWith("MM999E0") Then
@@ -1117,7 +1117,7 @@ Partial Public Class clsCommandSet
 
             '  コマンド制御結果
             '  コマンド受信していた（複数行想定：MM27E00\r\n0.001, 0.005, 0.999, \r\n
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resValue.Contains("MM65E0") Then
                     sendMessage = "OK." & vbCrLf & resValue.Replace("MM65E0" & vbCrLf, "")
                     Me.sendMessage(frm, sendMessage)
@@ -1148,7 +1148,7 @@ Partial Public Class clsCommandSet
 
             '  コマンド制御結果
             '  コマンド受信していた（複数行想定：MM27E00\r\n0.001, 0.005, 0.999, \r\n
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resValue.Contains("MM65E0") Then
                     sendMessage = "OK." & vbCrLf & resValue.Replace("MM65E0" & vbCrLf, "")
                     Me.sendMessage(frm, sendMessage)
@@ -1305,7 +1305,7 @@ Partial Public Class clsCommandSet
 
             ' コマンド制御結果
             '  コマンド受信していた
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 '      OK応答の場合、正常処理を継続する
                 If resValue.StartsWith("AA30E00") Then
@@ -1357,7 +1357,7 @@ Partial Public Class clsCommandSet
 
             ' コマンド制御結果
             '  コマンド受信していた
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 '      OK応答の場合、正常処理を継続する
                 If resValue.StartsWith("AA30E00") Then
@@ -1408,7 +1408,7 @@ Partial Public Class clsCommandSet
 
             ' コマンド制御結果
             '  コマンド受信していた
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 '      OK応答の場合、正常処理を継続する
                 If resValue.StartsWith("AA30E00") Then
@@ -1458,7 +1458,7 @@ Partial Public Class clsCommandSet
 
             ' コマンド制御結果
             '  コマンド受信していた
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
 
                 '      OK応答の場合、正常処理を継続する
                 If resValue.StartsWith("AA30E00") Then

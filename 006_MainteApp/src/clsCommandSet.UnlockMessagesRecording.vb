@@ -33,7 +33,7 @@ Partial Public Class clsCommandSet
                 ' Line endings are stripped so the prefix and exact comparisons below ignore how
                 ' the splicer terminates its reply.
                 resText = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                If cmdResInfo.result = 0 Then
+                If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                     ' The prefix "SP0E0:" plus a four-character tag plus "=" is 11 characters, so
                     ' the length check of 15 guarantees at least four value characters; for
                     ' example "SP0E0:0421=0001" yields "0001".
@@ -69,7 +69,7 @@ Partial Public Class clsCommandSet
                 cmdStr = "PA00" & pairingStatus & "000000000000"
                 Dim cmdResInfo As clsCmdResInfo = comServiceHelper.doCommand(cmdStr, Nothing, Nothing, Nothing, Nothing, "0")
                 resText = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                If cmdResInfo.result = 0 Then
+                If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                     If resText.Length >= 7 AndAlso resText.Substring(0, 7) = "PA00E00" Then
                         sendOkMessage(frm)
                     Else
@@ -164,7 +164,7 @@ Partial Public Class clsCommandSet
                 cmdStr = "SP0" & tagMap(i)
                 Dim cmdResInfo As clsCmdResInfo = comServiceHelper.doCommand(cmdStr, Nothing, Nothing, Nothing, Nothing, "0")
                 resText = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                If cmdResInfo.result = 0 Then
+                If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                     ' When the tag is four characters long, the prefix is 11 characters and the
                     ' length check of 15 leaves at least four value characters, which the login ID
                     ' conversion below needs.
@@ -208,7 +208,7 @@ Partial Public Class clsCommandSet
                 cmdStr = "PA00" & pairingStatus & "000000000000" & pairingPassword
                 Dim cmdResInfo As clsCmdResInfo = comServiceHelper.doCommand(cmdStr, Nothing, Nothing, Nothing, Nothing, "0")
                 resText = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-                If cmdResInfo.result = 0 Then
+                If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                     If resText.Length >= 7 AndAlso resText.Substring(0, 7) = "PA00E00" Then
                         sendOkMessage(frm)
                     Else
@@ -252,7 +252,7 @@ Partial Public Class clsCommandSet
             'PL0+0の送信
             Dim cmdResInfo As clsCmdResInfo = comServiceHelper.doCommand("PL0+0", Nothing, Nothing, Nothing, Nothing, "0")
             resText = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 ' The PL0 reply must equal "PL0E0" exactly, while the PO00 reply below only needs
                 ' to contain "PO00E00".
                 If resText = "PL0E0" Then
@@ -269,7 +269,7 @@ Partial Public Class clsCommandSet
             'PO00の送信
             cmdResInfo = comServiceHelper.doCommand("PO00", Nothing, Nothing, Nothing, Nothing, "0")
             resText = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resText.Contains("PO00E00") Then
                     sendOkMessage(frm)
                 Else
@@ -316,7 +316,7 @@ Partial Public Class clsCommandSet
             'SL0の送信
             Dim cmdResInfo As clsCmdResInfo = comServiceHelper.doCommand("SL0", Nothing, Nothing, Nothing, Nothing, "0")
             resText = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resText = "SL0E0" Then
                     sendOkMessage(frm)
                 Else
@@ -331,7 +331,7 @@ Partial Public Class clsCommandSet
             'PO00の送信
             cmdResInfo = comServiceHelper.doCommand("PO00", Nothing, Nothing, Nothing, Nothing, "0")
             resText = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resText.Contains("PO00E00") Then
                     sendOkMessage(frm)
                 Else
@@ -378,7 +378,7 @@ Partial Public Class clsCommandSet
             'PWコマンドの送信
             Dim cmdResInfo As clsCmdResInfo = comServiceHelper.doCommand("PW0", Nothing, Nothing, Nothing, Nothing, "0")
             resText = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resText = "PW0E0" Then
                     sendOkMessage(frm)
                 Else
@@ -393,7 +393,7 @@ Partial Public Class clsCommandSet
             'PO00の送信
             cmdResInfo = comServiceHelper.doCommand("PO00", Nothing, Nothing, Nothing, Nothing, "0")
             resText = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resText.Contains("PO00E00") Then
                     sendOkMessage(frm)
                 Else
@@ -775,7 +775,7 @@ Partial Public Class clsCommandSet
 
         cmdResInfo = comServiceHelper.doCommand("AT3", Nothing, Nothing, Nothing, Nothing, "0")
         resText = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-        If cmdResInfo.result = 0 Then
+        If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
             If resText.StartsWith("AT3E00") Then
                 sendOkMessage(frm)
                 result = True
@@ -803,7 +803,7 @@ Partial Public Class clsCommandSet
 
         cmdResInfo = comServiceHelper.doCommand("AT3", Nothing, Nothing, Nothing, Nothing, "0")
         resText = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-        If cmdResInfo.result = 0 Then
+        If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
             ' Besides the AT3E00 prefix, only the exact reply "AT3E017000" counts as success; the
             ' T72M variant instead accepts the nine-character "AT3E01700", so neither matches the
             ' other's reply.
@@ -827,7 +827,7 @@ Partial Public Class clsCommandSet
 
         cmdResInfo = comServiceHelper.doCommand("AT3", Nothing, Nothing, Nothing, Nothing, "0")
         resText = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-        If cmdResInfo.result = 0 Then
+        If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
             If resText.StartsWith("AT3E00") OrElse resText = "AT3E01700" Then
                 sendOkMessage(frm)
                 result = True
@@ -857,7 +857,7 @@ Partial Public Class clsCommandSet
             isArcing = False
             cmdResInfo = comServiceHelper.doCommand("AT3", Nothing, Nothing, Nothing, Nothing, "0")
             resText = cmdResInfo.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If cmdResInfo.result = 0 Then
+            If cmdResInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 If resText.StartsWith("AT3E00") Then
                     sendOkMessage(frm)
                     If Not stopStatusBeforeArcing Then

@@ -426,7 +426,7 @@ Partial Public Class clsCommandSet
             ' multi-line reply becomes one string before it is compared.
             result = res.resText.Replace(vbCr, "").Replace(vbLf, "") '前後の改行削除
 
-            If (res.result = 0) Then
+            If (res.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
                 ' The MM18 reply must equal "MM18E00" exactly. The MM70 reply below only has to
                 ' contain "MM70E00", because it also carries the values that
                 ' getBrightnessResultString formats.
@@ -455,7 +455,7 @@ Partial Public Class clsCommandSet
             res = comServiceHelper.doCommand("MM70", Nothing, Nothing, Nothing, Nothing, "0")
             result = res.resText.Replace(vbCr, "").Replace(vbLf, "") '前後の改行削除
 
-            If (res.result = 0) Then
+            If (res.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
                 If (result.Contains("MM70E00")) Then
                     'OK
                     message = getBrightnessResultString(result, "(X)")
@@ -479,7 +479,7 @@ Partial Public Class clsCommandSet
             ' Y軸コマンドを実行する(MM18) 
             res = comServiceHelper.doCommand("MM180", Nothing, Nothing, Nothing, Nothing, "0")
             result = res.resText.Replace(vbCr, "").Replace(vbLf, "") '前後の改行削除
-            If (res.result = 0) Then
+            If (res.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
                 If (result = "MM18E00") Then
                     'OK
                     sendOkMessage(frm)
@@ -502,7 +502,7 @@ Partial Public Class clsCommandSet
             res = comServiceHelper.doCommand("MM70", Nothing, Nothing, Nothing, Nothing, "0")
             result = res.resText.Replace(vbCr, "").Replace(vbLf, "") '前後の改行削除
 
-            If (res.result = 0) Then
+            If (res.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
                 If (result.Contains("MM70E00")) Then
                     'OK
                     message = getBrightnessResultString(result, "(Y)")
@@ -582,7 +582,7 @@ Partial Public Class clsCommandSet
             res = comServiceHelper.doCommand("MM701", Nothing, Nothing, Nothing, Nothing, "0")
             result = res.resText.Replace(vbCr, "").Replace(vbLf, "") '前後の改行削除
 
-            If (res.result = 0) Then
+            If (res.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
                 ' As in ninePointsBrightness, a reply that contains "MM70E00" anywhere passes and
                 ' is handed whole to getBrightnessResultString.
                 If (result.Contains("MM70E00")) Then
@@ -609,7 +609,7 @@ Partial Public Class clsCommandSet
             res = comServiceHelper.doCommand("MM700", Nothing, Nothing, Nothing, Nothing, "0")
             result = res.resText.Replace(vbCr, "").Replace(vbLf, "") '前後の改行削除
 
-            If (res.result = 0) Then
+            If (res.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
                 If (result.Contains("MM70E00")) Then
                     'OK
                     message = getBrightnessResultString(result, "(Y)")

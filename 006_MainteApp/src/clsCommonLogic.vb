@@ -27,7 +27,7 @@ Partial Public Class clsCommonLogic
         Dim msg As String
 
         resInfo = comService.doCommand("MM888", Nothing, Nothing, Nothing, Nothing, "0")
-        If resInfo.result = 0 Then
+        If resInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
             ret = resInfo.resText
             'MM888E[XX]　から｢MM888E｣及び crlf を除去。
 
@@ -38,7 +38,7 @@ Partial Public Class clsCommonLogic
         Else
             ' Only result 2 (busy) shows a message; any other nonzero result returns an empty
             ' string silently.
-            If (resInfo.result = 2) Then
+            If (resInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.FUSION_SPLICER_STATUS_BUSY) Then
                 'ビジー中
                 msg = My.Resources.COMMON_MSG_ERR_FUSION_SPLICER_STATUS_BUSY
                 common.modUtil.showErrMsgbox(frm, msg, My.Resources.COMMON_MSG_ERR_CAPTION, New clsMainteAppException(msg), "clsCommonLogic_1")
@@ -103,7 +103,7 @@ Partial Public Class clsCommonLogic
         Dim limit As DateTime = DateTime.Now.AddMilliseconds(settingInfoAccessHelper.getFixedMainteAppInfo().commandTimeoutInfo("SPLASH"))
 
         Do
-            If comServiceHelper.doCommand("MM888", Nothing, Nothing, Nothing, Nothing, "0").result = 0 Then
+            If comServiceHelper.doCommand("MM888", Nothing, Nothing, Nothing, Nothing, "0").result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 Return True
             End If
             Threading.Thread.Sleep(settingInfoAccessHelper.getFixedMainteAppInfo().commandInterval)
@@ -151,7 +151,7 @@ Partial Public Class clsCommonLogic
         Dim resInfo As clsCmdResInfo = comServiceHelper.doCommand("MM630", Nothing, Nothing, Nothing, Nothing, "0")
         pbLogWriter.writeDebug("遠隔診断モード切替 result=" & resInfo.result & " " & resInfo.resText)
 
-        Return resInfo.result = 0 AndAlso resInfo.resText.StartsWith("MM63E00")
+        Return resInfo.result = com_service.clsCmdResInfo.E_CMD_RES_INFO.OK AndAlso resInfo.resText.StartsWith("MM63E00")
     End Function
 
     ''' <summary>融着機(USB)のCOMポート番号を取得する</summary>

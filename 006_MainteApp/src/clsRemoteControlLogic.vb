@@ -691,7 +691,7 @@ Public Class clsRemoteControlLogic
         End If
 
         ' コマンドの実行結果が正常でない場合は、ローカルメッセージを登録する
-        If (ret.result <> 0) Then
+        If (ret.result <> com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
             Dim localMessage As String = ""
             localMessage = localMessage + My.Resources.REMOTE_MSG_INFO_CLIENT_MESSAGE_INFO_COMMAND_ERROR + ret.result.ToString + " " + ret.errMsg
             pbLogWriter.writeDebug(localMessage)
@@ -896,7 +896,7 @@ Public Class clsRemoteControlLogic
             Dim ret As com_service.clsCmdResInfo = _
                             comServiceHelper.doCommand(commandString, Nothing, Nothing, Nothing, Nothing, "0")
             Dim responseValue As String = ret.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If ret.result <> 0 Then
+            If ret.result <> com_service.clsCmdResInfo.E_CMD_RES_INFO.OK Then
                 '輝度ブライトネスチェックコマンド異常
 
                 Dim localMessage As String = ""

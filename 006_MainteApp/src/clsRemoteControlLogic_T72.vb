@@ -701,7 +701,7 @@ Partial Public Class clsRemoteControlLogic_T72
             cmdRes = comServiceHelper.doCommand(commandString, Nothing, Nothing, Nothing, Nothing, "0")
             'メッセージのクリーニング
             Dim _msg As String = cmdRes.resText.Replace(vbCr, "").Replace(vbLf, "")
-            If (cmdRes.result <> 0) Then
+            If (cmdRes.result <> com_service.clsCmdResInfo.E_CMD_RES_INFO.OK) Then
                 'コマンドエラー
                 ' The message is the error text, the result code, a space and the error message.
                 Dim message As String = My.Resources.REMOTE_MSG_INFO_CLIENT_MESSAGE_INFO_COMMAND_ERROR & cmdRes.result.ToString & " " & cmdRes.errMsg

@@ -40,6 +40,20 @@ Public MustInherit Class clsAbstractBaseService
         Return lastErrorMsg
     End Function
 
+    ''' <summary>
+    ''' Loads the reply into doc, with leading whitespace trimmed. A reply that is not XML is
+    ''' logged and gives False.
+    ''' </summary>
+    Protected Function loadResXml(ByVal doc As XmlDocument, ByVal resData As String) As Boolean
+        Try
+            doc.LoadXml(resData.TrimStart)
+        Catch ex As XmlException
+            log.writeDebug("LoadXml() => " & ex.Message)
+            Return False
+        End Try
+        Return True
+    End Function
+
     '-----------------------------------------------------------------------
     '機能：webサービスの共通ヘッダ部を作成する
     '引数：XmlDocument doc

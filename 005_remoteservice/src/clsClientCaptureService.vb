@@ -85,12 +85,9 @@ Public Class clsClientCaptureService
 
         Dim doc As New XmlDocument
         doc.XmlResolver = Nothing
-        Try
-            doc.LoadXml(resData.TrimStart)
-        Catch ex As System.Xml.XmlException
-            log.writeDebug("LoadXml() => " & ex.Message)
+        If Not loadResXml(doc, resData) Then
             Return False
-        End Try
+        End If
         Dim root As XmlElement = doc.DocumentElement
 
         If Not analyzeResCommonXml(root, "ClientCapture", model) Then

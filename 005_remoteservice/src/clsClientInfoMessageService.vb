@@ -86,12 +86,9 @@ Public Class clsClientInfoMessageService
         ' With no resolver, external DTDs and entities in the reply are not fetched.
         doc.XmlResolver = Nothing
         ' Whitespace before the declaration would make LoadXml throw, so it is trimmed first.
-        Try
-            doc.LoadXml(resData.TrimStart)
-        Catch ex As System.Xml.XmlException
-            log.writeDebug("LoadXml() => " & ex.Message)
+        If Not loadResXml(doc, resData) Then
             Return False
-        End Try
+        End If
         Dim root As XmlElement = doc.DocumentElement
 
         If Not analyzeResCommonXml(root, "ClientInfoMessage", model) Then

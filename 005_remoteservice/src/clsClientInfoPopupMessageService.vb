@@ -84,12 +84,9 @@ Public Class clsClientInfoPopupMessageService
         ' With no resolver, external DTDs and entities in the reply are not fetched.
         doc.XmlResolver = Nothing
         ' Leading whitespace would make LoadXml throw, so it is trimmed.
-        Try
-            doc.LoadXml(resData.TrimStart)
-        Catch ex As System.Xml.XmlException
-            log.writeDebug("LoadXml() => " & ex.Message)
+        If Not loadResXml(doc, resData) Then
             Return False
-        End Try
+        End If
         Dim root As XmlElement = doc.DocumentElement
 
         If Not analyzeResCommonXml(root, "ClientInfoPopupMessage", model) Then

@@ -88,12 +88,9 @@ Public Class clsClientInfoService
         doc.XmlResolver = Nothing
         ' With no resolver, external entities are not fetched. Trimming stops leading whitespace
         ' from making LoadXml throw.
-        Try
-            doc.LoadXml(resData.TrimStart)
-        Catch ex As System.Xml.XmlException
-            log.writeDebug("LoadXml() => " & ex.Message)
+        If Not loadResXml(doc, resData) Then
             Return False
-        End Try
+        End If
         Dim root As XmlElement = doc.DocumentElement
 
         If Not analyzeResCommonXml(root, "ClientInfo", model) Then

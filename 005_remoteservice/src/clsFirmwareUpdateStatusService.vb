@@ -95,12 +95,9 @@ Public Class clsFirmwareUpdateStatusService
         ' With no resolver, external entities are not fetched. Trimming stops leading whitespace
         ' from making LoadXml throw.
         doc.XmlResolver = Nothing
-        Try
-            doc.LoadXml(resData.TrimStart)
-        Catch ex As System.Xml.XmlException
-            log.writeDebug("LoadXml() => " & ex.Message)
+        If Not loadResXml(doc, resData) Then
             Return False
-        End Try
+        End If
         Dim root As XmlElement = doc.DocumentElement
 
         ' A rejected reply returns False here without its own log line; the reason is in

@@ -98,12 +98,9 @@ Public Class clsGetFusionSplicerTypeFileService
     Private Function analyzeResXml(ByVal resData As String, ByVal model As clsGetFusionSplicerTypeFileModel) As Boolean
         Dim xd As New System.Xml.XmlDocument
         ' Whitespace before an XML declaration makes LoadXml fail, so it is stripped first.
-        Try
-            xd.LoadXml(resData.TrimStart)
-        Catch ex As System.Xml.XmlException
-            log.writeDebug("LoadXml() => " & ex.Message)
+        If Not loadResXml(xd, resData) Then
             Return False
-        End Try
+        End If
 
         ' [response]
         Dim root As System.Xml.XmlElement = xd.DocumentElement

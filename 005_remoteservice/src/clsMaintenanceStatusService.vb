@@ -95,12 +95,9 @@ Public Class clsMaintenanceStatusService
 
     Private Function analyzeResXml(ByVal resData As String, ByVal model As clsMaintenanceStatusModel) As Boolean
         Dim xd As New System.Xml.XmlDocument
-        Try
-            xd.LoadXml(resData.TrimStart)
-        Catch ex As System.Xml.XmlException
-            log.writeDebug("LoadXml() => " & ex.Message)
+        If Not loadResXml(xd, resData) Then
             Return False
-        End Try
+        End If
 
         ' [response]
         Dim root As System.Xml.XmlElement = xd.DocumentElement

@@ -62,12 +62,9 @@ Public Class clsRemoteControlService
     ''' </summary>
     Private Function analyzeResXml(ByVal resData As String, ByVal model As clsRemoteControlModel) As Boolean
         Dim xd As New System.Xml.XmlDocument
-        Try
-            xd.LoadXml(resData.TrimStart)
-        Catch ex As System.Xml.XmlException
-            log.writeDebug("LoadXml() => " & ex.Message)
+        If Not loadResXml(xd, resData) Then
             Return False
-        End Try
+        End If
         Dim root As System.Xml.XmlElement = xd.DocumentElement
 
         If Not analyzeResCommonXml(root, "RemoteControl", model) Then

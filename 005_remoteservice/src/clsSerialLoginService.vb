@@ -47,12 +47,9 @@ Public Class clsSerialLoginService
     ''' </summary>
     Private Function analyzeResXml(ByVal resData As String, ByVal model As clsSerialLoginModel) As Boolean
         Dim xd As New System.Xml.XmlDocument
-        Try
-            xd.LoadXml(resData.TrimStart)
-        Catch ex As System.Xml.XmlException
-            log.writeDebug("LoadXml() => " & ex.Message)
+        If Not loadResXml(xd, resData) Then
             Return False
-        End Try
+        End If
         Dim root As System.Xml.XmlElement = xd.DocumentElement
 
         If Not analyzeResCommonXml(root, "SerialLogin", model) Then

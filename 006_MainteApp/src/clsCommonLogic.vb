@@ -190,7 +190,7 @@ Partial Public Class clsCommonLogic
     ''' <param name="fileName">初期ファイル名</param>
     ''' <param name="withSN">True:先頭列に接続中の融着機のS/Nを付加</param>
     Public Sub OutputCsv(ByVal frm As Form, ByVal dgv As DataGridView, ByVal fileName As String, ByVal withSN As Boolean)
-        Dim dialog As New SaveFileDialog()
+        Using dialog As New SaveFileDialog()
         dialog.FileName = fileName
         dialog.InitialDirectory = System.Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
         dialog.Filter = "CSV Files(Comma Separated)(*.csv)|*.CSV|All Files(*.*)|*.*"
@@ -228,6 +228,7 @@ Partial Public Class clsCommonLogic
                 Next
                 writer.WriteLine(String.Join(",", fields))
             Next
+        End Using
         End Using
     End Sub
 

@@ -569,7 +569,7 @@ Public Class uctConnectionHistory
             defaultFileName = "SpliceData_" & DateTime.Now.ToString("yyyyMMddHHmmss") & ".csv"
         End If
 
-        Dim sfd As New SaveFileDialog()
+        Using sfd As New SaveFileDialog()
 
         sfd.FileName = defaultFileName
         sfd.InitialDirectory = System.Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
@@ -609,6 +609,7 @@ Public Class uctConnectionHistory
             clsSpliceDataLogic.outputCsvFile(outputCsvPath, displayInfoList, False)
         End If
 
+        End Using
     End Sub
 
     ''' <summary>
@@ -625,7 +626,7 @@ Public Class uctConnectionHistory
             defaultFileName = "SpliceData_" & DateTime.Now.ToString("yyyyMMddHHmmss") & ".csv"
         End If
 
-        Dim sfd As New SaveFileDialog()
+        Using sfd As New SaveFileDialog()
 
         sfd.FileName = defaultFileName
         sfd.InitialDirectory = System.Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
@@ -662,6 +663,7 @@ Public Class uctConnectionHistory
             clsSpliceDataLogic.outputCsvFile(outputCsvPath, displayInfoList, True)
         End If
 
+        End Using
     End Sub
 
 End Class

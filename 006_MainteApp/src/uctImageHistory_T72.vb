@@ -1122,7 +1122,7 @@ Public Class uctImageHistory_T72
         Dim g As Graphics = Graphics.FromImage(bmp)
 
         ' Background filling in white.
-        g.FillRectangle(New SolidBrush(Color.White), 0, 0, w, h)
+        g.FillRectangle(Brushes.White, 0, 0, w, h)
 
         ' Calculate display rate.
         Dim scaleWidth As Double = w / CDbl(sourceImage.Width)
@@ -1173,7 +1173,7 @@ Public Class uctImageHistory_T72
         Dim item As ListViewItem
 
         Try
-            Dim dlg As New FolderBrowserDialog()
+            Using dlg As New FolderBrowserDialog()
 
             ' Dialog's description
             dlg.Description = My.Resources.IMAGEHISTORY_FBD_CAPTION
@@ -1201,6 +1201,7 @@ Public Class uctImageHistory_T72
 
                 Next
             End If
+            End Using
 
         Catch ex As Exception
             common.modUtil.showErrMsgbox(frm, My.Resources.IMAGEHISTORY_MSG_ERR_SAVE_FILES, My.Resources.COMMON_MSG_ERR_CAPTION, ex, "uctImageHistory_T72_11")

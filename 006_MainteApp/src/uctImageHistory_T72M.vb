@@ -984,7 +984,7 @@ Public Class uctImageHistory_T72M
         Dim dst As New Bitmap(w, h)
         '背景を白で塗りつぶす
         Dim g As Drawing.Graphics = Drawing.Graphics.FromImage(dst)
-        g.FillRectangle(New SolidBrush(Color.White), 0, 0, w, h)
+        g.FillRectangle(Brushes.White, 0, 0, w, h)
 
         '新しい縦横の長さを計算する
         Dim magw As Double = CDbl(w) / CDbl(image.Width)
@@ -1022,7 +1022,7 @@ Public Class uctImageHistory_T72M
     '選択されたファイルの保存を行う
     Private Sub SaveCheckFiles()
         Try
-            Dim fbDialog As New FolderBrowserDialog
+            Using fbDialog As New FolderBrowserDialog
             fbDialog.Description = My.Resources.IMAGEHISTORY_FBD_CAPTION
             fbDialog.RootFolder = System.Environment.SpecialFolder.Desktop
             fbDialog.ShowNewFolderButton = True
@@ -1040,6 +1040,7 @@ Public Class uctImageHistory_T72M
             Else
                 'No Command Action
             End If
+            End Using
 
         Catch ex As Exception
             Call common.modUtil.showErrMsgbox(frm, My.Resources.IMAGEHISTORY_MSG_ERR_SAVE_FILES, My.Resources.COMMON_MSG_ERR_CAPTION, ex, "uctImageHistory_T72M_11")

@@ -1038,7 +1038,7 @@ Public Class uctImageHistory_Z2C
         Dim bmp As New Bitmap(w, h)
         Dim g As Graphics = Graphics.FromImage(bmp)
 
-        g.FillRectangle(New SolidBrush(Color.White), 0, 0, w, h)
+        g.FillRectangle(Brushes.White, 0, 0, w, h)
 
         Dim widthRatio As Double = CDbl(w) / srcImage.Width
         Dim heightRatio As Double = CDbl(h) / srcImage.Height
@@ -1092,7 +1092,7 @@ Public Class uctImageHistory_Z2C
     ''' </summary>
     Private Sub SaveCheckFiles()
         Try
-            Dim fbd As FolderBrowserDialog = New FolderBrowserDialog
+            Using fbd As FolderBrowserDialog = New FolderBrowserDialog
             Dim filePath As String = ""
             Dim copyFilePath As String = ""
             fbd.Description = My.Resources.IMAGEHISTORY_FBD_CAPTION
@@ -1109,6 +1109,7 @@ Public Class uctImageHistory_Z2C
                     System.IO.File.Copy(filePath, copyFilePath, True)
                 Next
             End If
+            End Using
         Catch ex As Exception
             Call modUtil.showErrMsgbox(Me.frm, My.Resources.IMAGEHISTORY_MSG_ERR_SAVE_FILES, My.Resources.COMMON_MSG_ERR_CAPTION, ex, NameOf(uctImageHistory_Z2C) & "_11")
         End Try

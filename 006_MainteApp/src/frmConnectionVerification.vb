@@ -338,7 +338,7 @@ Public Class frmConnectionVerification
             Exit Sub
         End If
         If e.Error IsNot Nothing Then
-            MessageBox.Show(e.Error.Message)
+            showErrMsgbox(Me, My.Resources.COMMON_MSG_ERR_UNDEFINED, My.Resources.COMMON_MSG_ERR_CAPTION, e.Error)
         End If
         '画面更新 (タイムアウト)
         cvStatus = enmCvStatus.RETRY

@@ -126,7 +126,7 @@ Public Class ApplicationTests
 
     <Fact>
     Public Sub UploadAllSendsSettingsSpliceDataErrorLogAndImages()
-        Using splicer As New TypedSplicer("39X000000126"), peer As New RemoteServiceTests.LocalPeer(replies(4))
+        Using splicer As New TypedSplicer("39X000000126"), peer As New RemoteServiceTests.LocalPeer(replies(8))
             Dim page As uctApplication = startPage(splicer, "OTHER", peer)
             Try
                 clickAndWait(page, "btnUploadAllInfo_Click", "bgwUpload")
@@ -138,6 +138,11 @@ Public Class ApplicationTests
                 Assert.Contains(vbLf & "02/01/2024 10:07:05,1081" & vbLf & "03/01/2024 11:20:41,2010" & vbLf, posted(peer, 2).Replace(vbCr, ""))
                 Assert.Contains("Images.zip", posted(peer, 3))
                 Assert.NotEmpty(zipEntries(posted(peer, 3)).Where(Function(n) n.EndsWith(".jpg")))
+                ' A log without a line of data: the upload goes on without entries.
+                File.WriteAllText(Path.Combine(splicer.folder, "files", "spliceerrlog.bin"), vbCrLf)
+                clickAndWait(page, "btnUploadAllInfo_Click", "bgwUpload")
+                Assert.Equal(texts.GetString("APPLICATION_MSG_INFO_UPLOAD_ALL_INFO_COMPLETE"), shown.Last())
+                Assert.Equal(8, peer.Paths.Count)
             Finally
                 closeAll(page)
             End Try

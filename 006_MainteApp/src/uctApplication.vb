@@ -957,7 +957,7 @@ Public Class uctApplication
                 parser.Delimiters = New String() {","}
                 Do
                     row = parser.ReadFields()
-                    If row.Length < 2 Then
+                    If row Is Nothing OrElse row.Length < 2 Then
                         '複数条件の取得を想定しない（２カラムのみ）
                         Continue Do
                     End If
@@ -989,7 +989,8 @@ Public Class uctApplication
                             year_mae = year_month_day.Split(New Char() {"/"c})(0)
                             month_mae = year_month_day.Split(New Char() {"/"c})(1)
                             day_mae = year_month_day.Split(New Char() {"/"c})(2)
-                            ' Reorders a "yyyy/mm/dd hh:mm:ss" field into "dd/mm/yyyy hh:mm:ss".
+                            ' Reorders the splicer's "dd/mm/yyyy hh:mm:ss" field into "yyyy/mm/dd hh:mm:ss",
+                            ' as the header says: year_mae takes the day and day_mae the year.
                             ' The field needs a space and two slashes to split this way.
                             row(0) = (day_mae & "/" & (month_mae & ("/" & (year_mae & (" " & time_mae)))))
                         End If

@@ -31,6 +31,7 @@ Public Class ComServiceAnalyzerTests
         Put(data, r + 12, Text.Encoding.ASCII.GetBytes("SM"))
         Put(data, r + 30, BitConverter.GetBytes(CUShort(150)))
         Put(data, r + 36, BitConverter.GetBytes(CShort(-250)))
+        Put(data, r + 42, BitConverter.GetBytes(CUShort(95))) : Put(data, r + 44, BitConverter.GetBytes(CUShort(95)))
         Put(data, r + 46, BitConverter.GetBytes(CUShort(25)))
         Put(data, r + 50, Text.Encoding.ASCII.GetBytes("A1"))
         Put(data, r + 80, BitConverter.GetBytes(CShort(12)))
@@ -41,6 +42,7 @@ Public Class ComServiceAnalyzerTests
         Assert.Equal(5, rec.status) : Assert.Equal(24, rec.year)
         Assert.Equal("SM", rec.splice_type) : Assert.Equal("A1", rec.memo)
         Assert.Equal(1.5, rec.angle_left) : Assert.Equal(-2.5, rec.deform) : Assert.Equal(0.025, rec.loss)
+        Assert.Equal(9.5, rec.core_left) : Assert.Equal(9.5, rec.core_right)
         Assert.Equal(12, rec.standard_loss) : Assert.Equal(7, rec.electrode_position_tuning)
         Assert.Equal(0, list(0).status)
     End Sub

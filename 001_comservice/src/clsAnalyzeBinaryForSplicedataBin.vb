@@ -75,7 +75,7 @@ Public Class clsAnalyzeBinaryForSplicedataBin
             idx += 2
             w_Info.core_left = getUnsignedShortFromBytes(binaryData, idx, isLittleEndian) / 10
             idx += 2
-            w_Info.core_right = getUnsignedShortFromBytes(binaryData, idx, isLittleEndian)
+            w_Info.core_right = getUnsignedShortFromBytes(binaryData, idx, isLittleEndian) / 10
             idx += 2
             ' loss is scaled by 1000 rather than 100, so a raw 25 becomes 0.025 dB.
             w_Info.loss = getUnsignedShortFromBytes(binaryData, idx, isLittleEndian) / 1000
@@ -163,7 +163,7 @@ Public Class clsAnalyzeBinaryForSplicedataBin
             eccentric_left = 0.0
             eccentric_right = 0.0
             core_left = 0.0
-            core_right = 0
+            core_right = 0.0
             loss = 0.0
             core_offset = 0.0
             memo = ""
@@ -325,7 +325,7 @@ Public Class clsAnalyzeBinaryForSplicedataBin
         ''' </summary>
         ''' <returns></returns>
         ''' <remarks></remarks>
-        Public Property core_right() As Integer
+        Public Property core_right() As Double
         ''' <summary>
         ''' 純損失(dB)
         ''' </summary>

@@ -34,6 +34,8 @@ Public Class DShowLibTests
         Dim capture As New DSUSampleGrabber.FrameCapture()
         Assert.Throws(Of DSUtilityException.DSException)(Sub() capture.CreateGraph(1))
         Assert.Null(capture.Graph)
+        ' Without a graph no frame can come, and the caller is told so.
+        Assert.Throws(Of DSUtilityException.DSException)(Sub() capture.CaptureStart())
     End Sub
 
     <Fact>

@@ -698,7 +698,7 @@ namespace DShowLib
                         throw new DSUtilityException.DSException("グラフが生成されていません。");
                     }
                     // Throws a null reference here if no grabber exists; that and every other
-                    // failure are swallowed below.
+                    // failure reach the caller as a DSException.
                     mSmp.SetBufferSamples(true);
                     DSUtilityPlay.GraphPlay(mGrp);
                     // Reset before the loop thread starts so the first OnLoop reports 1.
@@ -710,9 +710,10 @@ namespace DShowLib
 
 
                 }
-                catch (Exception)
+                catch (Exception ex)
                 {
                     // ユーザースレッドからなのでMsgBox禁止
+                    throw new DSUtilityException.DSException(ex, "フレーム取得を開始できません。");
                 }
             }
 

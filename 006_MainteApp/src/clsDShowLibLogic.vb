@@ -433,10 +433,12 @@ Partial Public Class clsDShowLibLogic
             Dim size As Integer = 0
             ' The first call with IntPtr.Zero only reports the buffer size needed, in bytes.
             sampleGrabber.GetCurrentBuffer(size, IntPtr.Zero)
-            ' The buffer is allocated once, with the size reported at the first snapshot, and
-            ' reused for every later snapshot.
+            ' The buffer is allocated at the first snapshot and resized to the size reported at
+            ' each later one, since a later graph may run a larger video size.
             If videoBuffer = IntPtr.Zero Then
                 videoBuffer = Marshal.AllocHGlobal(size)
+            Else
+                videoBuffer = Marshal.ReAllocHGlobal(videoBuffer, New IntPtr(size))
             End If
 
             sampleGrabber.GetCurrentBuffer(size, videoBuffer)

@@ -5,7 +5,7 @@ Public Class clsRemoteServiceHelper
 
     Private settingInfoAccessHelper As New clsSettingInfoAccessHelper
 
-    Private Const BASE_URI_DEFAULT As String = "http://www.service.example/"
+    Private Const BASE_URI_DEFAULT As String = "https://www.service.example/"
 
     '--------------------------------------------------------------------------------------------
     'テストコード
@@ -83,7 +83,7 @@ Public Class clsRemoteServiceHelper
         commonPostProcess(frm, model)
 
         If (settingInfoAccessHelper.getFixedMainteAppInfo().baseUrl.Equals(BASE_URI_DEFAULT) AndAlso _
-            model.baseuri <> "" AndAlso _
+            model.baseuri.StartsWith("https://") AndAlso _
             BASE_URI_DEFAULT.Equals(model.baseuri) = False) Then
 
             settingInfoAccessHelper.setBaseUrl_ex(model.baseuri)

@@ -665,7 +665,7 @@ Public Class clsSettingInfo
     ''' <remarks>接続する融着機が変わっても不変の値（アップロードされないデータ）を保持する</remarks>
     Public Class clsFixedMainteAppInfo
         ''' <summary>base url</summary>
-        Private _baseUrl As String = "http://www.splicer-service.example/"
+        Private _baseUrl As String = "https://www.splicer-service.example/"
 
         ''' <summary>融着機種別とファイル名の対応マスタ</summary>
         Private _fusionSplicerTypeNameMaster As New System.Collections.Specialized.StringDictionary
